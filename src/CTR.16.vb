@@ -14,6 +14,6 @@ Partial Public Class CTR
     ''' <summary>
     ''' WithEvents means handlers declared with Handles follow whichever port this field holds.
     ''' </summary>
-    Public WithEvents SerialPort As SerialNET.Port
+    Public WithEvents SerialPort As SerialNET.Port = New SerialNET.Port
 
 End Class

@@ -27,7 +27,7 @@ Partial Public Class CTR
 
         ' stRootPath is the folder of the running assembly with a trailing "\", so callers can
         ' append a file name directly.
-        stMachineName = Assembly.GetExecutingAssembly().GetName().CodeBase
+        stMachineName = New Uri(Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath
         stRootPath = System.IO.Path.GetDirectoryName(stMachineName) & "\"
 
         Dim colM As New DataGridTextBoxColumn
@@ -1037,8 +1037,8 @@ CHECK_KEY:
 
             If boLicValid Then
                 MsgBox("Invalid registration key for " & _
-                       Me.txtCall.Text & ControlChars.Return & _
-                       ControlChars.Return & _
+                       Me.txtCall.Text & ControlChars.Cr & _
+                       ControlChars.Cr & _
                        "Please re-enter your call and registation key, or press [Cancel] when asked for a registration key to run Demo mode.", MsgBoxStyle.OKOnly, "Invalid Key")
                 ' This loop repeats until a key passes ChkLicense or the user cancels a prompt
                 ' into demo mode.
@@ -1063,14 +1063,14 @@ RUN_DEMO:
         End If
 
         inpPanel.Enabled = False
-        MsgBox("CTR-Remote is a commercial product." & ControlChars.Return & _
-                 stDemoInfo & ControlChars.Return & _
-               "Please visit www.jalnovan.example " & ControlChars.Return & _
-               "to obtain a registration key." & ControlChars.Return & _
-               ControlChars.Return & _
-               "Unregistered versions are limited to 5 demo sessions with 3 log and list entries and DX spots and 5 minutes of connection time." & ControlChars.Return & _
-               ControlChars.Return & _
-               "Thank you for trying CTR-Remote," & ControlChars.Return & _
+        MsgBox("CTR-Remote is a commercial product." & ControlChars.Cr & _
+                 stDemoInfo & ControlChars.Cr & _
+               "Please visit www.jalnovan.example " & ControlChars.Cr & _
+               "to obtain a registration key." & ControlChars.Cr & _
+               ControlChars.Cr & _
+               "Unregistered versions are limited to 5 demo sessions with 3 log and list entries and DX spots and 5 minutes of connection time." & ControlChars.Cr & _
+               ControlChars.Cr & _
+               "Thank you for trying CTR-Remote," & ControlChars.Cr & _
                "de N0CALL", MsgBoxStyle.OKOnly, "Registration Required")
         ' regKey goes back to a single space, which counts as no key on the next check.
         regKey = " "

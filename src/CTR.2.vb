@@ -5,7 +5,6 @@ Partial Public Class CTR
     Inherits System.Windows.Forms.Form
 
     Dim stVersion As String = "2.40.04"
-    Dim SerialPort As SerialNET.Port = New SerialNET.Port
     ''' <summary>
     ''' These are untyped ArrayLists, so every entry comes back as Object and must be converted back
     ''' to its own type when read.

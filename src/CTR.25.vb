@@ -16,41 +16,9 @@ Partial Public Class CTR
 #Region "  Windows Form Designer support "
 
 
-    Friend WithEvents txtFreqScroll As System.Windows.Forms.TextBox
-    Friend WithEvents btnCtrlScan As System.Windows.Forms.Button
-    Friend WithEvents cboDCS As System.Windows.Forms.ComboBox
-    Friend WithEvents cboToneType As System.Windows.Forms.ComboBox
-    Friend WithEvents cboBand As System.Windows.Forms.ComboBox
-    Friend WithEvents txtFreq As System.Windows.Forms.TextBox
-    Friend WithEvents hscCoarse As System.Windows.Forms.HScrollBar
-    Friend WithEvents chkBandSpread As System.Windows.Forms.CheckBox
-    Friend WithEvents cboRadio As System.Windows.Forms.ComboBox
-    Friend WithEvents cboTone As System.Windows.Forms.ComboBox
-    Friend WithEvents pnlKeyPad As System.Windows.Forms.Panel
-    Friend WithEvents chkOnLine As System.Windows.Forms.CheckBox
-    Friend WithEvents cboMode As System.Windows.Forms.ComboBox
-    Friend WithEvents cboModel As System.Windows.Forms.ComboBox
-    Friend WithEvents cboVFOMode As System.Windows.Forms.ComboBox
 #End Region
 
 #End Region
-    Private bandLow As ArrayList
-    Private bandSpan As ArrayList
-    Private toneTbl847 As ArrayList
-    Public inExpectedRx As Integer
-    Public inScanning As Integer
-
-    Public inSliderRes As Integer
-
-    Public inIcomAdrs As Byte
-
-    Public inElecraft As Integer
-    Public inIcom As Integer
-    Public inKen As Integer
-    Public inYaesu As Integer
-    Public inYaesu100, inYaesu757, inYaesu817, inYaesu847, inYaesu857 As Integer
-    Public inYaesu890, inYaesu897, inYaesu1000 As Integer
-
     Private blnTxBusy As Boolean
     Private blnHoldFlag As Boolean
 #Region "Slider event handlers"

@@ -10,7 +10,6 @@ Imports System.IO 'used to save settings and memory data files
 Imports System.Threading
 Imports System.Drawing.Color
 
-Imports System.EventHandler
 
 Partial Public Class CTR
     Inherits System.Windows.Forms.Form

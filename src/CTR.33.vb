@@ -5,7 +5,6 @@ Imports Microsoft.VisualBasic.Compatibility
 Imports System.Math
 Imports Microsoft.WindowsCE.Forms
 Imports System.Convert
-Imports System.String
 Imports System.IO.Ports
 Partial Public Class CTR
     Inherits System.Windows.Forms.Form

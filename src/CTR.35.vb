@@ -564,6 +564,47 @@ Partial Public Class CTR
 		End Try
 		lstLog.ValueMember = ""
 	End Sub
+	' TCP/IP counterpart of OpenComPort (True) and CloseComPort (False) for the radio link.
+	Private Sub RadioTCPIPConn(ByVal state As Boolean)
+		If state Then
+			RadioSocConnect(stHostAdrs, CInt(Val(stHostPort)))
+			state = Not socRadio Is Nothing AndAlso socRadio.Connected
+			tmrSocRadio.Enabled = state
+			SetCtrlState(state)
+			If state Then
+				stDefaultNote = "On-line: " & stHostAdrs & ":" & stHostPort
+				lblNotes.Text = stDefaultNote
+			End If
+			stRxType = ""
+			tmrTimeout.Enabled = False
+		Else
+			Try
+				If socRadio.Connected Then CloseRadio()
+				DisablePolling()
+				boKeyXOff = False
+				tmrSocRadio.Enabled = False
+				socRadio.Close()
+			Catch
+			End Try
+			SetCtrlState(False)
+		End If
+		SaveIniFile()
+	End Sub
+	' Connects to (True) or leaves (False) the DX cluster chosen in cboDXClstrAdrs ("host:port").
+	Private Sub DXClstrConn(ByVal state As Boolean)
+		Dim stAdrs() As String = Split(Trim(cboDXClstrAdrs.Text) & ":23", ":")
+		If state Then
+			DXSocConnect(stAdrs(0), CInt(Val(stAdrs(1))))
+			state = Not socDX Is Nothing AndAlso socDX.Connected
+		Else
+			Try
+				socDX.Close()
+			Catch
+			End Try
+		End If
+		tmrSocDX.Enabled = state
+		btnDXClstrTx.Enabled = state
+	End Sub
 	'***********************************************************************
 	Private Sub btnDXClstrConn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDXClstrConn.Click
 		DXClstrConn(True)

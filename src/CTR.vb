@@ -77,6 +77,11 @@ Partial Public Class CTR
     ''' </summary>
     Public lgScopeCenterFreq As Long
     Public inScrnHeight As Integer
+    Private insTimeout As Long
+    Private inTxOffset, boLocked, bw1Busy, boSaveIniBusy, bolScan4DXBusy, bolExit As Boolean
+    Private i, p, q, ah, inClkLog, inSetDisplayMode, inHouseKeeping As Boolean
+    Private ae, ak As Integer
+    Private oldFreq, al, stMYCall As String
     ''' <summary>
     ''' Assigning a new control to a WithEvents field detaches the Handles-clause handlers from the
     ''' old instance and attaches them to the new one. Setting the field to Nothing stops those
