@@ -29,8 +29,9 @@ Public Class ProgramUnderTest
 
     ''' <summary>
     ''' Queues the answers a user gives to the dialogs titled title, in order: the text to type
-    ''' into an input box ("" cancels it) or the caption of the button to press. A dialog with no
-    ''' answer left is cancelled: its last button (Cancel, No or OK) is pressed.
+    ''' into an input box or the file dialog's name box ("" cancels it), or the caption of the
+    ''' button to press. A dialog with no answer left is cancelled (Cancel, else its last button:
+    ''' No or OK).
     ''' </summary>
     Public Sub Answer(ByVal title As String, ParamArray replies As String())
         SyncLock answers
@@ -111,9 +112,12 @@ Public Class ProgramUnderTest
             SyncLock answers
                 If answers.ContainsKey(f.Text) AndAlso answers(f.Text).Count > 0 Then reply = answers(f.Text).Dequeue()
             End SyncLock
-            Dim press As Button = buttons.Last()
+            Dim press As Button = If(buttons.FirstOrDefault(Function(b) b.Text = "Cancel"), buttons.Last())
+            Dim fileName As ComboBox = f.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
             If input IsNot Nothing Then
                 If Not String.IsNullOrEmpty(reply) Then input.Text = reply : press = buttons.First(Function(b) b.Text = "OK")
+            ElseIf fileName IsNot Nothing Then
+                If Not String.IsNullOrEmpty(reply) Then fileName.Text = reply : press = buttons.First(Function(b) b.Text = "Save" OrElse b.Text = "Open")
             ElseIf reply IsNot Nothing Then
                 press = buttons.First(Function(b) b.Text = reply)
             End If
