@@ -13,12 +13,12 @@ Partial Public Class CTR
     ''' set for the whole body and cleared only at the end, so events raised by the control changes
     ''' made here do not run a second switch partway through.
     ''' </summary>
-    Private Sub chkOnLine_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOnLine.CheckStateChanged
+    Private Sub chkOnLine_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOnLine.CheckedChanged
         'off line change
         If (i) Then Exit Sub
         i = True
         Select Case chkOnLine.Checked
-            Case 0
+            Case False
                 ' Scan, polling and PTT are shut down before the link is closed below. Any command
                 ' they send must go out while the port or socket is still open, and no poll tick
                 ' may fire against a closed link.
@@ -52,7 +52,7 @@ Partial Public Class CTR
                 'un-register hot keys
                 RegisterHKeys.UnRegisterRecordKey()
 
-            Case 1
+            Case True
                 'if the PTT is active on the keyboar...turn it off
                 If (chkKeyOnLine.Checked) Then chkKeyOnLine.Checked = 0
                 'position the control panel to the front and select the controls tab index (0)
