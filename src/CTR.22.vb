@@ -231,9 +231,6 @@ Partial Public Class CTR
 						If tempFreq.Length = 10 Then
 							'no tens-of-mhz digit
 							strData1 = "  "
-							' A 10-char reply is one byte shorter, so every byte position below
-							' shifts down by one.
-							inMorseIndex = -1
 						Else
 							strData1 = Hex(Asc(Mid(tempFreq, 10 + inMorseIndex, 1)))	'Tens of MHz
 							If Len(strData1) < 2 Then
