@@ -164,10 +164,28 @@ Public Class ProgramUnderTest
                End Sub)
             Answer("Save List File", "No")
             Answer("Save Log File", "No")
+            ' Closed from the top message loop: a close met in one of the program's DoEvents waits
+            ' (polling while on-line) would leave Application.Run waiting.
+            WaitFor(Function() Not Environment.StackTrace.Contains("DoEvents"), "the program idle")
             Form.BeginInvoke(New Action(AddressOf Form.Close))
         Catch ex As ObjectDisposedException
         Catch ex As InvalidOperationException
         End Try
         If Not ended.Wait(20000) Then Throw New TimeoutException("the program did not close; dialogs: " & String.Join(" | ", Dialogs))
+    End Sub
+
+    ''' <summary>Goes on-line to a stand-in radio on COM1 as a user does: its maker in cboRadio, the
+    ''' cboModel entry listed (default: the radio's model, if listed; for Icom "Other" its address
+    ''' typed into Comm > Icom Adrs), Com 1, then On-line.</summary>
+    Public Sub OnLine(ByVal radio As Radio, Optional ByVal listed As String = Nothing)
+        Environment.SetEnvironmentVariable("SERIALNET_COM1", "127.0.0.1:" & radio.Port)
+        If listed = "Other" Then Answer("Icom Address", radio.Model)
+        UI(Sub()
+               Form.cboRadio.SelectedItem = radio.Maker
+               If Form.cboModel.Items.Contains(If(listed, radio.Model)) Then Form.cboModel.SelectedItem = If(listed, radio.Model)
+               If listed = "Other" Then Form.mnuIcomAdrs.PerformClick()
+               Form.mnuCom1.PerformClick()
+               Form.chkOnLine.Checked = True
+           End Sub)
     End Sub
 End Class
