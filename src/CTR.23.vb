@@ -16,43 +16,43 @@ Partial Public Class CTR
 
 #Region " Keypad Code "
 
-    Private Sub btn0_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn0.Click
         InsertChr("0")
     End Sub
 
-    Private Sub btn1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn1.Click
         InsertChr("1")
     End Sub
 
-    Private Sub btn2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn2.Click
         InsertChr("2")
     End Sub
 
-    Private Sub btn3_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn3.Click
         InsertChr("3")
     End Sub
 
-    Private Sub btn4_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn4.Click
         InsertChr("4")
     End Sub
 
-    Private Sub btn5_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn5.Click
         InsertChr("5")
     End Sub
 
-    Private Sub btn6_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn6.Click
         InsertChr("6")
     End Sub
 
-    Private Sub btn7_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn7_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn7.Click
         InsertChr("7")
     End Sub
 
-    Private Sub btn8_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn8_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn8.Click
         InsertChr("8")
     End Sub
 
-    Private Sub btn9_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn9.Click
         InsertChr("9")
     End Sub
 
@@ -64,19 +64,19 @@ Partial Public Class CTR
         InsertChr("-")
     End Sub
 
-    Private Sub btnEsc_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnEsc_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEsc.Click
         ' Escape throws the typed value away before closing, while Clr leaves the panel open.
         txtFreqInput.Text = ""
         DisableKeyPad()
     End Sub
 
 
-    Private Sub btnClr_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnClr_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClr.Click
         txtFreqInput.Text = ""
     End Sub
 
 
-    Private Sub btnBack_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnBack_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBack.Click
         ' Errors from any line are skipped and the method carries on with the next line.
         On Error Resume Next
 
@@ -133,7 +133,7 @@ Partial Public Class CTR
 
     End Sub
 
-    Private Sub btnDot_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnDot_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDot.Click
         ' The dot key enters whatever its caption is: ".", "," for offsets with decimal comma on,
         ' or ":" for time.
         InsertChr(btnDot.Text)
@@ -295,7 +295,7 @@ Partial Public Class CTR
         End If
     End Sub
 
-    Private Sub txtFreqInput_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub txtFreqInput_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtFreqInput.KeyPress
         ' Enter in the input box does the same as pressing OK.
         If e.KeyChar = Microsoft.VisualBasic.ChrW(Keys.Enter) Then
             btnOK_Click(sender, e)
