@@ -10,7 +10,7 @@ Partial Public Class CTR
     Inherits System.Windows.Forms.Form
 
     ' Return data from keypad (assumes keypad has no more than 10 digits plus one decimal)
-    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim newParam As String
         Dim syst As SYSTEMTIME
         syst = New SYSTEMTIME
@@ -140,7 +140,7 @@ Partial Public Class CTR
                             syst.wSecond = Convert.ToUInt16(Mid(newParam, eloc + 1, 2))
                         Else : syst.wSecond = Convert.ToUInt16(0)
                         End If
-                        SetSystemTime(syst)
+                        If SetSystemTime(syst) = 0 Then GoTo bail
                     Else : GoTo bail
                     End If
 

@@ -55,7 +55,7 @@ void GetSystemTime(SYSTEMTIME *st)
 
 unsigned int SetSystemTime(const SYSTEMTIME *st)
 {
-    struct tm tm, back;
+    struct tm tm;
     struct timeval tv;
     time_t t;
     memset(&tm, 0, sizeof(tm));
@@ -65,12 +65,10 @@ unsigned int SetSystemTime(const SYSTEMTIME *st)
     tm.tm_hour = st->wHour;
     tm.tm_min = st->wMinute;
     tm.tm_sec = st->wSecond;
-    t = timegm(&tm);
-    gmtime_r(&t, &back);
+    t = timegm(&tm); /* normalises tm: hour 25 becomes 1 o'clock the next day */
     /* a field out of its range (month 13, hour 25, 31 February) is refused, as Windows does */
-    if (st->wYear < 1601 || st->wMilliseconds > 999 || back.tm_year != tm.tm_year || back.tm_mon != tm.tm_mon ||
-        back.tm_mday != tm.tm_mday || back.tm_hour != tm.tm_hour || back.tm_min != tm.tm_min ||
-        back.tm_sec != tm.tm_sec)
+    if (st->wYear < 1601 || st->wMilliseconds > 999 || tm.tm_year + 1900 != st->wYear || tm.tm_mon + 1 != st->wMonth ||
+        tm.tm_mday != st->wDay || tm.tm_hour != st->wHour || tm.tm_min != st->wMinute || tm.tm_sec != st->wSecond)
         return 0;
     gettimeofday(&tv, NULL);
     clock_offset = (t + st->wMilliseconds / 1000.0) - (tv.tv_sec + tv.tv_usec / 1e6);
