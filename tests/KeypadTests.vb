@@ -121,4 +121,20 @@ Public Class KeypadTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub HostAddressAndPortTypedOnKeypadSwitchToHostMode()
+        Using p = ProgramUnderTest.StartNew()
+            p.UI(Sub() p.Form.mnuHostAdrs.PerformClick())
+            p.UI(Sub() p.Form.btnClr.PerformClick())
+            Keys(p, "127.0.0.1")
+            p.UI(Sub() p.Form.btnOK.PerformClick())
+            p.UI(Sub() p.Form.mnuHostPort.PerformClick())
+            Keys(p, "7002")
+            p.UI(Sub() p.Form.btnOK.PerformClick())
+            Assert.Equal("Host Adrs=127.0.0.1", p.UI(Function() p.Form.mnuComPort.Text))
+            Assert.Equal("Host Port=7002", p.UI(Function() p.Form.mnuBaud.Text))
+            Assert.True(p.Field(Of Boolean)("boComMode"))
+        End Using
+    End Sub
+
 End Class
