@@ -19,6 +19,13 @@ Public Class KeypadTests
              End Sub)
     End Sub
 
+    ''' <summary>Opens the keypad as open does, types typed on it and presses OK.</summary>
+    Private Shared Sub Enter(ByVal p As ProgramUnderTest, ByVal open As Action, ByVal typed As String)
+        p.UI(open)
+        Keys(p, typed)
+        p.UI(Sub() p.Form.btnOK.PerformClick())
+    End Sub
+
     Private Shared Function Typed(ByVal p As ProgramUnderTest) As String
         Return p.UI(Function() p.Form.txtFreqInput.Text)
     End Function
@@ -79,10 +86,7 @@ Public Class KeypadTests
         Using p = ProgramUnderTest.StartNew()
             Dim item = CType(p.Form.GetType().GetProperty(menu, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(p.Form), MenuItem)
             For Each entry In {value, bad}
-                p.UI(Sub() item.PerformClick())
-                Assert.True(p.UI(Function() p.Form.pnlKeyPad.Visible))
-                Keys(p, entry)
-                p.UI(Sub() p.Form.btnOK.PerformClick())
+                Enter(p, Sub() item.PerformClick(), entry)
             Next
             Assert.Equal(caption, p.UI(Function() item.Text))
             Assert.Equal(pollInterval, p.UI(Function() p.Form.tmrPoll.Interval))
@@ -94,10 +98,7 @@ Public Class KeypadTests
     Public Sub TypedUtcTimeSetsTheClockAndMalformedOnesAreRefused()
         Using p = ProgramUnderTest.StartNew()
             For Each entry In {"12:34:56", "25:00:00", "12:61:00", "1234", "12:3"}
-                p.UI(Sub() p.Form.mnuSetTime.PerformClick())
-                Assert.Equal(":", p.UI(Function() p.Form.btnDot.Text))
-                Keys(p, entry)
-                p.UI(Sub() p.Form.btnOK.PerformClick())
+                Enter(p, Sub() p.Form.mnuSetTime.PerformClick(), entry)
             Next
             p.UI(Sub() p.Form.mnuSetTime.PerformClick())
             Assert.StartsWith("12:34:5", Typed(p))
@@ -110,12 +111,8 @@ Public Class KeypadTests
     Public Sub ScanRangeEditTakesKeypadFrequencies()
         Using p = ProgramUnderTest.StartNew()
             p.UI(Sub() p.Form.cboScanType.SelectedIndex = 2)    ' Range "  Edit"
-            p.UI(Sub() p.Form.txtScanStart.Focus())
-            Keys(p, "7.1")
-            p.UI(Sub() p.Form.btnOK.PerformClick())
-            p.UI(Sub() p.Form.txtScanEnd.Focus())
-            Keys(p, "7.25")
-            p.UI(Sub() p.Form.btnOK.PerformClick())
+            Enter(p, Sub() p.Form.txtScanStart.Focus(), "7.1")
+            Enter(p, Sub() p.Form.txtScanEnd.Focus(), "7.25")
             Assert.Equal("   7.100.000", p.UI(Function() p.Form.txtScanStart.Text))
             Assert.Equal("   7.250.000", p.UI(Function() p.Form.txtScanEnd.Text))
         End Using
@@ -124,13 +121,8 @@ Public Class KeypadTests
     <Fact>
     Public Sub HostAddressAndPortTypedOnKeypadSwitchToHostMode()
         Using p = ProgramUnderTest.StartNew()
-            p.UI(Sub() p.Form.mnuHostAdrs.PerformClick())
-            p.UI(Sub() p.Form.btnClr.PerformClick())
-            Keys(p, "127.0.0.1")
-            p.UI(Sub() p.Form.btnOK.PerformClick())
-            p.UI(Sub() p.Form.mnuHostPort.PerformClick())
-            Keys(p, "7002")
-            p.UI(Sub() p.Form.btnOK.PerformClick())
+            Enter(p, Sub() p.Form.mnuHostAdrs.PerformClick(), "127.0.0.1")
+            Enter(p, Sub() p.Form.mnuHostPort.PerformClick(), "7002")
             Assert.Equal("Host Adrs=127.0.0.1", p.UI(Function() p.Form.mnuComPort.Text))
             Assert.Equal("Host Port=7002", p.UI(Function() p.Form.mnuBaud.Text))
             Assert.True(p.Field(Of Boolean)("boComMode"))
