@@ -60,7 +60,7 @@ Partial Public Class CTR
     Public stHostPort As String
     Public boComMode As Boolean
 
-    Public stListFileName As String
+    Public stListFileName As String = ""
     Public stLogFileName As String
     Public stDXLogFileName As String
     ''' <summary>
