@@ -105,7 +105,7 @@ Partial Public Class CTR
         boNoRecursion = False
     End Sub
 
-    Private Sub grdList_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub grdList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdList.Click
         If mnuTrackSelected.Checked Then SendList2Radio("LIST")
         grdList.Select(grdList.CurrentRowIndex)
     End Sub
