@@ -248,11 +248,11 @@ Partial Public Class CTR
                 freqList.Rows(grdList.CurrentRowIndex).Delete()
                 grdList.CurrentRowIndex = freqList.Rows.Count - 1
             Case "SAVE"
-                tabControl.BringToFront()
+                tabCtrl.SelectedTab = tabControl
                 freqList.Rows(grdList.CurrentRowIndex).Delete()
                 grdList.CurrentRowIndex = freqList.Rows.Count - 1
             Case "EDIT"
-                tabControl.BringToFront()
+                tabCtrl.SelectedTab = tabControl
         End Select
 
         pnlEditList.Visible = False
@@ -436,7 +436,7 @@ Partial Public Class CTR
         UpdateGrdList()
         pnlEditList.Visible = False
         If txtEditReturn.Text = "EDIT" Then
-            tabControl.BringToFront()
+            tabCtrl.SelectedTab = tabControl
             tabCtrl.Refresh()
         End If
         DisableKeyPad()
@@ -507,7 +507,7 @@ Partial Public Class CTR
         boListModified = True
 
         Dim chr As String = UCase(txtEditReturn.Text)
-        If chr = "SAVE" OrElse chr = "EDIT" Then tabControl.BringToFront()
+        If chr = "SAVE" OrElse chr = "EDIT" Then tabCtrl.SelectedTab = tabControl
 
     End Sub
 

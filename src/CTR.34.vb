@@ -97,7 +97,7 @@ Partial Public Class CTR
     End Sub
 
     Private Sub AddFreq2List(ByVal saveCurrent As Integer)
-        If saveCurrent <> 2 Then tabList.BringToFront()
+        If saveCurrent <> 2 Then tabCtrl.SelectedTab = tabList
         Dim temp As String
         Dim txoffset As Single
         ' A blank regKey caps the list at three rows, so the fourth row is never added.
@@ -208,7 +208,7 @@ Partial Public Class CTR
 
     Private Sub btnCtrlEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCtrlEdit.Click
         txtEditReturn.Text = "EDIT"
-        tabList.BringToFront()
+        tabCtrl.SelectedTab = tabList
         tabCtrl.Refresh()
         EditList()
     End Sub
