@@ -149,13 +149,15 @@ Partial Public Class CTR
             .DataSource = freqList
             .ColumnHeadersVisible = True
             .RowHeadersVisible = False
+            ' Mono's DataGrid takes CurrentRowIndex only once its window exists, and the List tab
+            ' is not shown at start, so the window is made here.
+            .Handle.ToInt64()
 
             .Item(0, 0) = "1"                    'Memory channel #
             .Item(0, 1) = "WWV-5"                'Name
             ' Frequencies are text grouped by threes with periods and padded with leading
-            ' spaces, e.g. "  5.000.000" is 5,000,000. The beacon and button bar tables below
-            ' pad to 12 characters.
-            .Item(0, 2) = "  5.000.000"          'Rx frequency
+            ' spaces to 12 characters, e.g. "   5.000.000" is 5,000,000.
+            .Item(0, 2) = "   5.000.000"         'Rx frequency
             .Item(0, 3) = "AM"                   'Rx mode
             .Item(0, 4) = ""                     'Tx shift
             .Item(0, 5) = ""                     'Tx offset
