@@ -63,7 +63,7 @@ Partial Public Class CTR
 		With grdList
 			.Item(0, 0) = "1"
 			.Item(0, 1) = "WWV-5"
-			.Item(0, 2) = "  5.000.000"
+			.Item(0, 2) = "   5.000.000"
 			.Item(0, 3) = "AM"
 			.Item(0, 4) = ""
 			.Item(0, 5) = ""
@@ -131,7 +131,7 @@ Partial Public Class CTR
 	''' <summary>
 	''' Bubble sort on string values that restarts from the top after every swap, so a fully
 	''' reversed list of n rows takes about n² passes. The comparison is textual: frequencies only
-	''' order correctly because they are right-aligned with leading spaces, as in "  5.000.000".
+	''' order correctly because they are right-aligned with leading spaces, as in "   5.000.000".
 	''' </summary>
 	Private Sub SortFreqList(ByVal col As Integer)
 		'========================================================================

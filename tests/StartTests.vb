@@ -9,7 +9,7 @@ Public Class StartTests
             Assert.Equal("CTR - 2.40.04", p.UI(Function() p.Form.Text))
             Dim grid = p.UI(Function() p.Form.grdList)
             Assert.Equal("WWV-5", p.UI(Function() grid.Item(0, 1).ToString()))
-            Assert.Equal("  5.000.000", p.UI(Function() grid.Item(0, 2).ToString()))
+            Assert.Equal("   5.000.000", p.UI(Function() grid.Item(0, 2).ToString()))
             Assert.Equal("AM", p.UI(Function() grid.Item(0, 3).ToString()))
             Assert.True(p.UI(Function() p.Form.grdLog.DataSource IsNot Nothing))
             Assert.True(p.UI(Function() p.Form.chkOnLine.Visible))
