@@ -388,9 +388,9 @@ Partial Public Class CTR
             .Item(0, 7) = ""                    'Name
             .Item(0, 8) = ""                    'QTH
             .Item(0, 9) = ""                    'Comment
-            ' QSL-S and QSL-R start as "No". Every other log field starts empty.
-            .Item(0, 10) = "No"                 'QSLs
-            .Item(0, 11) = "No"                 'QSLr
+            ' Every log field starts empty, so AddEntry2Log fills this row in place.
+            .Item(0, 10) = ""                   'QSLs
+            .Item(0, 11) = ""                   'QSLr
             .Item(0, 12) = ""                   'Band
             .Item(0, 13) = ""                   'Oper
             .Item(0, 14) = ""                   'Cntst ID

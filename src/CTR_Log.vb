@@ -25,7 +25,7 @@ Partial Public Class CTR
         With saveFileDialog
             .Filter = "Log Files (*.adi)|*.adi"
             .FileName = stLogFileName
-            If stLogFileName.Length > 0 Then
+            If stLogFileName <> "" Then
                 .InitialDirectory = System.IO.Path.GetDirectoryName(stLogFileName)
             End If
             If .ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
