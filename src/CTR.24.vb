@@ -335,7 +335,7 @@ turnOffTone:                btnBarTone(Convert.ToInt32(Mid(txtKeyPadReturnType.T
     End Sub
 
     ' Ask if changed files should be saved
-    Private Sub ChkFilesModified(ByVal fail As Boolean)
+    Private Sub ChkFilesModified(ByRef fail As Boolean)
         Dim result As MsgBoxResult
         fail = False
 

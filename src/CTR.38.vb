@@ -143,7 +143,10 @@ Partial Public Class CTR
         busy = True
         Dim boModified As Boolean = False
         Call ChkFilesModified(boModified)
-        If boModified = True Then Exit Sub
+        If boModified = True Then
+            busy = False
+            Exit Sub
+        End If
 
         With openFileDialog
             .FileName = stLogFileName
@@ -415,8 +418,9 @@ Label1:
         End With
 
         grdLog.Visible = True
-        ' After loading, the first row is selected.
-        grdLog.CurrentRowIndex = 0
+        ' After loading, the first row is selected. A grid not shown yet (at start, or the Log
+        ' tab not opened) takes no current row, and starts on the first row anyway.
+        If grdLog.IsHandleCreated Then grdLog.CurrentRowIndex = 0
         grdLog.Refresh()
         busy = False
     End Sub
