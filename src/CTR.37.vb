@@ -518,7 +518,7 @@ Partial Public Class CTR
         ' bolExit blocks a nested run; the Catch below lets it always be cleared at the end.
         If bolExit Then Exit Sub
         bolExit = True
-        tabLog.BringToFront()
+        tabCtrl.SelectedTab = tabLog
         pnlC = pnlEditLog
         pnlC.Top = 19
         pnlC.Left = 0

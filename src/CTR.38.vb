@@ -75,11 +75,11 @@ Partial Public Class CTR
         ' The return marker written before editing decides which tab gets the focus back and
         ' whether the input panel stays on.
         If Mid(txtLogEditReturn.Text, 1, 8) = "SAVECTRL" Then
-            tabControl.BringToFront()
+            tabCtrl.SelectedTab = tabControl
             inpPanel.Enabled = False
         Else
             If Mid(txtLogEditReturn.Text, 1, 7) = "SAVEKEY" Then
-                tabKey.BringToFront()
+                tabCtrl.SelectedTab = tabKey
                 inpPanel.Enabled = Me.mnuKeyUsePPCKeybd.Checked
             Else
                 inpPanel.Enabled = False

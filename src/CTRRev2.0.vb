@@ -96,21 +96,21 @@ ExitChk4DupUserTag:
         ' "SAVECTRL" as a prefix matches both SAVECTRLADD and SAVECTRLEDIT, and "SAVEKEY" matches
         ' both of its variants.
         If (Mid(txtLogEditReturn.Text, 1, 8) = "SAVECTRL") Then
-            tabControl.BringToFront()
+            tabCtrl.SelectedTab = tabControl
         ElseIf (txtLogEditReturn.Text = "SAVEDX_0") Then
-            tabDX.BringToFront()
+            tabCtrl.SelectedTab = tabDX
         ElseIf (txtLogEditReturn.Text = "SAVEDX_1") Then
-            tabDX.BringToFront()
+            tabCtrl.SelectedTab = tabDX
             ' Returning from a SAVEDX_1 edit switches auto call lookup back on.
             mnuDXAutoCallLookup.Checked = True
         ElseIf (Mid(txtLogEditReturn.Text, 1, 7) = "SAVEKEY") Then
-            tabKey.BringToFront()
+            tabCtrl.SelectedTab = tabKey
         End If
     End Sub
 
     Private Sub AddEntry2Log()
 
-        tabLog.BringToFront()
+        tabCtrl.SelectedTab = tabLog
         ' Without a registration key, no more than three rows may exist.
         If Trim(regKey) = "" And logList.Rows.Count >= 3 Then
             MsgBox("This program is not registered." & Chr(13) & "It is limited to 3 log entries." & Chr(13) & Chr(13) & "To register this program, visit" & Chr(13) & "www.jalnovan.example", MsgBoxStyle.OKOnly, "DEMO VERSION LIMIT")
@@ -260,18 +260,8 @@ newEntry1:
             Exit Sub
         End If
         Try
-            If (Mid(txtLogEditReturn.Text, 1, 8) = "SAVECTRL") Then
-                tabControl.BringToFront()
-            ElseIf (txtLogEditReturn.Text = "SAVEDX_0") Then
-                tabDX.BringToFront()
-            ElseIf (txtLogEditReturn.Text = "SAVEDX_1") Then
-                tabDX.BringToFront()
-                mnuDXAutoCallLookup.Checked = True
-            ElseIf (Mid(txtLogEditReturn.Text, 1, 7) = "SAVEKEY") Then
-                tabKey.BringToFront()
-            End If
-
-            ' delete log entry if all info not entered.
+            ' delete log entry if all info not entered. This is read before the tab below
+            ' changes, as leaving the Log tab hides btnLogEditDelete.
             If txtLogEditReturn.Text <> "" And txtLogEditReturn.Text <> "EDIT" And txtLogEditReturn.Text <> "SAVEKEYEDIT" And txtLogEditReturn.Text <> "SAVECTRLEDIT" Or btnLogEditDelete.Visible = False Then
                 If logList.Rows.Count > 1 Then
                     logList.Rows(grdLog.CurrentRowIndex).Delete()
@@ -280,6 +270,17 @@ newEntry1:
                         grdLog(0, rowCtr) = ""
                     Next
                 End If
+            End If
+
+            If (Mid(txtLogEditReturn.Text, 1, 8) = "SAVECTRL") Then
+                tabCtrl.SelectedTab = tabControl
+            ElseIf (txtLogEditReturn.Text = "SAVEDX_0") Then
+                tabCtrl.SelectedTab = tabDX
+            ElseIf (txtLogEditReturn.Text = "SAVEDX_1") Then
+                tabCtrl.SelectedTab = tabDX
+                mnuDXAutoCallLookup.Checked = True
+            ElseIf (Mid(txtLogEditReturn.Text, 1, 7) = "SAVEKEY") Then
+                tabCtrl.SelectedTab = tabKey
             End If
         Catch
         End Try
