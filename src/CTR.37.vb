@@ -601,7 +601,10 @@ Partial Public Class CTR
         ' Applying on the last row starts a new entry in ADD mode; on any other row it moves to
         ' the next row and reloads the panel.
         If grdLog.CurrentRowIndex = logList.Rows.Count - 1 Then
+            Dim intRows As Integer = logList.Rows.Count
             Call AddEntry2Log()
+            ' The demo limit can refuse the new row; the entry shown then stays as it is.
+            If logList.Rows.Count = intRows Then Exit Sub
             txtLogEditReturn.Text = "ADD"
 
             txtLogEditCall.Text = ""
