@@ -376,6 +376,9 @@ Partial Public Class CTR
             .DataSource = logList
             .ColumnHeadersVisible = True
             .RowHeadersVisible = False
+            ' Mono's DataGrid takes CurrentRowIndex only once its window exists, and the Log tab
+            ' is not shown at start, so the window is made here.
+            .Handle.ToInt64()
 
             ' Indexes 0 to 20 follow the logList column order.
             .Item(0, 0) = ""                    'Date-Time

@@ -418,9 +418,8 @@ Label1:
         End With
 
         grdLog.Visible = True
-        ' After loading, the first row is selected. A grid not shown yet (at start, or the Log
-        ' tab not opened) takes no current row, and starts on the first row anyway.
-        If grdLog.IsHandleCreated Then grdLog.CurrentRowIndex = 0
+        ' After loading, the first row is selected.
+        grdLog.CurrentRowIndex = 0
         grdLog.Refresh()
         busy = False
     End Sub
