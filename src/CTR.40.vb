@@ -155,18 +155,16 @@ Partial Public Class CTR
 
                             Select Case cboBlueBaud.SelectedIndex
                                 Case 1
-                                    baud = "236"
-                                Case 2
                                     baud = "157"
-                                Case 3
+                                Case 2
                                     baud = "79"
-                                Case 4
+                                Case 3
                                     baud = "39"
-                                Case 5
+                                Case 4
                                     baud = "20"
-                                Case 6
+                                Case 5
                                     baud = "10"
-                                Case 7
+                                Case 6
                                     baud = "5"
                                 Case Else   ''default
                                     baud = ""

@@ -108,8 +108,8 @@ Partial Public Class CTR
     End Sub
 
     ''' <summary>
-    ''' Only works while the port is open. Baud is read from the menu text two characters after "=",
-    ''' e.g. "Baud = 9600" gives 9600.
+    ''' Only works while the port is open. Baud is read from the menu text after "=", e.g.
+    ''' "Baud = 9600" or "Baud=9600" gives 9600.
     ''' </summary>
     Private Sub SetBlueBaud()
 
@@ -119,7 +119,7 @@ Partial Public Class CTR
         Try
             If Me.SerialPort.Enabled Then
 
-                inBlueBaud = Convert.ToInt32(Mid(Me.mnuBaud.Text, InStr(Me.mnuBaud.Text, "=") + 2, Me.mnuBaud.Text.Length))
+                inBlueBaud = Convert.ToInt32(Mid(Me.mnuBaud.Text, InStr(Me.mnuBaud.Text, "=") + 1, Me.mnuBaud.Text.Length))
 
                 Select Case Me.cboBTType.SelectedIndex
                     Case 1 'Bluegiga WT41 
