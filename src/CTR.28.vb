@@ -13,7 +13,7 @@ Partial Public Class CTR
     ''' set for the whole body and cleared only at the end, so events raised by the control changes
     ''' made here do not run a second switch partway through.
     ''' </summary>
-    Private Sub chkOnLine_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOnLine.CheckStateChanged
+    Private Sub chkOnLine_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOnLine.CheckedChanged
         'off line change
         If (i) Then Exit Sub
         i = True
@@ -110,7 +110,7 @@ Partial Public Class CTR
 
 
     '/////////////////////////////////////////////////////////////////////////////////////////
-    Private Sub chkBandSpread_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkBandSpread.CheckStateChanged
+    Private Sub chkBandSpread_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkBandSpread.CheckedChanged
         ' The band spread caption and SelectBand both take the frequency text as entered.
         Dim stBand As String = txtFreq.Text
         If (stBand.Length > 0) Then

@@ -444,7 +444,7 @@ FinishScan:         inScanning = 0
         stScanNote = lblNotes.Text
     End Sub
 
-    Private Sub chkListPriority_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkListPriority.CheckStateChanged
+    Private Sub chkListPriority_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkListPriority.CheckedChanged
         If chkListPriority.Checked = False Then
             ' A leading "*" marks a priority entry. Unchecking strips it, for example "* Repeater"
             ' becomes "Repeater".

@@ -321,7 +321,7 @@ Partial Public Class CTR
     End Sub
 
     'sets scan button when scanning dx Clstr
-    Private Sub chkDXClstrScan4DX_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkDXClstrScan4DX.CheckStateChanged
+    Private Sub chkDXClstrScan4DX_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkDXClstrScan4DX.CheckedChanged
         ' Setting cboScanType below raises its handler, which unchecks this box and raises this
         ' event again; the busy flag stops that nested pass.
         If Not bolScan4DXBusy Then

@@ -157,7 +157,7 @@ Partial Public Class CTR
     Private Sub mnuAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAbout.Click
         MsgBox("(c) 2005 by Belvelin Welririx, SELVARIA" & Chr(13) & "All rights reserved" & Chr(13) & Chr(13) & "Visit www.jalnovan.example for additional information.", vbOKOnly, "About CTR-Remote")
     End Sub
-    Private Sub chkVFOMode_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkVFOMode.CheckStateChanged
+    Private Sub chkVFOMode_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkVFOMode.CheckedChanged
         Dim vfoTxBuff() As Byte = {&H3, &H3, &H3, &H3, 0}
         ' Nothing is sent while offline, and the combo box enable state is left unchanged.
         If chkOnLine.Checked = True Then

@@ -370,9 +370,9 @@ Partial Public Class CTR
         inpPanel.Enabled = False
     End Sub
 
-    Private Sub chkKeyOnLine_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKeyOnLine.CheckStateChanged
+    Private Sub chkKeyOnLine_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKeyOnLine.CheckedChanged
 
-        ' Setting chkKeyOnLine.Checked inside this handler raises CheckStateChanged again. This
+        ' Setting chkKeyOnLine.Checked inside this handler raises CheckedChanged again. This
         ' static flag makes that nested call do nothing, so the outer call finishes the open or
         ' close itself.
         Static boInKeyOnLine As Boolean

@@ -402,7 +402,7 @@ NoSave:
     End Sub
 
     Private Sub chkUseCBOMode_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
-            Handles chkUseCBOMode.CheckStateChanged
+            Handles chkUseCBOMode.CheckedChanged
         cboMode.Enabled = chkUseCBOMode.Checked
     End Sub
 

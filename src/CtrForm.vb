@@ -597,14 +597,14 @@ Partial Public Class CTR
         SetKeyMode()
     End Sub
 
-    Private Sub chkKeySwap_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKeySwap.CheckStateChanged
+    Private Sub chkKeySwap_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKeySwap.CheckedChanged
         SetKeyMode()
     End Sub
 
-    Private Sub chkKeyAutoSpace_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKeyAutoSpace.CheckStateChanged
+    Private Sub chkKeyAutoSpace_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKeyAutoSpace.CheckedChanged
         SetKeyMode()
     End Sub
-    Private Sub chkKeyCTSpacing_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKeyCTSpacing.CheckStateChanged
+    Private Sub chkKeyCTSpacing_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKeyCTSpacing.CheckedChanged
         SetKeyMode()
     End Sub
     Private Sub cboKeyOutput_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboKeyOutput.SelectedIndexChanged
@@ -705,7 +705,7 @@ Partial Public Class CTR
     ''' The yellow buttons are exactly those whose click opens an editor in edit mode. btnKeyMe and
     ''' btnKeySTX always send.
     ''' </summary>
-    Private Sub chkKeyEdit_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKeyEdit.CheckStateChanged
+    Private Sub chkKeyEdit_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKeyEdit.CheckedChanged
         'Change color of the buttons if the Edit of the button text mode is turned on
         Dim bColor As Color = Color.LemonChiffon
         If chkKeyEdit.Checked = True Then bColor = Color.Yellow
