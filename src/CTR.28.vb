@@ -110,7 +110,7 @@ Partial Public Class CTR
 
 
     '/////////////////////////////////////////////////////////////////////////////////////////
-    Private Sub chkBandSpread_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkBandSpread.CheckStateChanged
+    Private Sub chkBandSpread_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkBandSpread.CheckedChanged
         ' The band spread caption and SelectBand both take the frequency text as entered.
         Dim stBand As String = txtFreq.Text
         If (stBand.Length > 0) Then

@@ -75,11 +75,11 @@ Partial Public Class CTR
         ' The return marker written before editing decides which tab gets the focus back and
         ' whether the input panel stays on.
         If Mid(txtLogEditReturn.Text, 1, 8) = "SAVECTRL" Then
-            tabControl.BringToFront()
+            tabCtrl.SelectedTab = tabControl
             inpPanel.Enabled = False
         Else
             If Mid(txtLogEditReturn.Text, 1, 7) = "SAVEKEY" Then
-                tabKey.BringToFront()
+                tabCtrl.SelectedTab = tabKey
                 inpPanel.Enabled = Me.mnuKeyUsePPCKeybd.Checked
             Else
                 inpPanel.Enabled = False
@@ -143,7 +143,10 @@ Partial Public Class CTR
         busy = True
         Dim boModified As Boolean = False
         Call ChkFilesModified(boModified)
-        If boModified = True Then Exit Sub
+        If boModified = True Then
+            busy = False
+            Exit Sub
+        End If
 
         With openFileDialog
             .FileName = stLogFileName

@@ -155,18 +155,16 @@ Partial Public Class CTR
 
                             Select Case cboBlueBaud.SelectedIndex
                                 Case 1
-                                    baud = "236"
-                                Case 2
                                     baud = "157"
-                                Case 3
+                                Case 2
                                     baud = "79"
-                                Case 4
+                                Case 3
                                     baud = "39"
-                                Case 5
+                                Case 4
                                     baud = "20"
-                                Case 6
+                                Case 5
                                     baud = "10"
-                                Case 7
+                                Case 6
                                     baud = "5"
                                 Case Else   ''default
                                     baud = ""
@@ -372,9 +370,9 @@ Partial Public Class CTR
         inpPanel.Enabled = False
     End Sub
 
-    Private Sub chkKeyOnLine_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKeyOnLine.CheckStateChanged
+    Private Sub chkKeyOnLine_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkKeyOnLine.CheckedChanged
 
-        ' Setting chkKeyOnLine.Checked inside this handler raises CheckStateChanged again. This
+        ' Setting chkKeyOnLine.Checked inside this handler raises CheckedChanged again. This
         ' static flag makes that nested call do nothing, so the outer call finishes the open or
         ' close itself.
         Static boInKeyOnLine As Boolean
