@@ -111,7 +111,7 @@ Namespace Stubs
                         Next
                     End SyncLock
                 Loop
-            Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is ObjectDisposedException
+            Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is InvalidOperationException
             End Try
             client.Close()
         End Sub
