@@ -163,11 +163,15 @@ Namespace RadioStandIn
         ' A Yaesu command is 5 bytes, an Icom frame ends with FD, a Kenwood or Elecraft one with ";".
         Private Function NextFrame(ByVal pending As List(Of Byte)) As Byte()
             Dim length As Integer
-            Select Case Maker
-                Case "Yaesu" : length = If(pending.Count >= 5, 5, 0)
-                Case "Icom" : length = pending.IndexOf(&HFD) + 1
-                Case Else : length = pending.IndexOf(AscW(";"c)) + 1
-            End Select
+            If PttLine(pending) Then
+                length = 6
+            ElseIf Maker = "Yaesu" Then
+                length = If(pending.Count >= 5, 5, 0)
+            ElseIf Maker = "Icom" Then
+                length = pending.IndexOf(&HFD) + 1
+            Else
+                length = pending.IndexOf(AscW(";"c)) + 1
+            End If
             If length = 0 Then Return Nothing
             Dim frame As Byte() = pending.GetRange(0, length).ToArray()
             pending.RemoveRange(0, length)
@@ -178,16 +182,25 @@ Namespace RadioStandIn
             Dim what As String = ""
             Dim reply As Byte() = Nothing
             Try
-                Select Case Maker
-                    Case "Yaesu" : reply = Yaesu(frame, what)
-                    Case "Icom" : reply = Icom(frame, what)
-                    Case Else : reply = Kenwood(Shown(frame), what)
-                End Select
-            Catch ex As Exception When TypeOf ex Is IndexOutOfRangeException OrElse TypeOf ex Is FormatException
+                If PttLine(frame) Then
+                    Ptt = frame(5) = AscW("1"c) : what = "PTT line " & Ptt
+                ElseIf Maker = "Yaesu" Then
+                    reply = Yaesu(frame, what)
+                ElseIf Maker = "Icom" Then
+                    reply = Icom(frame, what)
+                Else
+                    reply = Kenwood(Shown(frame), what)
+                End If
+            Catch ex As Exception When TypeOf ex Is IndexOutOfRangeException OrElse TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException
                 what = "not understood"
             End Try
             Note(Shown(frame) & ": " & what & If(reply Is Nothing, "", " -> " & Shown(reply)))
             Return reply
+        End Function
+
+        ' ESC ESC "ATH1" or "ATH0": the PTT line, as the program keys it over its TCP link.
+        Private Shared Function PttLine(ByVal bytes As IList(Of Byte)) As Boolean
+            Return bytes.Count >= 6 AndAlso bytes(0) = &H1B AndAlso bytes(1) = &H1B AndAlso bytes(2) = &H41 AndAlso bytes(3) = &H54 AndAlso bytes(4) = &H48
         End Function
 
         Private Function Shown(ByVal bytes As Byte()) As String
