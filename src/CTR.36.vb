@@ -168,7 +168,7 @@ Partial Public Class CTR
                     stmp2 = mystring
                     ' The first line after the first LF becomes Name, and the next three become
                     ' temp(1) to temp(3). temp(0) is never filled.
-                    chr_pos = InStr(mystring, vbLf)
+                    chr_pos = InStr(mystring, vbLf) + 1
                     i = 0
                     Do
                         From = InStr(chr_pos + 1, mystring, vbLf)
@@ -289,7 +289,7 @@ Cont0:
             socDX.Send(data, data.Length, SocketFlags.None)
             socDX.Send(sock, sock.Length, SocketFlags.None)
             lstLog.Items.Add("Tx: " & txt)
-            Save2DXLog(stmp, True)
+            Save2DXLog("Tx: " & txt, True)
             ' Lets the UI repaint between sending and receiving. This can pump queued timer ticks,
             ' which the tick handler's guard absorbs.
             Application.DoEvents()

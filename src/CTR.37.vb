@@ -290,7 +290,7 @@ Partial Public Class CTR
 
     'copies the selected command into the send box
     Private Sub cboDXClstrTxData_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboDXClstrTxData.SelectedIndexChanged
-        txtDXClstrTxData.Text = cboDXClstrTxData.GetItemText(cboDXClstrTxData.Items(cboDXClstrTxData.SelectedIndex))
+        txtDXClstrTxData.Text = Convert.ToString(cboDXClstrTxData.SelectedItem)
         inpPanel.Enabled = True
     End Sub
 
