@@ -68,7 +68,7 @@ Public Class ProgramUnderTest
         End SyncLock
         Dim made As New ManualResetEventSlim
         work.Add(Sub() p.Run(made))
-        made.Wait()
+        If Not made.Wait(60000) Then Throw New TimeoutException("the UI thread is still busy with the previous program")
         If Not p.running.Wait(60000) Then Throw New TimeoutException("the main window did not open; dialogs: " & String.Join(" | ", p.Dialogs))
         Return p
     End Function
