@@ -98,7 +98,7 @@ Public Class ProgramUnderTest
 
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If f Is _Form OrElse Not f.Visible OrElse Not f.Modal OrElse seen.Contains(f) Then Continue For
+            If f Is _Form OrElse Not f.Visible OrElse Not f.Modal OrElse seen.Contains(f) OrElse ReadingFolder(f) Then Continue For
             seen.Add(f)
             Dim input As TextBox = f.Controls.OfType(Of TextBox).FirstOrDefault()
             Dim buttons As Button() = f.Controls.OfType(Of Button).ToArray()
@@ -124,6 +124,17 @@ Public Class ProgramUnderTest
             press.PerformClick()
         Next
     End Sub
+
+    ''' <summary>Mono's file dialog reads the folder on a thread of its own that then calls back into
+    ''' the dialog; a dialog closed before that thread ends makes it fail and ends the process.</summary>
+    Private Shared Function ReadingFolder(ByVal f As Form) As Boolean
+        Const any As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim view As Control = f.Controls.Cast(Of Control).FirstOrDefault(Function(c) c.GetType().Name = "MWFFileView")
+        If view Is Nothing Then Return False
+        Dim vfs As Object = view.GetType().GetField("vfs", any).GetValue(view)
+        Dim worker = TryCast(vfs.GetType().GetField("worker", any).GetValue(vfs), Thread)
+        Return worker IsNot Nothing AndAlso worker.IsAlive
+    End Function
 
     ''' <summary>Runs code on the program's UI thread and hands back its result.</summary>
     Public Function UI(Of T)(ByVal f As Func(Of T)) As T
