@@ -579,7 +579,15 @@ Partial Public Class CTR
 			tmrTimeout.Enabled = False
 		Else
 			Try
-				If socRadio.Connected Then CloseRadio()
+				If socRadio.Connected Then
+					CloseRadio()
+				ElseIf tmrSocRadio.Enabled And mnuRadioDiagnostics.Checked And lstLog.ValueMember <> "TMRSOCRADIO" Then
+					' The link went down while on-line (the far end went away, found by RadioSocTxRx):
+					' logged as tmrSocRadio_Tick logs it.
+					lstLog.Items.Add(">> " & Date.UtcNow)
+					lstLog.Items.Add(">> Radio TCP/IP disconnected")
+					lstLog.SelectedIndex = lstLog.Items.Count - 1
+				End If
 				DisablePolling()
 				boKeyXOff = False
 				tmrSocRadio.Enabled = False
