@@ -74,9 +74,8 @@ Partial Public Class CTR
                 stEndTrigger = Chr(253)
                 Static blSMtrToggle As Boolean
                 blSMtrToggle = Not blSMtrToggle
-                ' While scanning, except in scope mode, a squelch query replaces the S-meter read
-                ' and the sub returns before the SMTR wait; if no unsquelch menu is checked,
-                ' nothing is sent.
+                ' While scanning with an unsquelch menu checked, except in scope mode, a squelch
+                ' query replaces the S-meter read and the sub returns before the SMTR wait.
                 If inScanning Then
                     If cboScanType.SelectedIndex <> inScanScope Then
                         If mnuUnSqPause.Checked Or mnuUnSqHold.Checked Or mnuUnSqStop.Checked Then
@@ -84,8 +83,8 @@ Partial Public Class CTR
                             TxMsg(abIcomSquelch)
                             inExpectedRx = 8
                             Call Wait4Rx()
+                            Exit Sub
                         End If
-                        Exit Sub
                     End If
                 End If
 
