@@ -527,7 +527,7 @@ Partial Public Class CTR
             Catch
             End Try
 
-        Else
+        ElseIf btnCtrlScan.Text <> "Scan" Then
             ' Stopping the scope retunes the radio to the stored centre. Values shorter than 7
             ' digits get a leading "." before FormatFreq.
             freqPanCmd = CStr(lgScopeCenterFreq)
@@ -635,7 +635,7 @@ Partial Public Class CTR
 
         CalcScopeOffsetFreq(step1)
         ' Column 120 is the centre, so a negative value means a click left of centre.
-        thePos = Windows.Forms.Control.MousePosition.X - 120
+        thePos = picScope.PointToClient(Windows.Forms.Control.MousePosition).X - 120
         If btnZoom.Text = "z" Then
             sliderScale = cboSliderRes.SelectedIndex * 4 + 1
         Else
