@@ -9,7 +9,7 @@ Public Class DXClusterTests
     Private Shared lookup As CallLookupServer
 
     ''' <summary>Another user of the cluster, on a plain TCP link.</summary>
-    Private NotInheritable Class OtherUser
+    Friend NotInheritable Class OtherUser
         Implements IDisposable
         Private ReadOnly link As TcpClient
         Private ReadOnly reader As StreamReader
@@ -50,7 +50,7 @@ Public Class DXClusterTests
 
     ''' <summary>On the DX tab: every band let through the filter, the cluster's address added
     ''' through the menu, Connect, and the login as W1AW.</summary>
-    Private Shared Sub ConnectAndLogIn(ByVal p As ProgramUnderTest, ByVal cluster As DXClusterServer)
+    Friend Shared Sub ConnectAndLogIn(ByVal p As ProgramUnderTest, ByVal cluster As DXClusterServer)
         p.Answer("New Address", "127.0.0.1:" & cluster.Port)
         p.UI(Sub()
                  p.Form.tabCtrl.SelectedIndex = 3

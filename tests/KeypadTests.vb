@@ -20,7 +20,7 @@ Public Class KeypadTests
     End Sub
 
     ''' <summary>Opens the keypad as open does, types typed on it and presses OK.</summary>
-    Private Shared Sub Enter(ByVal p As ProgramUnderTest, ByVal open As Action, ByVal typed As String)
+    Friend Shared Sub Enter(ByVal p As ProgramUnderTest, ByVal open As Action, ByVal typed As String)
         p.UI(open)
         Keys(p, typed)
         p.UI(Sub() p.Form.btnOK.PerformClick())

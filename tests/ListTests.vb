@@ -22,7 +22,7 @@ Public Class ListTests
 
     ''' <summary>List-Options > Add, the edit panel filled as a user does, then OK. The frequency
     ''' is set as the keypad's finished entry sets it (formatted).</summary>
-    Private Shared Sub AddRow(ByVal p As ProgramUnderTest, ByVal name As String, ByVal freq As String, ByVal mode As String)
+    Friend Shared Sub AddRow(ByVal p As ProgramUnderTest, ByVal name As String, ByVal freq As String, ByVal mode As String)
         Menu(p, Function() p.Form.mnuListAdd)
         p.UI(Sub()
                  p.Form.txtListName.Text = name
