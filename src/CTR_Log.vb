@@ -489,7 +489,7 @@ NoSave:
         SendTone()
     End Sub
 
-    Private Sub cboTone_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboTone_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTone.SelectedIndexChanged
         SendTone()
     End Sub
 
