@@ -674,7 +674,7 @@ ChkFMOptions:
 							cboMode.Text = "FSK"
 							cboMode.SelectedIndex = 6
 						Case "7"
-							cboMode.Text = "CWn"
+							cboMode.Text = "CWr"
 							cboMode.SelectedIndex = 3
 					End Select
 

@@ -877,7 +877,7 @@ Partial Public Class CTR
                         Select Case mode
                             Case 0 To 6
                                 inNewMode = mode
-                            Case 8 To 10
+                            Case 8 To 11
                                 inNewMode = mode - 1
                         End Select
                 End Select
@@ -891,7 +891,7 @@ Partial Public Class CTR
                     Case 52 To 54
                         inNewMode = mode - 48
                     Case 55
-                        inNewMode = 7
+                        inNewMode = 3
                 End Select
 
             Case inIcom
