@@ -234,7 +234,9 @@ Namespace RadioStandIn
             End If
             Select Case op
                 Case &HA : FrequencyHz(0) = FromBcd(f.Take(4).Reverse()) * 10 : what = "frequency " & FrequencyHz(0) & " Hz"
-                Case &HC : Mode(0) = f(0) : what = "mode " & f(0)
+                ' The FT-890 and FT-1000 status reports the mode group a set code picks (0 LSB, 1 USB,
+                ' 2 CW, 3 AM, 4 FM, 5 RTTY, 6 packet), the others the code itself.
+                Case &HC : Mode(0) = If(Model = "FT-890" OrElse Model = "FT-1000", If(f(0) < 2, f(0), f(0) \ 2 + 1), f(0)) : what = "mode " & f(0)
                 Case &HF : Ptt = f(0) = 1 : what = "PTT " & Ptt
                 Case &H5 : Vfo = If(f(3) = 0, "A", "B") : what = "VFO " & Vfo
                 Case &HE : what = "pacing " & f(0) & ", no change"
