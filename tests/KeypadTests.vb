@@ -20,7 +20,7 @@ Public Class KeypadTests
     End Sub
 
     ''' <summary>Opens the keypad as open does, types typed on it and presses OK.</summary>
-    Private Shared Sub Enter(ByVal p As ProgramUnderTest, ByVal open As Action, ByVal typed As String)
+    Friend Shared Sub Enter(ByVal p As ProgramUnderTest, ByVal open As Action, ByVal typed As String)
         p.UI(open)
         Keys(p, typed)
         p.UI(Sub() p.Form.btnOK.PerformClick())
@@ -43,6 +43,16 @@ Public Class KeypadTests
             Assert.Equal("  14.200.000", p.UI(Function() p.Form.txtFreqScroll.Text))
             Assert.True(p.UI(Function() p.Form.txtFreqScroll.Visible))
             Assert.Equal("20 m", p.UI(Function() p.Form.cboBand.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FrequencyTypedOnKeypadTunesTheRadioAndShows()
+        Using radio As New Radio("Yaesu", "FT-817"), p = ProgramUnderTest.StartNew()
+            p.OnLine(radio)
+            p.WaitFor(Function() p.Form.txtFreq.Text = "  14.250.000", "the radio's frequency")
+            Enter(p, Sub() p.Form.txtFreq.Focus(), "14.2")
+            p.WaitFor(Function() radio.FrequencyHz(0) = 14200000 AndAlso p.Form.txtFreq.Text = "  14.200.000", "14.200.000 tuned and shown")
         End Using
     End Sub
 
