@@ -47,6 +47,16 @@ Public Class KeypadTests
     End Sub
 
     <Fact>
+    Public Sub FrequencyTypedOnKeypadTunesTheRadioAndShows()
+        Using radio As New Radio("Yaesu", "FT-817"), p = ProgramUnderTest.StartNew()
+            p.OnLine(radio)
+            p.WaitFor(Function() p.Form.txtFreq.Text = "  14.250.000", "the radio's frequency")
+            Enter(p, Sub() p.Form.txtFreq.Focus(), "14.2")
+            p.WaitFor(Function() radio.FrequencyHz(0) = 14200000 AndAlso p.Form.txtFreq.Text = "  14.200.000", "14.200.000 tuned and shown")
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub KeysEditTheEntryEnterConfirmsAndEscDropsIt()
         Using p = ProgramUnderTest.StartNew()
             p.UI(Sub() p.Form.mnuScanSpeed.PerformClick())
