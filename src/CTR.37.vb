@@ -108,6 +108,7 @@ Partial Public Class CTR
                                         FormatFreq(strFreq)
                                         'tunes radio if online
                                         Call SelectBand(strFreq)
+                                        Call TxFreq(strFreq)
                                         txtFreqScroll.Text = strFreq
                                         txtFreqScroll.Visible = True
                                         txtFreqScroll.Refresh()

@@ -269,4 +269,32 @@ Public Class DXClusterTests
             End Using
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TappedSpotTunesTheRadioAndIsSavedToTheLog()
+        Using radio As New Radio("Yaesu", "FT-817"), cluster As New DXClusterServer(0), p = ProgramUnderTest.StartNew()
+            Dim f = p.Form
+            p.OnLine(radio)
+            p.WaitFor(Function() f.txtFreq.Text = "  14.250.000", "the radio's frequency")
+            ConnectAndLogIn(p, cluster)
+            Using other As New OtherUser(cluster, "K3YY")
+                other.Post("DX 14025.0 K1ABC CW up 2", p)
+            End Using
+            Dim spot As Integer = Lines(p).FindIndex(Function(l) l.StartsWith("DX de K3YY:  14025.0  K1ABC  "))
+            p.UI(Sub() f.lstLog.SelectedIndex = spot)
+            p.WaitFor(Function() radio.FrequencyHz(0) = 14025000 AndAlso f.txtFreq.Text = "  14.025.000", "the radio tuned to the spot")
+
+            Dim entry As Func(Of String) = Function() p.UI(Function() String.Join("|", f.tabCtrl.SelectedTab.Text, f.pnlEditLog.Visible, f.txtLogEditCall.Text, f.txtLogEditFreq.Text, f.txtLogEditNotes.Text))
+            Assert.True(p.UI(Function() f.mnuDXClstrSave2Log.Enabled))
+            p.UI(Sub() f.mnuDXClstrSave2Log.PerformClick())
+            Assert.StartsWith("Log|True|K1ABC|14.025.000|CW up 2", entry())
+            p.UI(Sub() f.btnLogEditOK.PerformClick())
+            Assert.StartsWith("DX|False|K1ABC", entry())
+            p.UI(Sub() f.mnuDXClstrSave2Log.PerformClick())
+            Assert.StartsWith("Log|True|K1ABC", entry())
+            p.UI(Sub() f.btnLogEditCancel.PerformClick())
+            Assert.StartsWith("DX|False", entry())
+            Assert.Equal(1, p.UI(Function() CType(f.grdLog.DataSource, DataTable).Rows.Count))
+        End Using
+    End Sub
 End Class

@@ -32,6 +32,21 @@ Public Class ListTests
              End Sub)
     End Sub
 
+    ''' <summary>Adds an FM row with offset, tone and notes through the edit panel.</summary>
+    Private Shared Sub AddRepeater(ByVal p As ProgramUnderTest)
+        Menu(p, Function() p.Form.mnuListAdd)
+        p.UI(Sub()
+                 p.Form.txtListName.Text = "Repeater"
+                 p.Form.txtListRxFreq.Text = " 146.520.000"
+                 p.Form.cboListRxMode.Text = "FM"
+                 p.Form.txtListOffset.Text = "-0.6"
+                 p.Form.cboListToneType.SelectedIndex = 1
+                 p.Form.cboListTone.Text = "88.5"
+                 p.Form.txtListNotes.Text = "Club"
+                 p.Form.btnListEditOk.PerformClick()
+             End Sub)
+    End Sub
+
     ''' <summary>Runs test with the path of a .csv file in the temp folder, deleted afterwards.</summary>
     Private Shared Sub WithCsv(ByVal test As Action(Of String))
         Dim file As String = Path.Combine(Path.GetTempPath(), "ctr-list-" & Guid.NewGuid().ToString("N") & ".csv")
@@ -48,17 +63,7 @@ Public Class ListTests
                     Dim built As String()
                     Using p = ProgramUnderTest.StartNew()
                         AddRow(p, "20m net", "  14.200.000", "USB")
-                        Menu(p, Function() p.Form.mnuListAdd)
-                        p.UI(Sub()
-                                 p.Form.txtListName.Text = "Repeater"
-                                 p.Form.txtListRxFreq.Text = " 146.520.000"
-                                 p.Form.cboListRxMode.Text = "FM"
-                                 p.Form.txtListOffset.Text = "-0.6"
-                                 p.Form.cboListToneType.SelectedIndex = 1
-                                 p.Form.cboListTone.Text = "88.5"
-                                 p.Form.txtListNotes.Text = "Club"
-                                 p.Form.btnListEditOk.PerformClick()
-                             End Sub)
+                        AddRepeater(p)
                         built = Rows(p, 10)
                         Assert.Equal("3|Repeater| 146.520.000|FM|-|0.6|T-Encode|88.5|Name|Club", built(2))
                         p.Answer("Save As", file)
@@ -190,6 +195,88 @@ Public Class ListTests
             p.Answer("Save List File", "No")
             p.UI(Sub() p.Form.mnuOpenList.PerformClick())
             Assert.Contains(p.Dialogs, Function(d) d.StartsWith("Open:"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RowsTuneTheRadioFromTheEditPanelATapAndTheMemorySpinner()
+        Using radio As New Radio("Yaesu", "FT-817"), p = ProgramUnderTest.StartNew()
+            AddRow(p, "20m net", "  14.200.000", "USB")
+            AddRepeater(p)
+            p.OnLine(radio)
+            p.WaitFor(Function() p.Form.txtFreq.Text = "  14.250.000", "the radio's frequency")
+            Dim f = p.Form
+            Dim shown As Func(Of String) = Function() p.UI(Function() f.lblName.Text & "|" & f.lblNotes.Text & "|" & f.lblMem.Text)
+            Dim tuned As Action(Of String) = Sub(hzMode) p.WaitFor(Function() radio.FrequencyHz(0) & " " & radio.Mode(0) = hzMode, "the radio at " & hzMode)
+
+            ' Send to radio from the edit panel of the FM row: frequency, mode, tone and offset.
+            p.UI(Sub() f.grdList.CurrentRowIndex = 2)
+            Menu(p, Function() f.mnuListEdit)
+            Assert.True(p.UI(Function() f.btnEditSend2Radio.Visible))
+            p.UI(Sub() f.btnEditSend2Radio.PerformClick())
+            tuned("146520000 8")
+            Assert.Equal("tone 88.5 minus 600000", String.Join(" ", radio.ToneMode, radio.Tone, radio.Shift, radio.OffsetHz))
+            Assert.Equal("Repeater|Club|M#3", shown())
+            p.UI(Sub() f.btnListEditCancel.PerformClick())
+
+            ' A tap on a row with Track Selected ticked.
+            Assert.True(p.UI(Function() f.mnuTrackSelected.Checked))
+            p.UI(Sub()
+                     f.grdList.CurrentRowIndex = 1
+                     GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.grdList, {EventArgs.Empty})
+                 End Sub)
+            tuned("14200000 1")
+            Assert.Equal("20m net||M#2", shown())
+
+            ' The memory spinner steps the list (scan type List), or to the priority rows (Priority).
+            p.WaitFor(Function() f.vscMem.Enabled, "the memory spinner")
+            p.UI(Sub()
+                     f.cboScanType.SelectedIndex = 4
+                     f.vscMem.Value = 1
+                 End Sub)
+            tuned("146520000 8")
+            Assert.Equal("Repeater|Club|M#3", shown())
+            p.UI(Sub() f.grdList.CurrentRowIndex = 0)
+            Menu(p, Function() f.mnuListToggleSel)
+            p.UI(Sub()
+                     f.grdList.CurrentRowIndex = 1
+                     f.cboScanType.SelectedIndex = 5
+                     f.vscMem.Value = 1
+                 End Sub)
+            tuned("5000000 4")
+            Assert.Equal("* WWV-5||M#1", shown())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CtrlTabSavesTheRadiosFrequencyAndEditsTheMatchingRow()
+        Using radio As New Radio("Yaesu", "FT-817"), p = ProgramUnderTest.StartNew()
+            radio.FrequencyHz(0) = 146520000 : radio.Mode(0) = 8
+            p.OnLine(radio)
+            Dim f = p.Form
+            ' Each opens the edit panel on the List tab; OK returns to the Ctrl tab.
+            Dim typeAndOk As Action(Of TextBox, String) = Sub(box, text)
+                                                             Assert.True(p.UI(Function() f.tabCtrl.SelectedTab Is f.tabList AndAlso f.pnlEditList.Visible))
+                                                             p.UI(Sub()
+                                                                      box.Text = text
+                                                                      f.btnListEditOk.PerformClick()
+                                                                  End Sub)
+                                                             Assert.True(p.UI(Function() f.tabCtrl.SelectedTab Is f.tabControl AndAlso Not f.pnlEditList.Visible))
+                                                         End Sub
+            p.WaitFor(Function() f.txtFreq.Text = " 146.520.000" AndAlso f.cboMode.Text = "FM" AndAlso f.btnCtrlSave.Visible, "the radio's frequency")
+            p.UI(Sub()
+                     f.cboToneType.SelectedIndex = 1
+                     f.cboTone.Text = "88.5"
+                     f.btnCtrlSave.PerformClick()
+                 End Sub)
+            typeAndOk(f.txtListName, "Repeater")
+            Assert.Equal("2|Repeater| 146.520.000|FM|||T-Encode|88.5|Name|", Rows(p, 10)(1))
+
+            p.WaitFor(Function() f.btnCtrlEdit.Visible AndAlso f.lblName.Text = "Repeater" AndAlso f.lblMem.Text = "M#2", "the matching row")
+            p.UI(Sub() f.btnCtrlEdit.PerformClick())
+            Assert.Equal("Repeater", p.UI(Function() f.txtListName.Text))
+            typeAndOk(f.txtListNotes, "Club")
+            Assert.Equal("2|Repeater| 146.520.000|FM|||T-Encode|88.5|Name|Club", Rows(p, 10)(1))
         End Using
     End Sub
 

@@ -245,4 +245,35 @@ Public Class LogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CtrlTabLogsTheRadiosFrequencyModeAndBandAndUpdateRereadsThem()
+        Using radio As New Radio("Yaesu", "FT-817"), p = ProgramUnderTest.StartNew()
+            radio.FrequencyHz(0) = 14025000 : radio.Mode(0) = 2
+            p.OnLine(radio)
+            Dim f = p.Form
+            Dim entry As Func(Of String) = Function() p.UI(Function() String.Join("|", f.tabCtrl.SelectedTab.Text, f.pnlEditLog.Visible, f.txtLogEditCall.Text, Trim(f.txtLogEditFreq.Text), f.cboLogEditMode.Text, f.cboLogEditBand.Text))
+            p.WaitFor(Function() f.txtFreq.Text = "  14.025.000" AndAlso f.cboMode.Text = "CW", "the radio's frequency and mode")
+            Assert.True(p.UI(Function() f.btnCtrlLog.Visible))
+            p.UI(Sub() f.btnCtrlLog.PerformClick())
+            Assert.Equal("Log|True||14.025.000|CW|20 m", entry())
+            p.UI(Sub()
+                     f.txtLogEditCall.Text = "W1AW"
+                     f.btnLogEditHold.PerformClick()
+                 End Sub)
+            Assert.Equal("Ctrl|False|W1AW|14.025.000|CW|20 m", entry())
+            p.UI(Sub() f.btnCtrlLog.PerformClick())
+            Assert.Equal("Log|True|W1AW|14.025.000|CW|20 m", entry())
+
+            ' Update reads the radio again.
+            radio.FrequencyHz(0) = 7074000 : radio.Mode(0) = 0
+            p.WaitFor(Function() f.txtFreq.Text = "   7.074.000" AndAlso f.cboMode.Text = "LSB", "the radio's new frequency and mode")
+            p.UI(Sub() f.btnLogEditUpdate.PerformClick())
+            Assert.Equal("Log|True|W1AW|7.074.000|SSB|40 m", entry())
+            p.UI(Sub() f.btnLogEditOK.PerformClick())
+            Assert.Equal("Ctrl|False", String.Join("|", entry().Split("|"c).Take(2)))
+            Assert.Equal("W1AW|7.074.000|SSB", String.Join("|", Rows(p).Single().Split("|"c).Skip(1).Take(3)))
+            Assert.Equal("40 m", Rows(p).Single().Split("|"c)(12))
+        End Using
+    End Sub
+
 End Class
