@@ -600,10 +600,10 @@ Partial Public Class CTR
                                     Next
                                 End If
                             Case -1
-                                ' The backward search stops at row 1. When the current row is 0 or
-                                ' 1, it runs instead from the last row down to the current one.
-                                If grdList.CurrentRowIndex > 1 Then
-                                    For i = (grdList.CurrentRowIndex - 1) To 1 Step -1
+                                ' The backward search runs down to row 0. At row 0 it runs instead
+                                ' from the last row down to the current one.
+                                If grdList.CurrentRowIndex > 0 Then
+                                    For i = (grdList.CurrentRowIndex - 1) To 0 Step -1
                                         If InStr(Convert.ToString(grdList(i, 1)), "*") = 1 Then
                                             grdList.CurrentRowIndex = i
                                             SendList2Radio("LIST")

@@ -215,7 +215,7 @@ Public Class ListTests
             Assert.True(p.UI(Function() f.btnEditSend2Radio.Visible))
             p.UI(Sub() f.btnEditSend2Radio.PerformClick())
             tuned("146520000 8")
-            Assert.Equal("tone 88.5 minus 600000", String.Join(" ", radio.ToneMode, radio.Tone, radio.Shift, radio.OffsetHz))
+            p.WaitFor(Function() String.Join(" ", radio.ToneMode, radio.Tone, radio.Shift, radio.OffsetHz) = "tone 88.5 minus 600000", "the tone and offset")
             Assert.Equal("Repeater|Club|M#3", shown())
             p.UI(Sub() f.btnListEditCancel.PerformClick())
 
@@ -228,20 +228,28 @@ Public Class ListTests
             tuned("14200000 1")
             Assert.Equal("20m net||M#2", shown())
 
-            ' The memory spinner steps the list (scan type List), or to the priority rows (Priority).
+            ' The memory spinner steps the list (scan type List), or to the next or previous "*" row (Priority).
             p.WaitFor(Function() f.vscMem.Enabled, "the memory spinner")
             p.UI(Sub()
                      f.cboScanType.SelectedIndex = 4
-                     f.vscMem.Value = 1
+                     f.vscMem.Value = -1
                  End Sub)
-            tuned("146520000 8")
-            Assert.Equal("Repeater|Club|M#3", shown())
-            p.UI(Sub() f.grdList.CurrentRowIndex = 0)
-            Menu(p, Function() f.mnuListToggleSel)
+            tuned("5000000 4")
+            Assert.Equal("WWV-5||M#1", shown())
             p.UI(Sub()
+                     For Each row As Integer In {0, 2}
+                         f.grdList.CurrentRowIndex = row
+                         f.mnuListToggleSel.PerformClick()
+                     Next
                      f.grdList.CurrentRowIndex = 1
                      f.cboScanType.SelectedIndex = 5
                      f.vscMem.Value = 1
+                 End Sub)
+            tuned("146520000 8")
+            Assert.Equal("* Repeater|Club|M#3", shown())
+            p.UI(Sub()
+                     f.grdList.CurrentRowIndex = 1
+                     f.vscMem.Value = -1
                  End Sub)
             tuned("5000000 4")
             Assert.Equal("* WWV-5||M#1", shown())
