@@ -206,17 +206,19 @@ Public Class ListTests
             p.OnLine(radio)
             p.WaitFor(Function() p.Form.txtFreq.Text = "  14.250.000", "the radio's frequency")
             Dim f = p.Form
-            Dim shown As Func(Of String) = Function() p.UI(Function() f.lblName.Text & "|" & f.lblNotes.Text & "|" & f.lblMem.Text)
-            Dim tuned As Action(Of String) = Sub(hzMode) p.WaitFor(Function() radio.FrequencyHz(0) & " " & radio.Mode(0) = hzMode, "the radio at " & hzMode)
+            ' The radio's frequency and mode, and the name, notes and memory number shown.
+            Dim tuned As Action(Of String, String) = Sub(hzMode, shown)
+                                                         p.WaitFor(Function() radio.FrequencyHz(0) & " " & radio.Mode(0) = hzMode, "the radio at " & hzMode)
+                                                         Assert.Equal(shown, p.UI(Function() f.lblName.Text & "|" & f.lblNotes.Text & "|" & f.lblMem.Text))
+                                                     End Sub
 
             ' Send to radio from the edit panel of the FM row: frequency, mode, tone and offset.
             p.UI(Sub() f.grdList.CurrentRowIndex = 2)
             Menu(p, Function() f.mnuListEdit)
             Assert.True(p.UI(Function() f.btnEditSend2Radio.Visible))
             p.UI(Sub() f.btnEditSend2Radio.PerformClick())
-            tuned("146520000 8")
+            tuned("146520000 8", "Repeater|Club|M#3")
             p.WaitFor(Function() String.Join(" ", radio.ToneMode, radio.Tone, radio.Shift, radio.OffsetHz) = "tone 88.5 minus 600000", "the tone and offset")
-            Assert.Equal("Repeater|Club|M#3", shown())
             p.UI(Sub() f.btnListEditCancel.PerformClick())
 
             ' A tap on a row with Track Selected ticked.
@@ -225,34 +227,27 @@ Public Class ListTests
                      f.grdList.CurrentRowIndex = 1
                      GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.grdList, {EventArgs.Empty})
                  End Sub)
-            tuned("14200000 1")
-            Assert.Equal("20m net||M#2", shown())
+            tuned("14200000 1", "20m net||M#2")
 
             ' The memory spinner steps the list (scan type List), or to the next or previous "*" row (Priority).
             p.WaitFor(Function() f.vscMem.Enabled, "the memory spinner")
-            p.UI(Sub()
-                     f.cboScanType.SelectedIndex = 4
-                     f.vscMem.Value = -1
-                 End Sub)
-            tuned("5000000 4")
-            Assert.Equal("WWV-5||M#1", shown())
+            Dim spin As Action(Of Integer, Integer, Integer) = Sub(row, scanType, value) p.UI(Sub()
+                                                                                                f.grdList.CurrentRowIndex = row
+                                                                                                f.cboScanType.SelectedIndex = scanType
+                                                                                                f.vscMem.Value = value
+                                                                                            End Sub)
+            spin(1, 4, -1)
+            tuned("5000000 4", "WWV-5||M#1")
             p.UI(Sub()
                      For Each row As Integer In {0, 2}
                          f.grdList.CurrentRowIndex = row
                          f.mnuListToggleSel.PerformClick()
                      Next
-                     f.grdList.CurrentRowIndex = 1
-                     f.cboScanType.SelectedIndex = 5
-                     f.vscMem.Value = 1
                  End Sub)
-            tuned("146520000 8")
-            Assert.Equal("* Repeater|Club|M#3", shown())
-            p.UI(Sub()
-                     f.grdList.CurrentRowIndex = 1
-                     f.vscMem.Value = -1
-                 End Sub)
-            tuned("5000000 4")
-            Assert.Equal("* WWV-5||M#1", shown())
+            spin(1, 5, 1)
+            tuned("146520000 8", "* Repeater|Club|M#3")
+            spin(1, 5, -1)
+            tuned("5000000 4", "* WWV-5||M#1")
         End Using
     End Sub
 
