@@ -117,11 +117,6 @@ Public Class ProgramUnderTest
             If input IsNot Nothing Then
                 If Not String.IsNullOrEmpty(reply) Then input.Text = reply : press = buttons.First(Function(b) b.Text = "OK")
             ElseIf fileName IsNot Nothing Then
-                ' Mono lists the folder on a worker thread that then posts to the dialog: closing the
-                ' dialog before it has posted ends the whole run.
-                Dim view As Control = f.Controls.Cast(Of Control).First(Function(c) c.GetType().Name = "MWFFileView")
-                Dim vfs As Object = view.GetType().GetField("vfs", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(view)
-                CType(vfs.GetType().GetField("worker", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(vfs), Thread)?.Join(20000)
                 If Not String.IsNullOrEmpty(reply) Then fileName.Text = reply : press = buttons.First(Function(b) b.Text = "Save" OrElse b.Text = "Open")
             ElseIf reply IsNot Nothing Then
                 press = buttons.First(Function(b) b.Text = reply)
