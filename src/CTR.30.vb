@@ -612,7 +612,7 @@ Partial Public Class CTR
                         Case 76
                             mnuAnnounceCall.Checked = Convert.ToBoolean(Line)
                         Case 77
-                            mnuEnableHdwareBtns.Enabled = Convert.ToBoolean(Line)
+                            mnuEnableHdwareBtns.Checked = Convert.ToBoolean(Line)
                     End Select
                     ' The counter moves on every data line, so lines past 77 are read and ignored.
                     lineCnt += 1
