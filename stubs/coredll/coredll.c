@@ -1,9 +1,10 @@
 /* Stand-in for the Windows CE system library coredll.dll, built as libcoredll.so beside
    CTR.exe so that Mono's DllImport("coredll.dll") finds it. It is not the real library:
-   PlaySound reports the clip it is asked to play on standard error and succeeds only when
-   the file exists; GetSystemTime and SetSystemTime keep a device clock of the program's own
-   (UTC now plus an offset), never touching the machine's clock; there are no hardware keys,
-   so RegisterHotKey and UnregisterFunc1 just accept. */
+   PlaySound reports the clip it is asked to play on standard error (and appends it to the
+   file named by the environment variable COREDLL_SOUND_LOG, when set) and succeeds only
+   when the file exists; GetSystemTime and SetSystemTime keep a device clock of the
+   program's own (UTC now plus an offset), never touching the machine's clock; there are no
+   hardware keys, so RegisterHotKey and UnregisterFunc1 just accept. */
 #define _GNU_SOURCE
 #include <stdio.h>
 #include <stdlib.h>
@@ -22,6 +23,8 @@ int PlaySound(const char *sound, void *module, int flags)
 {
     char path[4096];
     size_t i;
+    const char *log = getenv("COREDLL_SOUND_LOG");
+    FILE *f;
     (void)module; (void)flags;
     if (sound == NULL) return 0;
     strncpy(path, sound, sizeof(path) - 1);
@@ -30,6 +33,10 @@ int PlaySound(const char *sound, void *module, int flags)
         if (path[i] == '\\') path[i] = '/';
     fprintf(stderr, "PlaySound: %s\n", path);
     fflush(stderr);
+    if (log != NULL && (f = fopen(log, "a")) != NULL) {
+        fprintf(f, "%s\n", path);
+        fclose(f);
+    }
     return access(path, R_OK) == 0;
 }
 
