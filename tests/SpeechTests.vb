@@ -1,0 +1,53 @@
+''' <summary>Job 28: speech. The coredll stand-in appends each clip it plays to the file named by
+''' COREDLL_SOUND_LOG.</summary>
+Public Class SpeechTests
+
+    ''' <summary>The clips played while act runs on the UI thread, by name.</summary>
+    Private Shared Function Clips(ByVal p As ProgramUnderTest, ByVal act As Action) As String
+        Dim log As String = IO.Path.Combine(ProgramUnderTest.Folder, "sounds.log")
+        IO.File.Delete(log)
+        Environment.SetEnvironmentVariable("COREDLL_SOUND_LOG", log)
+        Try
+            p.UI(act)
+        Finally
+            Environment.SetEnvironmentVariable("COREDLL_SOUND_LOG", Nothing)
+        End Try
+        If Not IO.File.Exists(log) Then Return ""
+        Return String.Join(" ", IO.File.ReadAllLines(log).Select(Function(l) IO.Path.GetFileNameWithoutExtension(l)))
+    End Function
+
+    <Fact>
+    Public Sub BeaconCallIsAnnouncedAndPlaySpeaksFrequencyPauseAndMode()
+        Using p = ProgramUnderTest.StartNew()
+            Dim beacon As String = Nothing
+            Dim played = Clips(p, Sub()
+                                      p.Form.mnuAnnounceCall.PerformClick()
+                                      p.Form.cboScanType.SelectedIndex = 7
+                                      p.Form.btnCtrlScan.PerformClick()
+                                      beacon = p.Form.lblName.Text.Split(" "c)(0)
+                                      p.Form.btnPlayWav.PerformClick()
+                                  End Sub)
+            Assert.Equal("  28.200.000|CW", p.UI(Function() p.Form.txtFreqScroll.Text & "|" & p.Form.cboMode.Text))
+            Assert.Equal(String.Join(" ", beacon.Select(Function(c) CStr(c))) & " 2 8 Point 2 Pause CW", played)
+            ' The scan is stopped before closing: its poll timer is not the window's component and
+            ' would go on ticking on the shared UI thread after the window is gone.
+            p.UI(Sub() p.Form.btnCtrlScan.PerformClick())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SelectedSpotAnnouncesItsCallAndThenTheNewFrequency()
+        Dim dxLog As String = IO.Path.Combine(IO.Path.GetTempPath(), "ctr-dx-spots.txt")
+        IO.File.WriteAllLines(dxLog, {"DX de K1ABC: 14025.0  JA1XYZ  CQ"})
+        Using p = ProgramUnderTest.StartNew(Sub(s) s.Answer("Open", dxLog))
+            p.UI(Sub()
+                     p.Form.mnuAnnounceCall.PerformClick()
+                     p.Form.mnuAutoAnnounce.PerformClick()
+                     p.Form.mnuLoadDXLog.PerformClick()
+                 End Sub)
+            Dim played = Clips(p, Sub() p.Form.lstLog.SelectedIndex = 0)
+            Assert.Equal("Pause J A 1 X Y Z Pause 1 4 Point 0 2 5 Pause", played)
+        End Using
+    End Sub
+
+End Class
