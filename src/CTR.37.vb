@@ -321,7 +321,7 @@ Partial Public Class CTR
     End Sub
 
     'sets scan button when scanning dx Clstr
-    Private Sub chkDXClstrScan4DX_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkDXClstrScan4DX.CheckStateChanged
+    Private Sub chkDXClstrScan4DX_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkDXClstrScan4DX.CheckedChanged
         ' Setting cboScanType below raises its handler, which unchecks this box and raises this
         ' event again; the busy flag stops that nested pass.
         If Not bolScan4DXBusy Then
@@ -518,7 +518,7 @@ Partial Public Class CTR
         ' bolExit blocks a nested run; the Catch below lets it always be cleared at the end.
         If bolExit Then Exit Sub
         bolExit = True
-        tabLog.BringToFront()
+        tabCtrl.SelectedTab = tabLog
         pnlC = pnlEditLog
         pnlC.Top = 19
         pnlC.Left = 0
@@ -601,7 +601,10 @@ Partial Public Class CTR
         ' Applying on the last row starts a new entry in ADD mode; on any other row it moves to
         ' the next row and reloads the panel.
         If grdLog.CurrentRowIndex = logList.Rows.Count - 1 Then
+            Dim intRows As Integer = logList.Rows.Count
             Call AddEntry2Log()
+            ' The demo limit can refuse the new row; the entry shown then stays as it is.
+            If logList.Rows.Count = intRows Then Exit Sub
             txtLogEditReturn.Text = "ADD"
 
             txtLogEditCall.Text = ""
