@@ -18,7 +18,7 @@ Partial Public Class CTR
         If (i) Then Exit Sub
         i = True
         Select Case chkOnLine.Checked
-            Case 0
+            Case False
                 ' Scan, polling and PTT are shut down before the link is closed below. Any command
                 ' they send must go out while the port or socket is still open, and no poll tick
                 ' may fire against a closed link.
@@ -52,7 +52,7 @@ Partial Public Class CTR
                 'un-register hot keys
                 RegisterHKeys.UnRegisterRecordKey()
 
-            Case 1
+            Case True
                 'if the PTT is active on the keyboar...turn it off
                 If (chkKeyOnLine.Checked) Then chkKeyOnLine.Checked = 0
                 'position the control panel to the front and select the controls tab index (0)
