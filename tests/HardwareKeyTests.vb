@@ -28,4 +28,29 @@ Public Class HardwareKeyTests
         End Using
     End Sub
 
+    ''' <summary>On-line to the stand-in radio: each key and the radio's frequency after it, then the
+    ''' scan toggled and, with software PTT, the PTT keyed and released.</summary>
+    <Fact>
+    Public Sub OnLineTheKeysTuneStepTheBandScanAndKeyThePtt()
+        Using radio As New Radio("Yaesu", "FT-817"), p = ProgramUnderTest.StartNew()
+            p.UI(Sub() p.Form.mnuEnableHdwareBtns.PerformClick())
+            p.OnLine(radio)
+            p.WaitFor(Function() p.Form.txtFreq.Text = "  14.250.000", "the radio's frequency")
+            For Each keyAndHz In {(37, 14249000L), (39, 14250000L), (38, 14260000L), (40, 14250000L), (195, 14240000L),
+                                  (196, 14250000L), (193, 10110000L), (194, 14250000L)}
+                Press(p, keyAndHz.Item1)
+                p.WaitFor(Function() radio.FrequencyHz(0) = keyAndHz.Item2, "the radio at " & keyAndHz.Item2 & " Hz")
+            Next
+            Press(p, 13)
+            Assert.Equal("SCAN", p.UI(Function() p.Form.btnCtrlScan.Text))
+            Press(p, 13)
+            Assert.Equal("Scan", p.UI(Function() p.Form.btnCtrlScan.Text))
+            p.UI(Sub() p.Form.mnuSoftwarePTT.PerformClick())
+            Press(p, 196)
+            p.WaitFor(Function() radio.Ptt, "PTT keyed")
+            Press(p, 37)
+            p.WaitFor(Function() Not radio.Ptt, "PTT released")
+        End Using
+    End Sub
+
 End Class

@@ -100,26 +100,15 @@ Public Class SettingsTests
         End Using
     End Sub
 
-    ''' <summary>On-line here is the keyer's link (stubs/Keyer on COM1); the radio's is refused the same way.</summary>
     <Fact>
     Public Sub ExitAndClosingAreRefusedWhileOnLine()
-        Using keyer As New Stubs.Keyer
-            Environment.SetEnvironmentVariable("SERIALNET_COM1", "127.0.0.1:" & keyer.Port)
-            Try
-                Using p = ProgramUnderTest.StartNew()
-                    p.UI(Sub()
-                             p.Form.tabCtrl.SelectedIndex = 4
-                             p.Form.chkKeyOnLine.Checked = True
-                         End Sub)
-                    p.WaitFor(Function() keyer.Printed("host open"), "the keyer on-line", 20000)
-                    p.UI(Sub() p.Form.mnuCtrlExit.PerformClick())
-                    p.UI(Sub() p.Form.Close())
-                    Assert.Equal(2, p.Dialogs.Where(Function(d) d = "Comm On-Line: You must go off-line before you can exit the program.").Count())
-                    Assert.False(p.Form.IsDisposed)
-                End Using
-            Finally
-                Environment.SetEnvironmentVariable("SERIALNET_COM1", Nothing)
-            End Try
+        Using radio As New Radio("Yaesu", "FT-817"), p = ProgramUnderTest.StartNew()
+            p.OnLine(radio)
+            p.WaitFor(Function() p.Form.txtFreq.Text = "  14.250.000", "the radio's frequency")
+            p.UI(Sub() p.Form.mnuCtrlExit.PerformClick())
+            p.UI(Sub() p.Form.Close())
+            Assert.Equal(2, p.Dialogs.Where(Function(d) d = "Comm On-Line: You must go off-line before you can exit the program.").Count())
+            Assert.False(p.Form.IsDisposed)
         End Using
     End Sub
 

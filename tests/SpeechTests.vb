@@ -2,18 +2,20 @@
 ''' COREDLL_SOUND_LOG.</summary>
 Public Class SpeechTests
 
-    ''' <summary>The clips played while act runs on the UI thread, by name.</summary>
-    Private Shared Function Clips(ByVal p As ProgramUnderTest, ByVal act As Action) As String
+    ''' <summary>The clips played, by name, while act runs on the UI thread and until at least count
+    ''' clips have been played.</summary>
+    Private Shared Function Clips(ByVal p As ProgramUnderTest, ByVal act As Action, Optional ByVal count As Integer = 0) As String
         Dim log As String = IO.Path.Combine(ProgramUnderTest.Folder, "sounds.log")
+        Dim played As Func(Of String()) = Function() If(IO.File.Exists(log), IO.File.ReadAllLines(log), {})
         IO.File.Delete(log)
         Environment.SetEnvironmentVariable("COREDLL_SOUND_LOG", log)
         Try
             p.UI(act)
+            p.WaitFor(Function() played().Length >= count, count & " clips played", 20000)
         Finally
             Environment.SetEnvironmentVariable("COREDLL_SOUND_LOG", Nothing)
         End Try
-        If Not IO.File.Exists(log) Then Return ""
-        Return String.Join(" ", IO.File.ReadAllLines(log).Select(Function(l) IO.Path.GetFileNameWithoutExtension(l)))
+        Return String.Join(" ", played().Select(Function(l) IO.Path.GetFileNameWithoutExtension(l)))
     End Function
 
     <Fact>
@@ -47,6 +49,18 @@ Public Class SpeechTests
                  End Sub)
             Dim played = Clips(p, Sub() p.Form.lstLog.SelectedIndex = 0)
             Assert.Equal("Pause J A 1 X Y Z Pause 1 4 Point 0 2 5 Pause", played)
+        End Using
+    End Sub
+
+    ''' <summary>On-line, a new frequency the radio reports is spoken at the next history check.</summary>
+    <Fact>
+    Public Sub AutoAnnounceSpeaksTheRadiosNewFrequencyAndMode()
+        Using radio As New Radio("Yaesu", "FT-817"), p = ProgramUnderTest.StartNew()
+            p.UI(Sub() p.Form.mnuAutoAnnounce.PerformClick())
+            p.OnLine(radio)
+            p.WaitFor(Function() p.Form.cboHistory.Items.Count = 1, "the first frequency in the history", 20000)
+            Dim played = Clips(p, Sub() radio.FrequencyHz(0) = 7074000, 7)
+            Assert.Equal("7 Point 0 7 4 Pause USB", played)
         End Using
     End Sub
 
