@@ -1,5 +1,6 @@
 Imports System.Collections.Concurrent
 Imports System.IO
+Imports System.Reflection
 Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -91,6 +92,11 @@ Public Class ProgramUnderTest
             End SyncLock
             made.Set()
         Finally
+            ' The program's timers are not in the form's components: on this shared thread they
+            ' would go on ticking into the closed window.
+            For Each timer As FieldInfo In GetType(Global.CTR.CTR).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(t) t.FieldType Is GetType(Windows.Forms.Timer))
+                CType(timer.GetValue(_Form), Windows.Forms.Timer)?.Stop()
+            Next
             watcher.Dispose()
             ended.Set()
         End Try

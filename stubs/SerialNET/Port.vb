@@ -91,7 +91,11 @@ Namespace SerialNET
                     If count <= 0 Then Exit Do
                     Dim chunk(count - 1) As Byte
                     Array.Copy(buffer, chunk, count)
-                    RaiseEvent OnRead(ByteArrayToString(chunk))
+                    Try
+                        RaiseEvent OnRead(ByteArrayToString(chunk))
+                    Catch ex As Exception
+                        ' A fault in the program's handler loses this chunk, not the link.
+                    End Try
                 Loop
             Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is ObjectDisposedException
             End Try
