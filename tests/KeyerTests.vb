@@ -32,7 +32,7 @@ Public Class KeyerTests
         GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {e})
     End Sub
 
-    ''' <summary>A click on a check box (Mono raises CheckStateChanged on a click, not on setting Checked).</summary>
+    ''' <summary>A tap on a check box.</summary>
     Private Shared Sub Click(ByVal c As Control)
         Raise(c, "OnClick", EventArgs.Empty)
     End Sub
