@@ -30,7 +30,7 @@ Public Class ControlTests
 
     ''' <summary>Taps the button bar picture at x, y as a finger does.</summary>
     Private Shared Sub Tap(ByVal f As Global.CTR.CTR, ByVal x As Integer, ByVal y As Integer)
-        f.picBtnBar.GetType().GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.picBtnBar, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+        ProgramUnderTest.Raise(f.picBtnBar, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
     End Sub
 
 #Region "Tuning (job 8)"

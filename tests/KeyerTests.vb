@@ -1,6 +1,5 @@
 Imports System.Drawing
 Imports System.IO
-Imports System.Reflection
 
 ''' <summary>Jobs 25-27: the WinKey keyer on the Key tab and the Bluetooth adapter setup, against
 ''' the stand-in keyer (stubs/Keyer) on COM1.</summary>
@@ -27,14 +26,9 @@ Public Class KeyerTests
         Loop
     End Sub
 
-    ''' <summary>Raises one of a control's protected On... events, as Windows does for a key, tap or click.</summary>
-    Private Shared Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {e})
-    End Sub
-
     ''' <summary>A tap on a check box.</summary>
     Private Shared Sub Click(ByVal c As Control)
-        Raise(c, "OnClick", EventArgs.Empty)
+        ProgramUnderTest.Raise(c, "OnClick", EventArgs.Empty)
     End Sub
 
     <Fact>
@@ -72,8 +66,8 @@ Public Class KeyerTests
                      Dim box As TextBox = p.Form.txtKeyTx
                      box.Text &= "c"
                      box.SelectionStart = box.TextLength
-                     Raise(box, "OnKeyUp", New KeyEventArgs(Keys.C))
-                     Raise(p.Form.picKeyboard, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 150, 40, 0))
+                     ProgramUnderTest.Raise(box, "OnKeyUp", New KeyEventArgs(Keys.C))
+                     ProgramUnderTest.Raise(p.Form.picKeyboard, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 150, 40, 0))
                      Click(p.Form.chkKeyEdit)
                      p.Form.btnKeyM1.PerformClick()
                      Click(p.Form.chkKeyEdit)

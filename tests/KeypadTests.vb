@@ -73,7 +73,7 @@ Public Class KeypadTests
             Assert.Equal("-+", Typed(p))
             p.UI(Sub() p.Form.btnClr.PerformClick())
             Keys(p, "900")
-            p.UI(Sub() p.Form.txtFreqInput.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p.Form.txtFreqInput, {New KeyPressEventArgs(ChrW(13))}))
+            p.UI(Sub() ProgramUnderTest.Raise(p.Form.txtFreqInput, "OnKeyPress", New KeyPressEventArgs(ChrW(13))))
             Assert.Equal("Scan Speed=900 mS", p.UI(Function() p.Form.mnuScanSpeed.Text))
             Assert.False(p.UI(Function() p.Form.pnlKeyPad.Visible))
 

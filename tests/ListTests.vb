@@ -225,7 +225,7 @@ Public Class ListTests
             Assert.True(p.UI(Function() f.mnuTrackSelected.Checked))
             p.UI(Sub()
                      f.grdList.CurrentRowIndex = 1
-                     GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.grdList, {EventArgs.Empty})
+                     ProgramUnderTest.Raise(f.grdList, "OnClick", EventArgs.Empty)
                  End Sub)
             tuned("14200000 1", "20m net||M#2")
 

@@ -142,6 +142,12 @@ Public Class ProgramUnderTest
         Return worker IsNot Nothing AndAlso worker.IsAlive
     End Function
 
+    ''' <summary>Raises one of a control's protected On... events (on the UI thread), as the window
+    ''' system does for a key, tap or click that SendKeys cannot deliver under Xvfb.</summary>
+    Public Shared Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {e})
+    End Sub
+
     ''' <summary>Runs code on the program's UI thread and hands back its result.</summary>
     Public Function UI(Of T)(ByVal f As Func(Of T)) As T
         Return CType(Form.Invoke(f), T)

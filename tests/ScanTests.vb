@@ -230,7 +230,7 @@ Public Class ScanTests
                 If c.Zoom Then p.UI(Sub() p.Form.btnZoom.PerformClick())
                 p.UI(Sub()
                          Cursor.Position = p.Form.picScope.PointToScreen(New Drawing.Point(c.Column, 30))
-                         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p.Form.picScope, {EventArgs.Empty})
+                         ProgramUnderTest.Raise(p.Form.picScope, "OnClick", EventArgs.Empty)
                      End Sub)
                 p.WaitFor(Function() radio.FrequencyHz(0) = c.Hz, "the clicked frequency " & c.Hz)
                 Assert.Equal("Scope: " & c.Shown, p.UI(Function() p.Form.lblName.Text))
