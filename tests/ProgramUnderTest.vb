@@ -106,6 +106,8 @@ Public Class ProgramUnderTest
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If f Is _Form OrElse Not f.Visible OrElse Not f.Modal OrElse seen.Contains(f) OrElse ReadingFolder(f) Then Continue For
             seen.Add(f)
+            ' Mono shows a file dialog's one form again on its next ShowDialog: once closed it is new.
+            AddHandler f.VisibleChanged, Sub(s, a) If Not CType(s, Form).Visible Then seen.Remove(CType(s, Form))
             Dim input As TextBox = f.Controls.OfType(Of TextBox).FirstOrDefault()
             Dim buttons As Button() = f.Controls.OfType(Of Button).ToArray()
             Dim text As String = If(input IsNot Nothing,
