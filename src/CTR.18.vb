@@ -134,9 +134,10 @@ Partial Public Class CTR
             boKeyXOff = False
         Else
             If Not boKeyOpen Then
-                If Mid(stTempData, 1, 1) = Chr(0) And Len(stTempData) > 1 Then
-                    ' Until boKeyOpen is set, only a reply that starts with Chr(0) and has 7 as
-                    ' its second byte is read. Its fourth character is the speed.
+                If Mid(stTempData, 1, 1) = Chr(0) And Len(stTempData) > 3 Then
+                    ' Until boKeyOpen is set, only a reply of four or more bytes that starts with
+                    ' Chr(0) and has 7 as its second byte is read. Its fourth character is the
+                    ' speed.
                     Select Case Asc(Mid(stTempData, 2, 1))
                         Case 7
                             'possible speed pot echo

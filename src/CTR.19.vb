@@ -66,8 +66,8 @@ Partial Public Class CTR
         ' test can set them, and the squelch text wins when both do.
         Dim boStopScan As Boolean = False
         Dim stLog As String = ""
-        ' inStatus starts at 0, so a failed hex parse below leaves 0. Bit 7 of inStatus drives the
-        ' open-squelch test at checkScan.
+        ' inStatus starts at 0. A two-character reply that is not hex is skipped like a reply of
+        ' another length. Bit 7 of inStatus drives the open-squelch test at checkScan.
         Dim inStatus As Integer = 0
 
         Select Case UCase(stRxType)
@@ -106,6 +106,7 @@ Partial Public Class CTR
                                         Try
                                             inStatus = "&h" & stRxBuff1
                                         Catch
+                                            GoTo exit2
                                         End Try
                                         ' This model's scale is inverted: 0 is the strongest
                                         ' signal (15) and 12 is the weakest shown (1). Anything
@@ -154,6 +155,7 @@ Partial Public Class CTR
                                         Try
                                             inStatus = "&h" & stRxBuff1
                                         Catch
+                                            GoTo exit2
                                         End Try
                                         ' The low 5 bits are halved onto the 0-15 bar. For
                                         ' example, &h1F = 31 gives 15. inStatus is not forced
@@ -168,6 +170,7 @@ Partial Public Class CTR
                                         Try
                                             inStatus = "&h" & stRxBuff1
                                         Catch
+                                            GoTo exit2
                                         End Try
                                         ' The low nibble maps straight to 0-15. Bit 7 of the raw
                                         ' byte drives the squelch test, as above.
@@ -528,7 +531,7 @@ exit2:
                         ' Characters 3-5 are read as a decimal model number. A number not listed
                         ' keeps its three digits as the name, so "021" shows as "TS-021".
                         stRadioModel = Mid$(stRxBuff1, 3, 3)
-                        Select Case Convert.ToInt32(stRadioModel)
+                        Select Case Val(stRadioModel)
                             Case 1
                                 stRadioModel = "711"
                             Case 2

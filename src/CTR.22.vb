@@ -429,7 +429,7 @@ SkipDecodeFreq:
 									cboMode.SelectedIndex = 6
 									Select Case cboMode.SelectedIndex
 										Case 6
-											If Mid(strMode, 2, 1) <> "7" Then
+											If strMode <> "7" Then
 												cboToneType.Visible = True
 												Select Case cboToneType.SelectedIndex
 													Case 0

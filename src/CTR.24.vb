@@ -81,7 +81,7 @@ Partial Public Class CTR
                 mnuHardwarePTT.Enabled = True
                 mnuBaud.Enabled = True
             Case "MNUSCANSPEED"         ' User changed scan speed
-                bloc = Convert.ToInt32(newParam)
+                bloc = Val(newParam)
                 If bloc > 99 And bloc < 32001 Then
                     mnuScanSpeed.Text = "Scan Speed=" & CStr(bloc) & " mS"
                     inScanSpeed = bloc
@@ -96,7 +96,7 @@ Partial Public Class CTR
                 End If
 
             Case "MNUSCANPAUSE"         ' User changed scan Pause
-                bloc = Convert.ToInt32(newParam)
+                bloc = Val(newParam)
                 If bloc > 99 And bloc < 32001 Then
                     inScanPause = bloc
                     mnuScanPause.Text = "Scan Pause=" & CStr(bloc) & " mS"
@@ -105,7 +105,7 @@ Partial Public Class CTR
                 End If
 
             Case "MNUPOLLSPEED"         ' User changed poll speed
-                bloc = Convert.ToInt32(newParam)
+                bloc = Val(newParam)
                 If bloc > 99 And bloc < 32001 Then
                     mnuPollSpeed.Text = "Poll Speed=" & CStr(bloc) & " mS"
                     inPollSpeed = bloc
@@ -154,7 +154,7 @@ bail:
                 MsgBox("Unable to set the time to " & newParam, , "Time Error")
 
             Case "PTTTIMEOUT"
-                bloc = Convert.ToInt32(newParam)
+                bloc = Val(newParam)
                 ' Timeout is entered in seconds from 10 to 300 and stored in milliseconds, e.g. 30
                 ' becomes 30000.
                 If bloc > 9 And bloc <= 300 Then
@@ -172,7 +172,7 @@ bail:
 
             Case "MNUSMTRTHRESHOLD"         ' User changed S Meter Threshold
                 If newParam <> "" Then
-                    bloc = Convert.ToInt32(newParam)
+                    bloc = Val(newParam)
                     ' Valid values are 1 to 15, where 10 to 15 stand for S9+10 through S9+60 as
                     ' the message lists.
                     If bloc < 1 Or bloc > 15 Then
@@ -300,19 +300,19 @@ turnOffTone:                btnBarTone(Convert.ToInt32(Mid(txtKeyPadReturnType.T
             MsgBox("You must go off-line before you can exit the program.", , "Comm On-Line")
             e.Cancel = True
         Else
-            Call CloseProgram()
+            Call CloseProgram(e.Cancel)
 
-            Application.Exit()
+            If Not e.Cancel Then Application.Exit()
         End If
     End Sub
     ''' <summary>
     ''' Asks to save changed files, then saves settings before releasing the serial port, socket and
-    ''' form.
+    ''' form. Cancel at a save prompt sets fail and leaves the program running.
     ''' </summary>
-    Private Sub CloseProgram()
+    Private Sub CloseProgram(ByRef fail As Boolean)
 
-        Dim fail As Boolean
         Call ChkFilesModified(fail)
+        If fail Then Exit Sub
         Call SaveIniFile()
 
         ' Each release is in its own Try so a failure in one does not skip the rest.
@@ -447,19 +447,24 @@ turnOffTone:                btnBarTone(Convert.ToInt32(Mid(txtKeyPadReturnType.T
         mnu1200.Checked = False
 
         With SerialPort
-            ' Only the five listed rates change the port speed; any other value changes only the
-            ' menu label.
+            ' Only the five listed rates change the port speed and are checked; any other value
+            ' changes only the menu label.
             Select Case baudRate
                 Case 38400
                     .BaudRate = 38400
+                    mnu38400.Checked = True
                 Case 19200
                     .BaudRate = 19200
+                    mnu19200.Checked = True
                 Case 9600
                     .BaudRate = 9600
+                    mnu9600.Checked = True
                 Case 4800
                     .BaudRate = 4800
+                    mnu4800.Checked = True
                 Case 1200
                     .BaudRate = 1200
+                    mnu1200.Checked = True
             End Select
             mnuBaud.Text = "Baud = " & CStr(baudRate)
 

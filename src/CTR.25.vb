@@ -381,7 +381,7 @@ NextChannel:
                             If intFreqC.Length = 0 Then GoTo NextChannel2
                             'Pad strings < 4 with leading "0"s
                             If intFreqC.Length < 4 Then intFreqC = "0" & intFreqC
-                            If cboModel.SelectedIndex <> inYaesu847 Then
+                            If cboModel.SelectedIndex <> inYaesu847 Or cboToneType.SelectedIndex = 3 Then
                                 Try
                                     ' Packs four decimal digits as two BCD bytes: "0885" gives
                                     ' lFreqC = &H08 and hFreqC = &H85. A non-digit leaves both at
@@ -391,8 +391,9 @@ NextChannel:
                                 Catch
                                 End Try
                             Else
-                                ' inYaesu847 takes a hex string from toneTbl847 at the cboTone
-                                ' index and sends it in both bytes.
+                                ' For a tone, inYaesu847 takes a hex string from toneTbl847 at the
+                                ' cboTone index and sends it in both bytes; a DCS code goes as BCD
+                                ' above.
                                 intFreqC = Convert.ToString(toneTbl847(Convert.ToInt32(cboTone.SelectedIndex)))
                                 lFreqC = CInt("&h" & intFreqC)
                                 hFreqC = lFreqC

@@ -60,7 +60,7 @@ Partial Public Class CTR
                 inNewBand = 10 '17m
             Case 21000000 To 21449990
                 inNewBand = 11 '15m
-            Case 24890000 To 24999900
+            Case 24890000 To 24989990
                 inNewBand = 12 '12m
             Case 28000000 To 29699990
                 inNewBand = 13 '10m

@@ -211,7 +211,7 @@ Partial Public Class CTR
     End Sub
 
     Private Sub cboListToneType_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) _
-    Handles cboToneType.GotFocus
+    Handles cboListToneType.GotFocus
         DisableKeyPad()
         inpPanel.Enabled = False
     End Sub

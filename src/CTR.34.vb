@@ -218,7 +218,7 @@ Partial Public Class CTR
         Try
             Dim temp As String = txtTxOffset.Text
             ChkDecimalFormat(temp)
-            txtFreqInput.Text = Val(temp)
+            txtFreqInput.Text = temp
         Catch
             txtFreqInput.Text = ""
         End Try

@@ -343,8 +343,13 @@ Partial Public Class CTR
 			' Create a new socket
 			socRadioTmp = New Socket(ipEndPt.AddressFamily, SocketType.Stream, ProtocolType.Tcp)
 			
-			' Connect the socket to the remote host
-			socRadioTmp.Connect(ipEndPt)
+			' Connect the socket to the remote host; a failed attempt closes the new socket.
+			Try
+				socRadioTmp.Connect(ipEndPt)
+			Catch
+				socRadioTmp.Close()
+				Throw
+			End Try
 			
 			' socRadio is replaced only on a successful connect, so a failed attempt keeps the
 			' previous socket.
@@ -410,9 +415,9 @@ Partial Public Class CTR
 		If boSent Then
 			Try
 				If socRadio.Available > 0 And socRadio.Connected Then
-					' Reads only what is already buffered, so a reply can arrive over several
-					' calls and is accumulated in stRxBuff.
-					bytesRead = socRadio.Receive(data, socRadio.Available, 0)
+					' Reads only what is already buffered, at most the 256-byte buffer, so a
+					' reply can arrive over several calls and is accumulated in stRxBuff.
+					bytesRead = socRadio.Receive(data, Math.Min(socRadio.Available, data.Length), 0)
 					If bytesRead > 0 And inExpectedRx > 0 Then
 						Select Case cboRadio.SelectedIndex
 							Case inYaesu
@@ -523,8 +528,13 @@ Partial Public Class CTR
 			' ValueMember marks a cluster connect in progress and is cleared again on every exit
 			' path.
 			lstLog.ValueMember = "DXSOCCONNECT"
-			' Connect the socket to the remote host
-			socDXTmp.Connect(ipEndPt)
+			' Connect the socket to the remote host; a failed attempt closes the new socket.
+			Try
+				socDXTmp.Connect(ipEndPt)
+			Catch
+				socDXTmp.Close()
+				Throw
+			End Try
 			If socDXTmp.Connected Then
 				socDX = socDXTmp
 				'***LOG VALID ENTRY

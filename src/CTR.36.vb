@@ -38,8 +38,9 @@ Partial Public Class CTR
         inpPanel.Enabled = True
         cnt = cboDXClstrTxData.SelectedIndex
         stmp = InputBox("Edit this item...", "Edit Item", cboDXClstrTxData.Text)
-        ' A cancelled or empty InputBox returns "", which leaves the list unchanged.
-        If stmp.Length > 0 Then
+        ' A cancelled or empty InputBox returns "", which leaves the list unchanged, as does text
+        ' typed into the box with no item selected.
+        If stmp.Length > 0 And cnt > -1 Then
             cboDXClstrTxData.Items.Item(cboDXClstrTxData.SelectedIndex) = stmp
             cboDXClstrTxData.SelectedIndex = cnt
         End If
@@ -302,12 +303,13 @@ Cont0:
         From = socDX.Receive(buf, buf.Length, SocketFlags.None)
         If From <= 0 Then GoTo TimerSend
         str = ascil.GetString(buf, 0, From)
+NextSpot:
         If (str.Length > 37 And InStr(UCase(str), "DX DE") = 1) Then
             ' Columns 17 to 19 of a spot line are read as a whole number and compared with band
             ' ranges in MHz. A spot whose field reads "14" is shown only when chkDX20 is checked.
-            ' A spot matching no checked box jumps to Cont1 and is dropped. Text that is not a
-            ' number throws, and nothing in this routine catches it.
-            Dim Band As Integer = Convert.ToInt32(Trim(Mid(str, 17, 3)))
+            ' A spot matching no checked box is dropped with its line, and the rest of the text
+            ' is read on. Text that is not a number reads as 0.
+            Dim Band As Integer = Val(Mid(str, 17, 3))
             ' Any value below 2, including 0 and 1, counts as 160 m.
             If (Band < 2 And chkDX160.Checked) Then GoTo Cont0
             If (Band > 2 And Band < 4 And chkDX80.Checked) Then GoTo Cont0
@@ -323,7 +325,9 @@ Cont0:
             If (Band > 143 And Band < 148 And chkDX2.Checked) Then GoTo Cont0
             If (Band > 221 And Band < 226 And chkDX220.Checked) Then GoTo Cont0
             If (Band > 419 And Band < 451 And chkDX440.Checked) Then GoTo Cont0
-            GoTo Cont1
+            If InStr(str, vbLf) = 0 Or InStr(str, vbLf) = str.Length Then GoTo Cont1
+            str = Mid(str, InStr(str, vbLf) + 1)
+            GoTo NextSpot
 
         End If
 Cont0:
@@ -383,6 +387,8 @@ nxt1:
             For i = 1 To str.Length
                 stmp2 = Mid(str, i, 1)
                 If stmp2 = vbCr OrElse stmp2 = vbLf Then
+                    ' Each line break ends a list line.
+                    If stmp <> "" Then lstLog.Items.Add(stmp) : Save2DXLog(stmp, True) : stmp = ""
                     If Mid(str, i, 1) = vbCr And mnuDXClstrAddWhiteSpace.Checked Then
                         lstLog.Items.Add(" ")
                         Save2DXLog(" ", True)

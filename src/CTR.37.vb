@@ -323,9 +323,9 @@ Partial Public Class CTR
 
     'sets scan button when scanning dx Clstr
     Private Sub chkDXClstrScan4DX_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkDXClstrScan4DX.CheckedChanged
-        ' Setting cboScanType below raises its handler, which unchecks this box and raises this
-        ' event again; the busy flag stops that nested pass.
-        If Not bolScan4DXBusy Then
+        ' Only checking the box starts the DX scan. Setting cboScanType below raises its handler,
+        ' which unchecks this box and raises this event again; the busy flag stops that nested pass.
+        If chkDXClstrScan4DX.Checked And Not bolScan4DXBusy Then
             bolScan4DXBusy = True
             inpPanel.Enabled = False
             cboScanType.SelectedIndex = inScanDXClstr
@@ -434,8 +434,9 @@ Partial Public Class CTR
         If chkOnLine.Checked Or chkKeyOnLine.Checked Then
             MsgBox("You must go off-line before you can exit the program.", MsgBoxStyle.OKOnly, "Comm On-Line")
         Else
-            Call CloseProgram()
-            Application.Exit()
+            Dim fail As Boolean
+            Call CloseProgram(fail)
+            If Not fail Then Application.Exit()
         End If
     End Sub
 
@@ -569,7 +570,7 @@ Partial Public Class CTR
             txtLogEditResult3.Text = Convert.ToString(DG.Item(i, 19))
             txtLogEditResult4.Text = Convert.ToString(DG.Item(i, 20))
             ' The entry number is shown 1-based, e.g. row 0 of 5 reads "Entry 1/5".
-            lblLogEditEntryNum.Text = "Entry " + CStr(grdLog.CurrentRowIndex + 1) + "/" + _
+            lblLogEditEntryNum.Text = "Entry " + CStr(i + 1) + "/" + _
                     CStr(logList.Rows.Count) + "  "
 
             ' sets up the edit controls

@@ -187,7 +187,8 @@ Partial Public Class CTR
                         stFileLine = a_SR.ReadToEnd
                         a_SR.Close()
                         x = 1
-                        F = 1
+                        ' Parsing starts after <EOH>, as tags in the header are not log data.
+                        F = InStr(UCase(stFileLine), "<EOH>") + 1
                         If stFileLine.Length > 0 Then
 
 Label1:
@@ -413,6 +414,8 @@ Label1:
                         End If
                     End If
                 Catch stErr
+                    ' Only a file the user picked is reported.
+                    If ask Then MsgBox("Unable to read " & .FileName & vbCr & stErr.Message, MsgBoxStyle.OkOnly, "Invalid Log File")
                 End Try
             End If
         End With

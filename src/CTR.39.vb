@@ -356,8 +356,11 @@ Partial Public Class CTR
         tempMember = lstLog.ValueMember
         ' ValueMember is cleared while the same item is reselected, then restored.
         lstLog.ValueMember = ""
-        lstLog.SelectedIndex = lstLog.SelectedIndex - 1 '' kludge needed to avoid \r\n remnants
-        lstLog.SelectedIndex = lstLog.SelectedIndex + 1 ''
+        ' With no line selected there is nothing to reselect.
+        If lstLog.SelectedIndex > -1 Then
+            lstLog.SelectedIndex = lstLog.SelectedIndex - 1 '' kludge needed to avoid \r\n remnants
+            lstLog.SelectedIndex = lstLog.SelectedIndex + 1 ''
+        End If
         lstLog.ValueMember = tempMember
         If Trim$(stDXCall) <> "" Then
             ' Saving a spot turns auto lookup off, and the return code records whether it had been
@@ -654,7 +657,7 @@ Partial Public Class CTR
         If thePos >= 0 Then
             ' A positive shift copies upward and a negative one downward, so each source is read
             ' before it is overwritten.
-            For q = 13 To 229
+            For q = 10 To 230
                 If (q + thePos) > 0 And (q + thePos) < (arScope.Count - 1) Then
                     arScope(q) = arScope(q + thePos)
                 Else

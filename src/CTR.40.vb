@@ -244,7 +244,7 @@ Partial Public Class CTR
                                 strBaud = Trim(txtBlueName.Text)
                                 If strBaud.Length > 0 Then
                                     lblBlueProgress.Text = "Saving unit name = " & strBaud
-                                    .Write("SN," & txtBlueName.Text & vbCr)       ''unit name
+                                    .Write("SN," & strBaud & vbCr)       ''unit name
                                     .Purge(True, True)
                                     DelayTime(300)
                                 End If
@@ -256,8 +256,8 @@ Partial Public Class CTR
                                     DelayTime(600)
                                     mnuBaud.Text = "Baud=" & cboBlueBaud.Text
                                     ' Convert.ToInt32 throws if the combo text is not a plain
-                                    ' number. The Catch below then closes the port and no summary
-                                    ' is shown.
+                                    ' number. The Catch below then closes the port and reports the
+                                    ' failure instead of the summary.
                                     Dim baudRate As Int32 = Convert.ToInt32(cboBlueBaud.Text)
                                     SetMnuBaudCheck(baudRate)
                                 End If
@@ -292,6 +292,7 @@ Partial Public Class CTR
 
                 Catch
                     .Enabled = False
+                    MessageBox.Show("Unable to save the properties. The unit may be partly changed.", "Property Update Failed")
                 End Try
 
             End If

@@ -352,7 +352,7 @@ Partial Public Class CTR
                 End If
 
             Case KeysHardware.rightBtn
-                If hscCoarse.Value < hscCoarse.Maximum Then
+                If hscCoarse.Value < hscCoarse.Maximum - hscCoarse.SmallChange Then
                     hscCoarse.Value += hscCoarse.SmallChange
                 Else
                     hscCoarse.Value = hscCoarse.Maximum
@@ -365,7 +365,7 @@ Partial Public Class CTR
                 ' ±1 to vscMem.
                 Select Case cboScanType.SelectedIndex
                     Case inScanBand, inScanRange, inScanBeacon, inScanScope, inScanDXClstr
-                        If hscCoarse.Value < hscCoarse.Maximum Then
+                        If hscCoarse.Value < hscCoarse.Maximum - hscCoarse.LargeChange Then
                             hscCoarse.Value += hscCoarse.LargeChange
                         Else
                             hscCoarse.Value = hscCoarse.Maximum
@@ -421,7 +421,7 @@ Partial Public Class CTR
 
                     btn = Nothing
                 Else
-                    If hscCoarse.Value < hscCoarse.Maximum Then
+                    If hscCoarse.Value < hscCoarse.Maximum - hscCoarse.LargeChange Then
                         hscCoarse.Value += hscCoarse.LargeChange
                     Else
                         hscCoarse.Value = hscCoarse.Maximum

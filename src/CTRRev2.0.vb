@@ -156,9 +156,9 @@ AddLogEntry:
                 End If
             ElseIf btnCtrlScan.Text = "BECN" Then
                 ' In beacon mode the name label is split at its first space: the part before it is
-                ' the call and the rest goes into notes.
-                .Item(.CurrentRowIndex, 1) = Trim(Mid(lblName.Text, 1, InStr(lblName.Text, " ")))
-                .Item(.CurrentRowIndex, 9) = Trim(Mid(lblName.Text, InStr(lblName.Text, " "), lblName.Text.Length))
+                ' the call and the rest goes into notes. A label with no space is all call.
+                .Item(.CurrentRowIndex, 1) = Trim(Mid(lblName.Text, 1, InStr(lblName.Text & " ", " ")))
+                .Item(.CurrentRowIndex, 9) = Trim(Mid(lblName.Text, InStr(lblName.Text & " ", " "), lblName.Text.Length))
             ElseIf Mid(txtLogEditReturn.Text, 1, 7) = "SAVEKEY" Or Mid(txtLogEditReturn.Text, 1, 8) = "SAVECTRL" Then
                 .Item(.CurrentRowIndex, 1) = UCase(stDXCall)
             Else
@@ -219,7 +219,10 @@ newEntry1:
                     .Item(.CurrentRowIndex, 14) = .Item(logList.Rows.Count - 2, 14)
                 End If
                 If Convert.ToString(.Item(logList.Rows.Count - 2, 15)) <> "" Then
-                    .Item(.CurrentRowIndex, 15) = Convert.ToString(Convert.ToInt32(.Item(logList.Rows.Count - 2, 15)) + 1)
+                    ' A previous serial that is not a whole number leaves this one at "1".
+                    Try
+                        .Item(.CurrentRowIndex, 15) = Convert.ToString(Convert.ToInt32(.Item(logList.Rows.Count - 2, 15)) + 1)
+                    Catch : End Try
                 End If
             End If
 

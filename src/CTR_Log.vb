@@ -66,7 +66,9 @@ Partial Public Class CTR
                                         Else
                                             MsgBox("Unknown Date Format - must use [/], [.], or [-] format." & vbCr & _
                                             "Unable to save log file.", MsgBoxStyle.OkOnly, "Date Format Error")
-                                            GoTo NoSave
+                                            ' The log stays modified and is not recorded as saved.
+                                            aLogListStream.Close()
+                                            Exit Sub
                                         End If
                                     End If
                                 End If
@@ -111,6 +113,8 @@ Partial Public Class CTR
                                 ' "3:05:09 PM" the hour becomes 15 and TIME_ON is "150509".
                                 cPos1 = InStr(aField, ":")
                                 cPos2 = InStrRev(aField, ":")
+                                ' A date with no time gets no TIME_ON.
+                                If cPos1 = 0 Then GoTo NextField
                                 stLine = stLine & "<TIME_ON:"
                                 stTime = Mid(aField, InStr(aField, " ") + 1, cPos1 - InStr(aField, " ") - 1)
                                 ' 12 PM stays 12 and 12 AM becomes 00. Other PM hours get 12
@@ -243,8 +247,8 @@ NextField:
                 Next r
             End If
 NoSave:
-            ' The steps below run only after the dialog was confirmed. They record this file as
-            ' the current, unmodified log.
+            ' The steps below run only after the dialog was confirmed and every row was written.
+            ' They record this file as the current, unmodified log.
             aLogListStream.Flush()
             aLogListStream.Close()
             lblLogName.Text = .FileName

@@ -98,8 +98,8 @@ Partial Public Class CTR
                     Else
                         txtKeyBuffer.Text = txtKeyBuffer.Text & msg
                     End If
-                    ' The caret moves on by one position whatever the length of msg.
-                    StartPos = StartPos + 1
+                    ' The caret moves on past the inserted msg.
+                    StartPos = StartPos + msg.Length
                     txtKeyBuffer.SelectionStart = StartPos
                     Exit Sub
                 Else

@@ -3,12 +3,12 @@ Imports System.Runtime.InteropServices
 Public Class Helpers
 
 ''' <summary>
-''' The string is passed ByRef as a VB string buffer. The return value reports success and is not
-''' checked by the caller.
+''' The path is passed as a wide (UTF-16) string, which the device's PlaySound takes. The return
+''' value reports success and is not checked by the caller.
 ''' </summary>
-<DllImport("coredll.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> _
+<DllImport("coredll.dll", CharSet:=CharSet.Unicode, ExactSpelling:=True, SetLastError:=True)> _
     Public Shared Function [PlaySound]( _
-    <MarshalAs(UnmanagedType.VBByRefStr)> ByRef szSound As String, _
+    ByVal szSound As String, _
     ByVal hMod As IntPtr, _
     ByVal flags As PlaySoundFlags) As Int32
     End Function

@@ -514,11 +514,12 @@ LcdScanNote:
 
                             dblOffset = Convert.ToInt64(stScanFreq)
 
-                            ' 8333 steps are snapped by the third digit from the end. Example:
-                            ' 118000000 gives 118008333, then 118016666.
+                            ' 8333 steps are snapped by the third digit from the end, one hertz up so
+                            ' that ...4999 carries to ...5000. Example: 118000000 gives 118008333,
+                            ' then 118016666, then 118025000.
                             If Me.inSliderRes = 8333 Then
 
-                                stH2RFreq = Convert.ToString(dblOffset + Convert.ToInt64(Me.inSliderRes))
+                                stH2RFreq = Convert.ToString(dblOffset + Convert.ToInt64(Me.inSliderRes) + 1)
                                 If Mid(stH2RFreq, stH2RFreq.Length - 2, 1) = "3" Then
                                     Mid(stH2RFreq, stH2RFreq.Length - 2, 3) = "333"
                                 ElseIf Mid(stH2RFreq, stH2RFreq.Length - 2, 1) = "6" Then

@@ -38,7 +38,8 @@ Partial Public Class CTR
                     Try
                         LogReader = File.OpenText(.FileName)
                         ' The loop has no exit condition, so it ends only through an exception,
-                        ' and the Catch block is the only place the reader gets closed. Anything
+                        ' and the Catch block is the only place the reader, if the file opened at
+                        ' all, gets closed. Anything
                         ' that ends the loop another way must close the reader too.
                         Do
                             sLine = LogReader.ReadLine
@@ -46,7 +47,7 @@ Partial Public Class CTR
                         Loop
 
                     Catch
-                        LogReader.Close()
+                        If LogReader IsNot Nothing Then LogReader.Close()
                     End Try
                     lstLog.ValueMember = "" 'change list back to default list
                 End If
@@ -98,9 +99,10 @@ Partial Public Class CTR
                 If userClickedOK = DialogResult.Cancel Then GoTo DoneNg
             End If
             If .FileName.Length > 0 Then
+                Dim myInput As System.IO.StreamReader
                 Try
                     ' Try opening the file and assign to my StreamReader
-                    Dim myInput As System.IO.StreamReader = File.OpenText(.FileName)
+                    myInput = File.OpenText(.FileName)
                     Dim stFirstLine As String = myInput.ReadLine()
                     ' The first line is the header. It must contain "NAME", in any case, starting
                     ' at column 1 to 3. For example "NAME,FREQ" matches at 1 and "\"Name\",..."
@@ -203,12 +205,15 @@ Partial Public Class CTR
                         myInput.Close()
                     End If
                 Catch exp As System.Exception
+                    If myInput IsNot Nothing Then myInput.Close()
+                    ' Only a file the user picked is reported.
+                    If ask Then MsgBox("Unable to read " & .FileName & vbCr & exp.Message, MsgBoxStyle.OkOnly, "Invalid List File")
                 End Try
 
             End If
         End With
         ' This runs on every path that got past the dialog, including an invalid header or a
-        ' swallowed read error. Any rows loaded before an error stay in the grid.
+        ' read error. Any rows loaded before an error stay in the grid.
         grdList.Visible = True
         grdList.CurrentRowIndex = 0
         grdList.Refresh()

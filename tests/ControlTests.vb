@@ -117,6 +117,7 @@ Public Class ControlTests
     <InlineData("Yaesu", "FT-817", Nothing, 8, "T-Encode", "88.5", "tone", "88.5")>
     <InlineData("Yaesu", "FT-817", Nothing, 8, "DCS", "023", "dcs", "023")>
     <InlineData("Yaesu", "FT-847", Nothing, 8, "T-Encode", "88.5", "tone", "14")>
+    <InlineData("Yaesu", "FT-847", Nothing, 8, "DCS", "023", "dcs", "023")>
     <InlineData("Yaesu", "FT-100", Nothing, 6, "T-Encode", "88.5", "tone", "8")>
     <InlineData("Icom", "58", "706MkIIG", 5, "T-Encode", "88.5", "tone", "88.5")>
     <InlineData("Kenwood", "019", Nothing, 4, "Tone", "91.5", "tone", "9")>
@@ -143,6 +144,14 @@ Public Class ControlTests
                 KeypadTests.Enter(p, Sub() f.txtTxOffset.Focus(), "-0.6")
                 p.WaitFor(Function() radio.OffsetHz = 600000 AndAlso radio.Shift = "minus", "a 600 kHz minus shift")
                 Assert.Equal("-0.6", p.UI(Function() f.txtTxOffset.Text))
+                ' With the decimal comma the keypad offers the offset with a comma.
+                p.UI(Sub()
+                         f.mnuDecimalComma.PerformClick()
+                         f.txtFreq.Focus()
+                         f.txtTxOffset.Focus()
+                     End Sub)
+                Assert.Equal("-0,6", p.UI(Function() f.txtFreqInput.Text))
+                p.UI(Sub() f.btnEsc.PerformClick())
             End Sub)
     End Sub
 

@@ -117,12 +117,23 @@ Public Class DXClusterTests
                      p.Form.chkDX40.Checked = True
                      p.Form.btnDXFilterOk.PerformClick()
                  End Sub)
+            Dim ja1xyz As Func(Of Integer) = Function() Lines(p).Where(Function(l) l.StartsWith("DX de K3YY:  7025.0  JA1XYZ  ")).Count()
             Using other As New OtherUser(cluster, "K3YY")
+                other.Post("DX 7025.0 JA1XYZ", p)
+                Assert.Equal(1, ja1xyz())
                 other.Post("DX 14025.0 K1ABC", p)
                 Assert.DoesNotContain(Lines(p), Function(l) l.Contains("K1ABC"))
-                other.Post("DX 7025.0 JA1XYZ", p)
-                Assert.Contains(Lines(p), Function(l) l.StartsWith("DX de K3YY:  7025.0  JA1XYZ  "))
             End Using
+            ' A spotter call long enough to shift the frequency columns leaves the session up.
+            Using longCall As New OtherUser(cluster, "VE3ABC-15/P")
+                longCall.Post("DX 7030.0 G4AAA", p)
+            End Using
+            ' The earlier spots come in one piece, newest first: the dropped ones do not take the
+            ' 40 m spot after them along.
+            Send(p, "SHOW/FDX")
+            p.WaitFor(Function() ja1xyz() = 2, "the 40 m spot listed again", 20000)
+            Assert.DoesNotContain(Lines(p), Function(l) l.Contains("K1ABC"))
+            Assert.True(p.UI(Function() p.Form.tmrSocDX.Enabled))
         End Using
     End Sub
 
@@ -155,7 +166,7 @@ Public Class DXClusterTests
             p.Answer("New Address", "127.0.0.1:1")
             p.Answer("Edit Address", "127.0.0.1:" & port)
             p.Answer("New Entry", "SHOW/FDX")
-            p.Answer("Edit Item", "SHOW/FDX 5")
+            p.Answer("Edit Item", "SHOW/FDX 5", "SH/DX")
             p.Answer("Delete Tx Entry", "Yes")
             p.UI(Sub()
                      p.Form.tabCtrl.SelectedIndex = 3
@@ -164,6 +175,10 @@ Public Class DXClusterTests
                      p.Form.mnuDXClstrAddAdrs.PerformClick()
                      p.Form.mnuDXClstrEditAdrs.PerformClick()
                      p.Form.mnuDXClstrAddTxData.PerformClick()
+                     p.Form.mnuDXClstrEditTxData.PerformClick()
+                     ' Edit of text typed into the box, with no item picked, changes no item.
+                     p.Form.cboDXClstrTxData.SelectedIndex = -1
+                     p.Form.cboDXClstrTxData.Text = "SH/WWV"
                      p.Form.mnuDXClstrEditTxData.PerformClick()
                      p.Form.cboDXClstrTxData.SelectedIndex = 0
                      p.Form.mnuDXClstrDelTxData.PerformClick()
@@ -174,6 +189,7 @@ Public Class DXClusterTests
             Assert.Equal("127.0.0.1:" & port, addresses.Last())
             Assert.Equal({"NO", "DX"}, commands.Take(2))
             Assert.Equal("SHOW/FDX 5", commands.Last())
+            Assert.Equal(2, p.Dialogs.Where(Function(d) d.StartsWith("Edit Item:")).Count())
             Assert.Equal("NO", p.UI(Function() p.Form.txtDXClstrTxData.Text))
         End Using
         Using p = ProgramUnderTest.Start()
@@ -194,7 +210,7 @@ Public Class DXClusterTests
         Using cluster As New DXClusterServer(0), p = ProgramUnderTest.StartNew()
             p.Answer("Save As", log)
             p.Answer("Verify Clear Log", "Yes")
-            p.Answer("Open", log)
+            p.Answer("Open", log, log)
             p.UI(Sub() p.Form.mnuSaveDX2Log.PerformClick())
             Assert.True(p.UI(Function() p.Form.mnuSaveDX2Log.Checked))
             ConnectAndLogIn(p, cluster)
@@ -209,6 +225,11 @@ Public Class DXClusterTests
                           "DX de K3YY:  14025.0  K1ABC  CW"}, saved.Skip(4).Take(6))
             Assert.StartsWith("CTR - 2.40.04   ", saved(saved.Length - 2))
 
+            ' A log another program holds open is not loaded.
+            Using held As New FileStream(log, FileMode.Open, FileAccess.Read, FileShare.None)
+                p.UI(Sub() p.Form.mnuLoadDXLog.PerformClick())
+            End Using
+            Assert.Empty(Lines(p))
             p.UI(Sub() p.Form.mnuLoadDXLog.PerformClick())
             Assert.Equal(saved, Lines(p))
             Assert.False(p.UI(Function() p.Form.mnuSaveDX2Log.Checked))
@@ -295,6 +316,12 @@ Public Class DXClusterTests
             p.UI(Sub() f.btnLogEditCancel.PerformClick())
             Assert.StartsWith("DX|False", entry())
             Assert.Equal(1, p.UI(Function() CType(f.grdLog.DataSource, DataTable).Rows.Count))
+            ' With no line selected, the last spot is saved all the same.
+            p.UI(Sub()
+                     f.lstLog.SelectedIndex = -1
+                     f.mnuDXClstrSave2Log.PerformClick()
+                 End Sub)
+            Assert.StartsWith("Log|True|K1ABC", entry())
         End Using
     End Sub
 End Class

@@ -41,6 +41,12 @@ Public Class HardwareKeyTests
                 Press(p, keyAndHz.Item1)
                 p.WaitFor(Function() radio.FrequencyHz(0) = keyAndHz.Item2, "the radio at " & keyAndHz.Item2 & " Hz")
             Next
+            ' Near the slider's top, right, up and the fourth key (PTT hidden) stop at its end.
+            For Each key In {39, 38, 196}
+                p.UI(Sub() p.Form.hscCoarse.Value = p.Form.hscCoarse.Maximum - 1)
+                Press(p, key)
+                Assert.True(p.UI(Function() p.Form.hscCoarse.Value = p.Form.hscCoarse.Maximum))
+            Next
             Press(p, 13)
             Assert.Equal("SCAN", p.UI(Function() p.Form.btnCtrlScan.Text))
             Press(p, 13)

@@ -75,6 +75,13 @@ Public Class KeyerTests
                      p.Form.mnuKeyTxFile.PerformClick()
                  End Sub)
             p.WaitFor(Function() p.Form.txtKeyTx.Text = "CKTU EE73 GL", "the echo", 20000)
+            ' Paused, each stored message goes in at the caret, after the one before it.
+            p.UI(Sub()
+                     p.Form.btnKeyPause.PerformClick()
+                     p.Form.btnKeyM1.PerformClick()
+                     p.Form.btnKeyM1.PerformClick()
+                 End Sub)
+            Assert.Equal("TU EETU EE", p.UI(Function() p.Form.txtKeyBuffer.Text))
         End Using
     End Sub
 

@@ -43,6 +43,9 @@ Public Class KeypadTests
             Assert.Equal("  14.200.000", p.UI(Function() p.Form.txtFreqScroll.Text))
             Assert.True(p.UI(Function() p.Form.txtFreqScroll.Visible))
             Assert.Equal("20 m", p.UI(Function() p.Form.cboBand.Text))
+            ' Above the 12 m band's end the slider still takes the frequency.
+            Enter(p, Sub() p.Form.txtFreq.Focus(), "24.999")
+            Assert.Equal("  24.999.000", p.UI(Function() p.Form.txtFreqScroll.Text))
         End Using
     End Sub
 
@@ -95,12 +98,13 @@ Public Class KeypadTests
     Public Sub SettingMenuValueLandsInCaptionAndOutOfRangeGetsMessage(ByVal menu As String, ByVal value As String, ByVal caption As String, ByVal pollInterval As Integer, ByVal bad As String, ByVal title As String)
         Using p = ProgramUnderTest.StartNew()
             Dim item = CType(p.Form.GetType().GetProperty(menu, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(p.Form), MenuItem)
-            For Each entry In {value, bad}
+            ' The dot key alone is no number: it gets the message too.
+            For Each entry In {value, bad, "."}
                 Enter(p, Sub() item.PerformClick(), entry)
             Next
             Assert.Equal(caption, p.UI(Function() item.Text))
             Assert.Equal(pollInterval, p.UI(Function() p.Form.tmrPoll.Interval))
-            Assert.Single(p.Dialogs, Function(d) d.StartsWith(title & ":"))
+            Assert.Equal(2, p.Dialogs.Where(Function(d) d.StartsWith(title & ":")).Count())
         End Using
     End Sub
 

@@ -9,13 +9,14 @@ Public Class LogTests
             Function(r) String.Join("|", Enumerable.Range(0, 21).Select(Function(c) Convert.ToString(p.Form.grdLog.Item(r, c))))).ToArray())
     End Function
 
-    ''' <summary>Log-Options, Add on the Log tab; the call, date and name typed, then OK.</summary>
-    Private Shared Sub AddEntry(ByVal p As ProgramUnderTest, ByVal c As String, Optional ByVal dt As String = Nothing)
+    ''' <summary>Log-Options, Add on the Log tab; the call, date, serial sent and name typed, then OK.</summary>
+    Private Shared Sub AddEntry(ByVal p As ProgramUnderTest, ByVal c As String, Optional ByVal dt As String = Nothing, Optional ByVal stx As String = Nothing)
         p.UI(Sub()
                  p.Form.tabCtrl.SelectedTab = p.Form.tabLog
                  p.Form.mnuLogAdd.PerformClick()
                  p.Form.txtLogEditCall.Text = c
                  If dt IsNot Nothing Then p.Form.txtLogEditDate.Text = dt
+                 If stx IsNot Nothing Then p.Form.txtLogEditSTX.Text = stx
                  p.Form.txtLogEditName.Text = "Op " & c
                  p.Form.btnLogEditOK.PerformClick()
              End Sub)
@@ -112,6 +113,33 @@ Public Class LogTests
             p.UI(Sub() p.Form.mnuOpenLog.PerformClick())
             Assert.Equal("|K2XX|14.025000||||||||||||||||||", Rows(p).Single())
             Assert.Equal(logFile, p.UI(Function() p.Form.lblLogName.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BadDateOrSerialOrFileIsHandledAndHeaderTagsAreNoData()
+        Using p = ProgramUnderTest.StartNew()
+            Dim f = p.Form
+            AddEntry(p, "W1AW", "03 07 2024 14:05:09", "12A")
+            ' A date without a known separator stops the save: the log stays modified and unnamed.
+            p.Answer("Save As", TempLog("baddate"))
+            p.UI(Sub() f.mnuSaveLog.PerformClick())
+            p.WaitForDialog("Date Format Error: Unknown Date Format")
+            Assert.Equal("True|QSO Log", p.UI(Function() f.lblLogModified.Visible & "|" & f.lblLogName.Text))
+            ' A serial sent that is no whole number starts the next entry's serial at 1.
+            AddEntry(p, "K2XX")
+            Assert.Equal("1", Rows(p)(1).Split("|"c)(15))
+
+            Dim header As String = TempLog("header"), broken As String = TempLog("broken")
+            File.WriteAllText(header, "ADIF export" & vbCrLf & "<ADIF_VER:5>3.1.0 <PROGRAMID:4>TEST" & vbCrLf & "<EOH>" & vbCrLf & "<CALL:4>N3YY<EOR>")
+            File.WriteAllText(broken, "header" & vbCrLf & "<EOH><CALL:4>W4ZZ<EOR")
+            p.Answer("Save Log File", "No")
+            p.Answer("Open", header, broken)
+            p.UI(Sub() f.mnuOpenLog.PerformClick())
+            Assert.Equal("|N3YY|||||||||||||||||||", Rows(p).Single())
+            Assert.Equal("", p.UI(Function() f.txtLogEditTag1.Text))
+            p.UI(Sub() f.mnuOpenLog.PerformClick())
+            p.WaitForDialog("Invalid Log File: Unable to read " & broken)
         End Using
     End Sub
 

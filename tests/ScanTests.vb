@@ -66,6 +66,19 @@ Public Class ScanTests
             mark = radio.Log.Length
             p.UI(Sub() p.Form.btnCtrlScan.PerformClick())
             Assert.Equal({7101000L, 7102000, 7100000, 7101000}, Steps(p, radio, 4, mark))
+
+            ' In 8.33 kHz steps (the FT-817 tunes in 10 Hz) every third one lands on the 25 kHz channel.
+            p.UI(Sub()
+                     p.Form.btnCtrlScan.PerformClick()
+                     p.Form.cboSliderRes.SelectedItem = "8.33 kHz"
+                     p.Form.cboScanType.SelectedIndex = 2
+                 End Sub)
+            KeypadTests.Enter(p, Sub() p.Form.txtScanStart.Focus(), "118")
+            KeypadTests.Enter(p, Sub() p.Form.txtScanEnd.Focus(), "118.03")
+            p.UI(Sub() p.Form.btnScanRangeOK.PerformClick())
+            mark = radio.Log.Length
+            p.UI(Sub() p.Form.btnCtrlScan.PerformClick())
+            Assert.Equal({118008330L, 118016660, 118025000, 118000000}, Steps(p, radio, 4, mark))
         End Using
     End Sub
 
@@ -199,6 +212,9 @@ Public Class ScanTests
             End Using
             p.WaitFor(Function() radio.FrequencyHz(0) = 7025000, "the spot's frequency on the radio", 20000)
             Assert.Equal("DX: JA1XYZ", p.UI(Function() p.Form.lblName.Text))
+            ' Another scan type picked ends the DX scan and stays picked.
+            p.UI(Sub() p.Form.cboScanType.SelectedIndex = 0)
+            Assert.Equal("0|Scan|False", p.UI(Function() p.Form.cboScanType.SelectedIndex & "|" & p.Form.btnCtrlScan.Text & "|" & p.Form.chkDXClstrScan4DX.Checked))
         End Using
     End Sub
 

@@ -91,8 +91,11 @@ Public Class SettingsTests
                      p.Form.tabCtrl.SelectedIndex = 1
                      p.Form.mnuLogDelete.PerformClick()
                  End Sub)
-            p.Answer("Save List File", "No")
+            ' Cancel at a save prompt keeps the program running; No lets it exit.
+            p.Answer("Save List File", "Cancel", "No")
             p.Answer("Save Log File", "No")
+            p.UI(Sub() p.Form.mnuCtrlExit.PerformClick())
+            Assert.False(p.Form.IsDisposed)
             p.UI(Sub() p.Form.mnuCtrlExit.PerformClick())
             Assert.Contains(p.Dialogs, Function(d) d.StartsWith("Save List File: Demo List has been modified."))
             Assert.Contains(p.Dialogs, Function(d) d.StartsWith("Save Log File: Demo Log has been modified."))

@@ -19,7 +19,7 @@ typedef struct {
 
 static double clock_offset = 0; /* seconds added to the machine's UTC */
 
-int PlaySound(const char *sound, void *module, int flags)
+int PlaySound(const unsigned short *sound, void *module, int flags)
 {
     char path[4096];
     size_t i;
@@ -27,10 +27,10 @@ int PlaySound(const char *sound, void *module, int flags)
     FILE *f;
     (void)module; (void)flags;
     if (sound == NULL) return 0;
-    strncpy(path, sound, sizeof(path) - 1);
-    path[sizeof(path) - 1] = 0;
-    for (i = 0; path[i]; i++)
-        if (path[i] == '\\') path[i] = '/';
+    /* The device's PlaySound takes a wide (UTF-16) path; the clips' paths are ASCII. */
+    for (i = 0; sound[i] && i < sizeof(path) - 1; i++)
+        path[i] = sound[i] == '\\' ? '/' : (char)sound[i];
+    path[i] = 0;
     fprintf(stderr, "PlaySound: %s\n", path);
     fflush(stderr);
     if (log != NULL && (f = fopen(log, "a")) != NULL) {
