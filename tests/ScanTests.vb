@@ -186,6 +186,8 @@ Public Class ScanTests
                 AssertBeaconShown(p, 4)
                 Threading.Thread.Sleep(700)
             Next
+            ' Stopped before closing, so that no scan tick's wait takes in the close.
+            p.UI(Sub() p.Form.btnCtrlScan.PerformClick())
         End Using
         Using radio As New Radio("Yaesu", "FT-817"), p = ProgramUnderTest.StartNew()
             OnLine(p, radio)
