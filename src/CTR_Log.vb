@@ -246,7 +246,6 @@ NextField:
                     End If
                 Next r
             End If
-NoSave:
             ' The steps below run only after the dialog was confirmed and every row was written.
             ' They record this file as the current, unmodified log.
             aLogListStream.Flush()
