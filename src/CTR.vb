@@ -7,13 +7,8 @@ Partial Public Class CTR
 #Region " Windows Form Designer generated code "
 
     Private messageWindow As myMessageWindow
-    '//// VFO modification
     Private port_list() As Byte
 
-    ''' <summary>
-    ''' Fields start at the .NET defaults until something assigns them. Integer starts at 0, Boolean
-    ''' at False, and String, ArrayList, DataTable and Socket fields start as Nothing.
-    ''' </summary>
     Private vfoBandA As Integer
     Private vfoBandB As Integer
     Private oldBand As String
@@ -35,9 +30,6 @@ Partial Public Class CTR
     Public regKey As String
     Public boTimeout, boDelayTimeout As Boolean
     Public stRxType As String
-    ''' <summary>
-    ''' All four names are Integer, because the single As clause covers the whole list.
-    ''' </summary>
     Public inExpectedRx As Integer
     Public inScanning As Integer
     Public stRadioModel As String
@@ -51,10 +43,6 @@ Partial Public Class CTR
     Public stEndTrigger As String
     Public inPollSpeed As Integer
     Public stScanNote As String
-    ''' <summary>
-    ''' Byte limits the value to 0 to 255. Converting a larger Integer into it raises an
-    ''' OverflowException when overflow checks are on, which is the VB default.
-    ''' </summary>
     Public inIcomAdrs As Byte
     Public stHostAdrs As String
     Public stHostPort As String
@@ -63,18 +51,11 @@ Partial Public Class CTR
     Public stListFileName As String = ""
     Public stLogFileName As String
     Public stDXLogFileName As String
-    ''' <summary>
-    ''' All three are Integer and start at 0, so a 0 maximum is what an unset value looks like.
-    ''' </summary>
     Public inHistoryTimer As Integer
     Public inUnsquelched As Integer
 
     Public stRootPath, stDefaultName, stDefaultNote, stLastLogPower As String
     Public newRow As DataRow
-    ''' <summary>
-    ''' Long is 64-bit, so it holds values past Integer's limit of 2,147,483,647. Assigning it to an
-    ''' Integer field can overflow.
-    ''' </summary>
     Public lgScopeCenterFreq As Long
     Public inScrnHeight As Integer
     Private insTimeout As Long
@@ -82,11 +63,6 @@ Partial Public Class CTR
     Private i, p, q, ah, inClkLog, inSetDisplayMode, inHouseKeeping As Boolean
     Private ae, ak As Integer
     Private oldFreq, al, stMYCall As String
-    ''' <summary>
-    ''' Assigning a new control to a WithEvents field detaches the Handles-clause handlers from the
-    ''' old instance and attaches them to the new one. Setting the field to Nothing stops those
-    ''' events.
-    ''' </summary>
     Friend WithEvents btnCtrlLog As System.Windows.Forms.Button
     Friend WithEvents chkBandSpread As System.Windows.Forms.CheckBox
     Friend WithEvents btnCtrlEdit As System.Windows.Forms.Button
@@ -382,10 +358,6 @@ Partial Public Class CTR
     Friend WithEvents chkDXClstrScan4DX As System.Windows.Forms.CheckBox
     Friend WithEvents btnDXClstrClr As System.Windows.Forms.Button
     Friend WithEvents txtDXClstrTxData As System.Windows.Forms.TextBox
-    ''' <summary>
-    ''' The Windows CE soft input panel. Showing it takes screen area, so controls near the bottom
-    ''' of the form can be covered while it is enabled.
-    ''' </summary>
     Friend WithEvents inpPanel As Microsoft.WindowsCE.Forms.InputPanel
     Friend WithEvents cboKeySideTone As System.Windows.Forms.ComboBox
     Friend WithEvents tabEditLogContest As System.Windows.Forms.TabPage
@@ -398,10 +370,6 @@ Partial Public Class CTR
     Friend WithEvents btnDXFilterOk As System.Windows.Forms.Button
     Friend WithEvents lblListName As System.Windows.Forms.Label
     Friend WithEvents Label42 As System.Windows.Forms.Label
-    ''' <summary>
-    ''' Windows.Forms timers raise Tick on the UI thread. A tick handler can touch controls
-    ''' directly, but any long blocking work in it also freezes the form.
-    ''' </summary>
     Friend WithEvents tmrHouseKeeping As System.Windows.Forms.Timer
     Friend WithEvents cboKeyMode As System.Windows.Forms.ComboBox
     Friend WithEvents grdList As System.Windows.Forms.DataGrid
@@ -539,10 +507,6 @@ Partial Public Class CTR
     Friend WithEvents grdCol3 As System.Windows.Forms.DataGridTextBoxColumn
     Friend WithEvents grdCol4 As System.Windows.Forms.DataGridTextBoxColumn
     Friend WithEvents MenuItem12 As System.Windows.Forms.MenuItem
-    ''' <summary>
-    ''' The file dialogs return their chosen path only when ShowDialog reports OK. A cancelled
-    ''' dialog leaves the path to be ignored.
-    ''' </summary>
     Friend WithEvents openFileDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents saveFileDialog As System.Windows.Forms.SaveFileDialog
     Friend WithEvents mnuScanOptions As System.Windows.Forms.MenuItem
@@ -554,10 +518,6 @@ Partial Public Class CTR
     Friend WithEvents mnuSMtrHold As System.Windows.Forms.MenuItem
     Friend WithEvents mnuDXClstrDelTxData As System.Windows.Forms.MenuItem
 
-    ''' <summary>
-    ''' A ContextMenu is shown only on demand or through a control's ContextMenu property, unlike
-    ''' the MenuItems of mainMnu1.
-    ''' </summary>
     Friend WithEvents mnuTxData As System.Windows.Forms.ContextMenu
     Friend WithEvents mnuDXClstrAdrs As System.Windows.Forms.ContextMenu
     Friend WithEvents mnuSMtrPause As System.Windows.Forms.MenuItem
@@ -598,10 +558,7 @@ Partial Public Class CTR
     Friend WithEvents mnu9600 As System.Windows.Forms.MenuItem
 
     ''' <summary>
-    ''' Declared with an empty body because the DllImport attribute routes each call to the native
-    ''' function in coredll.dll. The system time it fills in is UTC, not local time. SYSTEMTIME is
-    ''' passed ByRef because the native call needs a pointer to the structure so it can write the
-    ''' fields in place.
+    ''' The system time it fills in is UTC, not local time.
     ''' </summary>
     <System.Runtime.InteropServices.DllImport("coredll.dll")> Public Shared Sub GetSystemTime(ByRef lpSystemTime As SYSTEMTIME)
     End Sub 'GetSystemTime
