@@ -5,10 +5,6 @@ Partial Public Class CTR
     Inherits System.Windows.Forms.Form
 
     Dim stVersion As String = "2.40.04"
-    ''' <summary>
-    ''' These are untyped ArrayLists, so every entry comes back as Object and must be converted back
-    ''' to its own type when read.
-    ''' </summary>
     Dim bandLow As ArrayList = New ArrayList
     Dim bandSpan As ArrayList = New ArrayList
     Dim vfoFreqA As ArrayList = New ArrayList
@@ -95,21 +91,12 @@ Partial Public Class CTR
     Dim stKeyCQ2 As String = " "
     Dim stKeyRpt As String = " "
 
-    ''' <summary>
-    ''' Application.Run blocks until this form closes, so any statement placed after it would run
-    ''' only at program exit.
-    ''' </summary>
     Public Shared Sub Main()
         Application.Run(New CTR)
     End Sub
 
 #Region " Windows Form Designer generated code "
 
-    ''' <summary>
-    ''' Field initialisers above, including the SerialNET port object and the empty lists and
-    ''' tables, run right after MyBase.New and before InitializeComponent, so they already exist
-    ''' when the designer code runs.
-    ''' </summary>
     Public Sub New()
         MyBase.New()
 

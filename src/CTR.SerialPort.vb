@@ -11,9 +11,6 @@ Imports System.Threading.Timer
 Partial Public Class CTR
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' WithEvents means handlers declared with Handles follow whichever port this field holds.
-    ''' </summary>
     Public WithEvents SerialPort As SerialNET.Port = New SerialNET.Port
 
 End Class
