@@ -13,8 +13,8 @@ Partial Public Class CTR
         Public Const WM_HOTKEY As Integer = &H312
         Dim temp As CTR
 
-        Public Sub New(ByVal temp As CTR)
-            Me.temp = temp
+        Public Sub New(ByVal frmCTR As CTR)
+            Me.temp = frmCTR
         End Sub
 
         Protected Overrides Sub WndProc(ByRef msg As Microsoft.WindowsCE.Forms.Message)
