@@ -4,11 +4,6 @@ Option Explicit On
 Partial Public Class CTR
 	Inherits System.Windows.Forms.Form
 	
-	'Radio Declarations
-
-	' winKey decoding
-	'winkey decoding
-
 	'---------------------------------------------------------
 	' OnRead event
 	'---------------------------------------------------------
@@ -117,43 +112,43 @@ Partial Public Class CTR
 	End Sub
 	
 	Private Sub DecodeWinKey(ByVal sender As Object, ByVal e As System.EventArgs) 'winkey decoding
-		Dim btTempData As Integer
+		Dim inRxByte As Integer
 		Dim stTempData2 As String
 		Dim pin5 As Boolean
-		Dim stTempData As String
-		Dim inTemp As Integer
+		Dim stKeyRx As String
+		Dim inPos As Integer
 		
 		' The buffer is taken and cleared first, so the next read starts empty.
-		stTempData = stRxBuff
+		stKeyRx = stRxBuff
 		stRxBuff = ""
 		
-		If Len(stTempData) = 0 Then
+		If Len(stKeyRx) = 0 Then
 			'no data
         ElseIf Not chkKeyOnLine.Checked Then
             'decoding is handled directly by PC with key source
             boKeyXOff = False
         Else
             If Not boKeyOpen Then
-                If Mid(stTempData, 1, 1) = Chr(0) And Len(stTempData) > 3 Then
+                If Mid(stKeyRx, 1, 1) = Chr(0) And Len(stKeyRx) > 3 Then
                     ' Until boKeyOpen is set, only a reply of four or more bytes that starts with
                     ' Chr(0) and has 7 as its second byte is read. Its fourth character is the
                     ' speed.
-                    Select Case Asc(Mid(stTempData, 2, 1))
+                    Select Case Asc(Mid(stKeyRx, 2, 1))
                         Case 7
                             'possible speed pot echo
-                            cboKeyWPM.Text = Convert.ToString(Asc(Mid(stTempData, 4, 1)))
+                            cboKeyWPM.Text = Convert.ToString(Asc(Mid(stKeyRx, 4, 1)))
                     End Select
                 End If
             Else
                 'decode speed, xoff , txCharEcho, Tuning,
-                For inTemp = 1 To stTempData.Length
-                    btTempData = Asc(Mid(stTempData, inTemp, 1))
+                For inPos = 1 To stKeyRx.Length
+                    inRxByte = Asc(Mid(stKeyRx, inPos, 1))
                     ' Bytes above 127 are keyer status or speed. With bit 64 set: bit 8 means
                     ' tune, bit 4 or 16 means busy, bit 2 means paddle, and bit 1 means XOFF.
-                    If btTempData > 127 Then 'speed info
-                        If btTempData And 64 Then 'tune info
+                    If inRxByte > 127 Then 'speed info
+                        If inRxByte And 64 Then 'tune info
                             With btnKeyTune
-                                If btTempData And 8 Then
+                                If inRxByte And 8 Then
                                     .Text = "TUNE"
                                     .BackColor = Color.Red
                                     .ForeColor = Color.White
@@ -167,7 +162,7 @@ Partial Public Class CTR
                             With lblKeyBusy
                                 ' + binds tighter than And, so this tests mask 20, meaning bit 4
                                 ' or bit 16.
-                                If btTempData And 4 + 16 Then
+                                If inRxByte And 4 + 16 Then
                                     .Visible = True
                                 Else
                                     .Visible = False
@@ -175,14 +170,14 @@ Partial Public Class CTR
                             End With
 
                             With lblKeyPdl
-                                If btTempData And 2 Then
+                                If inRxByte And 2 Then
                                     .Visible = True
                                 Else
                                     .Visible = False
                                 End If
                             End With
 
-                            If btTempData And 1 Then
+                            If inRxByte And 1 Then
                                 boKeyXOff = True
                             Else
                                 boKeyXOff = False
@@ -190,10 +185,10 @@ Partial Public Class CTR
                         Else 'speed byte
                             ' The speed is the low six bits plus 5. For example, byte 143 gives 15
                             ' + 5 = 20 WPM.
-                            cboKeyWPM.Text = Convert.ToString((btTempData And 63) + 5)
+                            cboKeyWPM.Text = Convert.ToString((inRxByte And 63) + 5)
                         End If
-                    ElseIf btTempData > 31 Then 'printable characters
-                        txtKeyTx.Text = txtKeyTx.Text & Chr(btTempData)
+                    ElseIf inRxByte > 31 Then 'printable characters
+                        txtKeyTx.Text = txtKeyTx.Text & Chr(inRxByte)
                         ' Only the last 32 sent characters are kept.
                         While txtKeyTx.Text.Length > 32
                             'limit to last 32 characters
@@ -203,7 +198,7 @@ Partial Public Class CTR
                         ' The caret is moved to the end so the newest characters stay in view.
                         txtKeyTx.SelectionStart = txtKeyTx.TextLength
                     End If
-                Next inTemp
+                Next inPos
 
             End If
         End If       'winkey decoding
