@@ -8,7 +8,7 @@ Partial Public Class CTR
     ''' cleared on every exit path.
     ''' </summary>
     Private Sub DecodeRxData1()
-        Dim stFreq, stRxBuff1, stRxByte As String
+        Dim stSMtr, stRxBuff1, stRxByte As String
         Dim inL, inOpModeIntermediate As Integer
 
         ' Work on a copy so the routine always reads one consistent reply.
@@ -89,7 +89,7 @@ Partial Public Class CTR
                                             ' S9+ scale or colours, and inStatus keeps the raw
                                             ' byte for the squelch test.
                                             prgSMtr.Value = inStatus
-                                            stFreq = System.Convert.ToString(inStatus)
+                                            stSMtr = System.Convert.ToString(inStatus)
                                             GoTo showSMtr
                                         Catch
                                             GoTo exsub
@@ -372,19 +372,19 @@ Partial Public Class CTR
                     ' over S9. Any other value hides the label and also skips the scope update.
                     Select Case prgSMtr.Value
                         Case 0 To 9
-                            stFreq = System.Convert.ToString(prgSMtr.Value)
+                            stSMtr = System.Convert.ToString(prgSMtr.Value)
                         Case 10
-                            stFreq = "9+10"
+                            stSMtr = "9+10"
                         Case 11
-                            stFreq = "9+20"
+                            stSMtr = "9+20"
                         Case 12
-                            stFreq = "9+30"
+                            stSMtr = "9+30"
                         Case 13
-                            stFreq = "9+40"
+                            stSMtr = "9+40"
                         Case 14
-                            stFreq = "9+50"
+                            stSMtr = "9+50"
                         Case 15
-                            stFreq = "9+60"
+                            stSMtr = "9+60"
                         Case Else
                             lblSMtr.Visible = False
                             GoTo checkScan
@@ -399,23 +399,23 @@ Partial Public Class CTR
                     End If
 showSMtr:
                     lblSMtr.Visible = True
-                    lblSMtr.Text = "S" & stFreq
+                    lblSMtr.Text = "S" & stSMtr
 
                     'autoscope
                     If inScanning <> 0 And cboScanType.SelectedIndex = inScanScope Then
                         Try
-                            Dim inSStrength As Integer
+                            Dim inScopeSpan As Integer
                             ' The number of scope cells written depends on the resolution slider.
                             ' Zoomed ("z"), index 2 gives 2*4+1 = 9. Otherwise index 2 gives 3.
                             If btnZoom.Text = "z" Then
-                                inSStrength = (cboSliderRes.SelectedIndex * 4) + 1
+                                inScopeSpan = (cboSliderRes.SelectedIndex * 4) + 1
                             Else '(4)
-                                inSStrength = cboSliderRes.SelectedIndex + 1
+                                inScopeSpan = cboSliderRes.SelectedIndex + 1
                             End If
-                            ' The loop is inclusive, so it writes inSStrength + 1 cells starting
+                            ' The loop is inclusive, so it writes inScopeSpan + 1 cells starting
                             ' at inScopeCntr. Cells hold the bar value + 1 (1-16), so 16 is never
                             ' a reading below S9+60.
-                            For inL = inScopeCntr To inScopeCntr + inSStrength
+                            For inL = inScopeCntr To inScopeCntr + inScopeSpan
                                 ' In hold mode ("^") a cell only rises, keeping the peak. A cell
                                 ' still holding the 16 marker takes its left neighbour's value
                                 ' instead.
@@ -436,7 +436,7 @@ showSMtr:
                         End Try
                     End If
 
-' Labels outside 0-15 also reach this point, so the threshold test still sees the raw bar value.
+' Bar values outside 0-15 also reach this point, so the threshold test still sees the raw bar value.
 checkScan:
                     Try 'check for Sm checkmarks for wait-for-scanstop modes
                         If inScanning <> 0 Then
@@ -445,7 +445,7 @@ checkScan:
                             Try
                                 ' Stop takes precedence over pause and hold. The stop itself is
                                 ' applied at exit2.
-                                If Convert.ToInt32(prgSMtr.Value) >= inSMtrThreshold Then
+                                If prgSMtr.Value >= inSMtrThreshold Then
                                     If mnuSMtrStop.Checked Then
                                         boStopScan = True
                                         Save2DXLog("Scan=Off - S-mtr>=" & inSMtrThreshold, False)
