@@ -113,7 +113,7 @@ Partial Public Class CTR
     ''' </summary>
     Private Sub SetBlueBaud()
 
-        Dim stTemp As String
+        Dim stBaudCode As String
         Dim inBlueBaud As Integer
 
         Try
@@ -124,15 +124,15 @@ Partial Public Class CTR
                 Select Case Me.cboBTType.SelectedIndex
                     Case 1 'Bluegiga WT41 
 
-                        ' Only these rates have a setting value; any other leaves stTemp unset.
+                        ' Only these rates have a setting value; any other leaves stBaudCode unset.
                         Select Case inBlueBaud
-                            Case 1200 : stTemp = "5"
-                            Case 2400 : stTemp = "10"
-                            Case 4800 : stTemp = "20"
-                            Case 9600 : stTemp = "39"
-                            Case 19200 : stTemp = "79"
-                            Case 38400 : stTemp = "157"
-                            Case 57600 : stTemp = "236"
+                            Case 1200 : stBaudCode = "5"
+                            Case 2400 : stBaudCode = "10"
+                            Case 4800 : stBaudCode = "20"
+                            Case 9600 : stBaudCode = "39"
+                            Case 19200 : stBaudCode = "79"
+                            Case 38400 : stBaudCode = "157"
+                            Case 57600 : stBaudCode = "236"
                         End Select
 
                         With Me.SerialPort
@@ -141,7 +141,7 @@ Partial Public Class CTR
                             .Write("+++" & Chr(13))
                             .Purge(True, True)
                             DelayTime(300)
-                            .Write("ATSW20," & stTemp & ",0,1,0" & Chr(13))
+                            .Write("ATSW20," & stBaudCode & ",0,1,0" & Chr(13))
                             .Purge(True, True)
                             DelayTime(300)
                             .Write("ATSW24,2,0,0,0" & Chr(13))
@@ -165,14 +165,14 @@ Partial Public Class CTR
 
 
     ''' <summary>
-    ''' flag True shows on-line controls and enables polling; False locks the link choices open
+    ''' boOnLine True shows on-line controls and enables polling; False locks the link choices open
     ''' again and resets scan, meter and tone displays.
     ''' </summary>
-    Private Sub SetCtrlState(ByVal flag As Boolean)
+    Private Sub SetCtrlState(ByVal boOnLine As Boolean)
 
         Try
 
-            If Me.chkKeyOnLine.Checked And flag Then
+            If Me.chkKeyOnLine.Checked And boOnLine Then
                 Me.chkKeyOnLine.BackColor = Color.Red
                 Me.chkKeyOnLine.ForeColor = Color.White
 
@@ -180,9 +180,9 @@ Partial Public Class CTR
                 Me.btnKeyClear.Enabled = True
                 Me.btnKeyTune.Enabled = True
 
-                ' With keying on-line, flag is forced False, so the poll timer stays off and the
+                ' With keying on-line, boOnLine is forced False, so the poll timer stays off and the
                 ' rest of the form shows the off-line layout.
-                flag = False
+                boOnLine = False
             Else
                 Me.chkKeyOnLine.BackColor = Me.Panel1.BackColor
                 Me.chkKeyOnLine.ForeColor = Color.Black
@@ -192,31 +192,31 @@ Partial Public Class CTR
                 Me.btnKeyTune.Enabled = False
             End If
 
-            Me.tmrPoll.Enabled = flag
-            Me.chkOnLine.Checked = flag
+            Me.tmrPoll.Enabled = boOnLine
+            Me.chkOnLine.Checked = boOnLine
 
-            Me.mnuCom.Enabled = Not flag
-            Me.cboRadio.Enabled = Not flag
-            Me.cboModel.Enabled = Not flag
+            Me.mnuCom.Enabled = Not boOnLine
+            Me.cboRadio.Enabled = Not boOnLine
+            Me.cboModel.Enabled = Not boOnLine
 
-            Me.btnVFO.Visible = flag
-            Me.btnAB.Visible = flag
-            Me.btnEditSend2Radio.Visible = flag
-            Me.btnCtrlLog.Visible = flag
-            Me.btnCtrlSave.Visible = flag
-            Me.btnCtrlEdit.Visible = flag
+            Me.btnVFO.Visible = boOnLine
+            Me.btnAB.Visible = boOnLine
+            Me.btnEditSend2Radio.Visible = boOnLine
+            Me.btnCtrlLog.Visible = boOnLine
+            Me.btnCtrlSave.Visible = boOnLine
+            Me.btnCtrlEdit.Visible = boOnLine
 
-            Me.chkDXClstrScan4DX.Enabled = flag
+            Me.chkDXClstrScan4DX.Enabled = boOnLine
 
-            Me.btnLock.Visible = flag
+            Me.btnLock.Visible = boOnLine
 
-            Me.btnBtnBar.Visible = flag
+            Me.btnBtnBar.Visible = boOnLine
 
             With Me
                 ' PTT button appears only when not scanning and a PTT mode is chosen. Split is
                 ' hidden in every case.
                 If Me.inScanning = 0 And (Me.mnuHardwarePTT.Checked Or Me.mnuSoftwarePTT.Checked) Then
-                    Me.btnCtrlPTT.Visible = flag
+                    Me.btnCtrlPTT.Visible = boOnLine
                     Me.btnCtrlSplit.Visible = False
                 Else
                     Me.btnCtrlPTT.Visible = False
@@ -224,7 +224,7 @@ Partial Public Class CTR
                 End If
             End With
 
-            Me.mnuHardwarePTT.Enabled = Not flag
+            Me.mnuHardwarePTT.Enabled = Not boOnLine
 
             Select Case Me.cboRadio.SelectedIndex
                 Case inYaesu
@@ -233,13 +233,13 @@ Partial Public Class CTR
                             ' The 757 never allows software PTT, whatever the link state.
                             Me.mnuSoftwarePTT.Enabled = False
                         Case Else
-                            Me.mnuSoftwarePTT.Enabled = Not flag
+                            Me.mnuSoftwarePTT.Enabled = Not boOnLine
                     End Select
                 Case Else
-                    Me.mnuSoftwarePTT.Enabled = Not flag
+                    Me.mnuSoftwarePTT.Enabled = Not boOnLine
             End Select
 
-            If flag Then
+            If boOnLine Then
                 Me.chkOnLine.BackColor = Color.Red
                 Me.chkOnLine.ForeColor = Color.White
 
@@ -337,8 +337,8 @@ Partial Public Class CTR
             ' Nothing is polled while a reply is awaited or the keypad or list editor is open.
             If Me.chkOnLine.Checked And Not Me.tmrTimeout.Enabled And Not Me.pnlKeyPad.Visible And Not Me.pnlEditList.Visible Then
 
-                Dim dblOffset As Double
-                Dim stH2RFreq As String
+                Dim dblNextFreq As Double
+                Dim stStepFreq As String
                 Dim stScanFreq As String = ""
                 Dim intX As Integer
                 Dim intY As Integer
@@ -460,7 +460,7 @@ LcdScanNext:
                                 Me.cboHistory.SelectedIndex = 0
                             End If
                             ' The first 12 characters of a history entry hold the frequency.
-                            stScanFreq = Mid(Convert.ToString(Me.cboHistory.Text), 1, 12)
+                            stScanFreq = Mid(Me.cboHistory.Text, 1, 12)
                         Case inScanList
 
                             If Me.grdList.CurrentRowIndex < Me.freqList.Rows.Count - 1 Then
@@ -512,27 +512,27 @@ LcdScanNote:
 
                             UnformatFreq(stScanFreq)
 
-                            dblOffset = Convert.ToInt64(stScanFreq)
+                            dblNextFreq = Convert.ToInt64(stScanFreq)
 
                             ' 8333 steps are snapped by the third digit from the end, one hertz up so
                             ' that ...4999 carries to ...5000. Example: 118000000 gives 118008333,
                             ' then 118016666, then 118025000.
                             If Me.inSliderRes = 8333 Then
 
-                                stH2RFreq = Convert.ToString(dblOffset + Convert.ToInt64(Me.inSliderRes) + 1)
-                                If Mid(stH2RFreq, stH2RFreq.Length - 2, 1) = "3" Then
-                                    Mid(stH2RFreq, stH2RFreq.Length - 2, 3) = "333"
-                                ElseIf Mid(stH2RFreq, stH2RFreq.Length - 2, 1) = "6" Then
-                                    Mid(stH2RFreq, stH2RFreq.Length - 2, 3) = "666"
+                                stStepFreq = Convert.ToString(dblNextFreq + Convert.ToInt64(Me.inSliderRes) + 1)
+                                If Mid(stStepFreq, stStepFreq.Length - 2, 1) = "3" Then
+                                    Mid(stStepFreq, stStepFreq.Length - 2, 3) = "333"
+                                ElseIf Mid(stStepFreq, stStepFreq.Length - 2, 1) = "6" Then
+                                    Mid(stStepFreq, stStepFreq.Length - 2, 3) = "666"
                                 Else
-                                    Mid(stH2RFreq, stH2RFreq.Length - 2, 3) = "000"
+                                    Mid(stStepFreq, stStepFreq.Length - 2, 3) = "000"
                                 End If
 
-                                dblOffset = Convert.ToInt64(stH2RFreq)
+                                dblNextFreq = Convert.ToInt64(stStepFreq)
 
                             Else
 
-                                dblOffset = dblOffset + Convert.ToInt64(Me.inSliderRes)
+                                dblNextFreq = dblNextFreq + Convert.ToInt64(Me.inSliderRes)
 
                             End If
 
@@ -542,8 +542,8 @@ LcdScanNote:
                             Dim dblScanEnd As Double = Convert.ToInt64(stScanFreq)
 
                             ' Past the end frequency, the range restarts at txtScanStart.
-                            If dblOffset <= dblScanEnd Then
-                                stScanFreq = Convert.ToString(dblOffset)
+                            If dblNextFreq <= dblScanEnd Then
+                                stScanFreq = Convert.ToString(dblNextFreq)
 
                                 If stScanFreq.Length < 7 Then
                                     stScanFreq = "." & stScanFreq
