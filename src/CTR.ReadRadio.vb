@@ -7,13 +7,6 @@ Imports SerialNET
 Partial Public Class CTR
     Inherits System.Windows.Forms.Form
 
-#Region " Declarations "
-
-    'Radios
-    'Yaesus
-    'Menus
-
-#End Region
 #Region " Reading VFO Status "
 
     Public Sub ReadSMeter()
@@ -118,9 +111,7 @@ Partial Public Class CTR
                         abYaesuCmd(0) = 0 : abYaesuCmd(1) = 0 : abYaesuCmd(2) = 0 : abYaesuCmd(3) = 0 : abYaesuCmd(4) = 16
                         TxMsg(abYaesuCmd)
                     Case inYaesu817, inYaesu847, inYaesu857, inYaesu897
-                        Dim inModel As Integer
-                        inModel = cboModel.SelectedIndex
-                        Select Case inModel
+                        Select Case cboModel.SelectedIndex
                             Case inYaesu847
                                 ' Only the 847 changes the last byte by VFO choice; with no VFO
                                 ' selected, the default value 3 is kept.
