@@ -17,7 +17,7 @@ Partial Public Class CTR
     ''' </summary>
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim stMachineName As String
+        Dim stExePath As String
 
         Dim serialLicense As SerialNET.License = New SerialNET.License
 
@@ -27,8 +27,8 @@ Partial Public Class CTR
 
         ' stRootPath is the folder of the running assembly with a trailing "\", so callers can
         ' append a file name directly.
-        stMachineName = New Uri(Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath
-        stRootPath = System.IO.Path.GetDirectoryName(stMachineName) & "\"
+        stExePath = New Uri(Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath
+        stRootPath = System.IO.Path.GetDirectoryName(stExePath) & "\"
 
         Dim colM As New DataGridTextBoxColumn
         Dim colName As New DataGridTextBoxColumn
