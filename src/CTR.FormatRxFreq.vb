@@ -18,10 +18,10 @@ Partial Public Class CTR
 	''' It stores frequency and mode for the active VFO and band, and sets the mode and FM controls.
 	''' Replies of unexpected length exit at FormatRxFreqDone with the display unchanged.
 	''' </summary>
-	Sub FormatRxFreq(ByVal tempFreq As String)
+	Sub FormatRxFreq(ByVal stReply As String)
 		Dim NewFreq As String
-		Dim tempBand As Long
-		Dim tmpS As String
+		Dim lgFreq As Long
+		Dim stLeadChar As String
 		Dim lastFreq As String
 		Dim LastMode As String
 		Dim strData1 As String
@@ -30,7 +30,6 @@ Partial Public Class CTR
 		Dim strData4 As String
 		Dim strMode As String
 		Dim inYaesuByte As Integer
-		Dim inMorseIndex As Integer = 0
 		Dim tempFreq1 As Single
 		Dim tempMemName As String
 		Dim inMyIndex As Integer
@@ -42,36 +41,36 @@ Partial Public Class CTR
 
 		Select Case cboRadio.SelectedIndex
 			Case inYaesu
-				' tmpS is the leading char of the common format. It is blank for the 757 and
+				' stLeadChar is the leading char of the common format. It is blank for the 757 and
 				' 817-family replies.
-				tmpS = " "
+				stLeadChar = " "
 				Select Case cboModel.SelectedIndex
 					Case inYaesu100
 						' Replies of any other length fall through to the common path and are
 						' rejected there.
-						If tempFreq.Length = 64 Then
-							strData1 = Mid(tempFreq, 3, 2)
-							strData2 = Mid(tempFreq, 5, 2)
-							strData3 = Mid(tempFreq, 7, 2)
-							strData4 = Mid(tempFreq, 9, 2)
-							strMode = Mid(tempFreq, 12, 1)
+						If stReply.Length = 64 Then
+							strData1 = Mid(stReply, 3, 2)
+							strData2 = Mid(stReply, 5, 2)
+							strData3 = Mid(stReply, 7, 2)
+							strData4 = Mid(stReply, 9, 2)
+							strMode = Mid(stReply, 12, 1)
 							inMyIndex = CType("&h" & strData1, Integer)
-							tempBand = inMyIndex * 16777216
+							lgFreq = inMyIndex * 16777216
 
 							inMyIndex = CType("&h" & strData2, Integer)
-							tempBand += inMyIndex * 65536
+							lgFreq += inMyIndex * 65536
 
 							inMyIndex = CType("&h" & strData3, Integer)
-							tempBand += inMyIndex * 256
+							lgFreq += inMyIndex * 256
 
 							inMyIndex = CType("&h" & strData4, Integer)
-							tempBand += inMyIndex
+							lgFreq += inMyIndex
 							' Four bytes, most significant first. For example, 00 01 86 A0 =
 							' 100000, and dividing by 0.8 gives 125000. CInt rounds halves to
 							' even.
-							tempBand = CInt(tempBand / 0.8)
+							lgFreq = CInt(lgFreq / 0.8)
 
-							NewFreq = CType(tempBand, String)
+							NewFreq = CType(lgFreq, String)
 							FormatFreq(NewFreq)
 
 							Save2DXLog("DATA=" & strData1 & " " & strData2 & " " & strData3 & " " & strData4 & " Mode=" & strMode, False)
@@ -80,28 +79,28 @@ Partial Public Class CTR
 							GoTo ValidateNewFreq
 						End If
 					Case inYaesu757
-						If tempFreq.Length = 150 Then
+						If stReply.Length = 150 Then
 							' Bytes are taken in reverse order, so the most significant pair is at
 							' char 17.
-							strData1 = Mid(tempFreq, 17, 2)
-							strData2 = Mid(tempFreq, 15, 2)
-							strData3 = Mid(tempFreq, 13, 2)
-							strData4 = Mid(tempFreq, 11, 2)
-							strMode = Mid(tempFreq, 20, 1)
+							strData1 = Mid(stReply, 17, 2)
+							strData2 = Mid(stReply, 15, 2)
+							strData3 = Mid(stReply, 13, 2)
+							strData4 = Mid(stReply, 11, 2)
+							strMode = Mid(stReply, 20, 1)
 							lblNarrow.Visible = False
 						Else
 							GoTo FormatRxFreqDone
 						End If
 					Case inYaesu817, inYaesu847, inYaesu857, inYaesu897
-						If tempFreq.Length = 10 Then
-							strData1 = Mid(tempFreq, 1, 2)
-							strData2 = Mid(tempFreq, 3, 2)
-							strData3 = Mid(tempFreq, 5, 2)
-							strData4 = Mid(tempFreq, 7, 2)
-							strMode = Mid(tempFreq, 10, 1)
+						If stReply.Length = 10 Then
+							strData1 = Mid(stReply, 1, 2)
+							strData2 = Mid(stReply, 3, 2)
+							strData3 = Mid(stReply, 5, 2)
+							strData4 = Mid(stReply, 7, 2)
+							strMode = Mid(stReply, 10, 1)
 							' An "8" at char 9 flags narrow. The inYaesu847 branch below turns
 							' this into an "n" suffix on the mode.
-							If Mid(tempFreq, 9, 1) = "8" Then
+							If Mid(stReply, 9, 1) = "8" Then
 								lblNarrow.Visible = True
 							Else
 								lblNarrow.Visible = False
@@ -110,11 +109,11 @@ Partial Public Class CTR
 							GoTo FormatRxFreqDone
 						End If
 					Case inYaesu890
-						If tempFreq.Length = 36 Then
-							strData1 = Mid(tempFreq, 3, 2)
-							strData2 = Mid(tempFreq, 5, 2)
-							strData3 = Mid(tempFreq, 7, 2)
-							strData4 = Mid(tempFreq, 15, 2)
+						If stReply.Length = 36 Then
+							strData1 = Mid(stReply, 3, 2)
+							strData2 = Mid(stReply, 5, 2)
+							strData3 = Mid(stReply, 7, 2)
+							strData4 = Mid(stReply, 15, 2)
 							Try
 								' cboTone shows the tone byte one past its value. A value beyond
 								' the list is ignored.
@@ -123,23 +122,23 @@ Partial Public Class CTR
 							End Try
 							' strData4 is reused here. The byte at char 17 later supplies the
 							' narrow bits for CW and AM.
-							strData4 = Mid(tempFreq, 17, 2)	'tone
-							strMode = Mid(tempFreq, 14, 1)
+							strData4 = Mid(stReply, 17, 2)
+							strMode = Mid(stReply, 14, 1)
 							lblNarrow.Visible = False
 
 							inMyIndex = CType("&h" & strData1, Integer)
-							tempBand = inMyIndex * 65536
+							lgFreq = inMyIndex * 65536
 
 							inMyIndex = CType("&h" & strData2, Integer)
-							tempBand += inMyIndex * 256
+							lgFreq += inMyIndex * 256
 
 							inMyIndex = CType("&h" & strData3, Integer)
-							tempBand += inMyIndex
+							lgFreq += inMyIndex
 							' Three bytes, most significant first, multiplied by 10. For example,
 							' 01 86 A0 = 100000 gives 1000000.
-							tempBand = tempBand * 10
+							lgFreq = lgFreq * 10
 
-							NewFreq = CType(tempBand, String)
+							NewFreq = CType(lgFreq, String)
 							FormatFreq(NewFreq)
 
 							Save2DXLog("DATA=" & strData1 & " " & strData2 & " " & strData3 & " Tone=" & strData4 & " Mode=" & strMode, False)
@@ -150,28 +149,28 @@ Partial Public Class CTR
 							GoTo FormatRxFreqDone
 						End If
 					Case inYaesu1000
-						If tempFreq.Length = 64 Then
-							strData1 = Mid(tempFreq, 3, 2)
-							strData2 = Mid(tempFreq, 5, 2)
-							strData3 = Mid(tempFreq, 7, 2)
-							strData4 = Mid(tempFreq, 9, 2)
-							strMode = Mid(tempFreq, 15, 2)	'DEVIATION
+						If stReply.Length = 64 Then
+							strData1 = Mid(stReply, 3, 2)
+							strData2 = Mid(stReply, 5, 2)
+							strData3 = Mid(stReply, 7, 2)
+							strData4 = Mid(stReply, 9, 2)
+							strMode = Mid(stReply, 15, 2)	'DEVIATION
 							inMyIndex = CType("&h" & strData1, Integer)
-							tempBand = inMyIndex * 16777216
+							lgFreq = inMyIndex * 16777216
 
 							inMyIndex = CType("&h" & strData2, Integer)
-							tempBand += inMyIndex * 65536
+							lgFreq += inMyIndex * 65536
 
 							inMyIndex = CType("&h" & strData3, Integer)
-							tempBand += inMyIndex * 256
+							lgFreq += inMyIndex * 256
 
 							inMyIndex = CType("&h" & strData4, Integer)
-							tempBand += inMyIndex
+							lgFreq += inMyIndex
 							' Same decode as above, but divided by 1.6. For example, 100000 gives
 							' 62500.
-							tempBand = CInt(tempBand / 1.6)
+							lgFreq = CInt(lgFreq / 1.6)
 
-							NewFreq = CType(tempBand, String)
+							NewFreq = CType(lgFreq, String)
 							FormatFreq(NewFreq)
 
 							Save2DXLog("DATA=" & strData1 & " " & strData2 & " " & strData3 & " " & strData4 & " Mode=" & strMode, False)
@@ -179,23 +178,23 @@ Partial Public Class CTR
 							Save2DXLog(" ", False)
 							GoTo ValidateNewFreq
 						Else
-							Save2DXLog(">>BAD RX: LEN=" & tempFreq.Length, False)
+							Save2DXLog(">>BAD RX: LEN=" & stReply.Length, False)
 							GoTo FormatRxFreqDone
 						End If
 				End Select
 			Case inKen, inElecraft
-				If tempFreq.Length > 13 Then
-					tmpS = Mid(tempFreq, 4, 1)
+				If stReply.Length > 13 Then
+					stLeadChar = Mid(stReply, 4, 1)
 					' A leading "0" digit is shown as a blank.
-					If tmpS = "0" Then tmpS = " "
-					strData1 = Mid(tempFreq, 5, 2)	'kHz
-					strData2 = Mid(tempFreq, 7, 2)	'kHz
-					strData3 = Mid(tempFreq, 9, 2)	'Hz
-					strData4 = Mid(tempFreq, 11, 3)
+					If stLeadChar = "0" Then stLeadChar = " "
+					strData1 = Mid(stReply, 5, 2)	'100-MHz & 10-MHz digits
+					strData2 = Mid(stReply, 7, 2)	'1-MHz & 100-kHz digits
+					strData3 = Mid(stReply, 9, 2)	'10-kHz & 1-kHz digits
+					strData4 = Mid(stReply, 11, 3)
 					' Only a 38-char reply carries the mode, at char 30. Shorter replies leave the
 					' stored and shown mode unchanged.
-					If tempFreq.Length = 38 Then
-						strMode = Mid(tempFreq, 30, 1)
+					If stReply.Length = 38 Then
+						strMode = Mid(stReply, 30, 1)
 					Else
 						strMode = ""
 					End If
@@ -205,12 +204,12 @@ Partial Public Class CTR
 
 			Case inIcom
 				'Get Mode
-				tempMemName = Mid(tempFreq, 5, 1)
+				tempMemName = Mid(stReply, 5, 1)
 				' Char 5 distinguishes a mode reply (Chr(4)) from a frequency reply (Chr(3)).
 				If tempMemName = Chr(4) Then
 					'Mode
-					If tempFreq.Length = 7 Or tempFreq.Length = 8 Then
-						strMode = Hex(Asc(Mid(tempFreq, 6, 1)))
+					If stReply.Length = 7 Or stReply.Length = 8 Then
+						strMode = Hex(Asc(Mid(stReply, 6, 1)))
 					Else
 						GoTo FormatRxFreqDone
 					End If
@@ -227,12 +226,12 @@ Partial Public Class CTR
 					' memory matching and frequency storage.
 					GoTo SkipDecodeFreq
 				ElseIf tempMemName = Chr(3) Then
-					If tempFreq.Length > 9 Then
-						If tempFreq.Length = 10 Then
-							'no tens-of-mhz digit
+					If stReply.Length > 9 Then
+						If stReply.Length = 10 Then
+							'no 1-GHz & 100-MHz byte
 							strData1 = "  "
 						Else
-							strData1 = Hex(Asc(Mid(tempFreq, 10 + inMorseIndex, 1)))	'Tens of MHz
+							strData1 = Hex(Asc(Mid(stReply, 10, 1)))	'1-GHz & 100-MHz digits
 							If Len(strData1) < 2 Then
 								If strData1 = "0" Then
 									strData1 = "  "
@@ -241,7 +240,7 @@ Partial Public Class CTR
 								End If
 							End If
 						End If
-						strData2 = Hex(Asc(Mid(tempFreq, 9 + inMorseIndex, 1)))	'Units of MHZ
+						strData2 = Hex(Asc(Mid(stReply, 9, 1)))	'10-MHz & 1-MHz digits
 						If Len(strData2) < 2 Then
 							If Trim(strData1) = "" Then
 								strData2 = " " & strData2
@@ -249,11 +248,11 @@ Partial Public Class CTR
 								strData2 = "0" & strData2
 							End If
 						End If
-						strData3 = Hex(Asc(Mid(tempFreq, 8 + inMorseIndex, 1)))	'10-kHz & 100-kHz digits
+						strData3 = Hex(Asc(Mid(stReply, 8, 1)))	'10-kHz & 100-kHz digits
 						If Len(strData3) < 2 Then strData3 = "0" & strData3
-						strData4 = Hex(Asc(Mid(tempFreq, 7 + inMorseIndex, 1)))	'1-kHz & 10-kHz digits
+						strData4 = Hex(Asc(Mid(stReply, 7, 1)))	'1-kHz & 100-Hz digits
 						If Len(strData4) < 2 Then strData4 = "0" & strData4
-						strMode = Hex(Asc(Mid(tempFreq, 6 + inMorseIndex, 1)))	'100-Hz & 1-kHz digits
+						strMode = Hex(Asc(Mid(stReply, 6, 1)))	'10-Hz & 1-Hz digits
 						' Frequency replies pad strMode to two digits, so they never match the
 						' single-digit Icom mode cases below and leave the mode unchanged. Mode
 						' replies keep strMode unpadded so that they do match.
@@ -278,9 +277,9 @@ Partial Public Class CTR
 		ElseIf Mid(strData1, 1, 1) = "0" Then
 			Mid(strData1, 1, 1) = " "
 		End If
-		' For example, if chars 4-13 are "0014250000", tmpS is " " and the fields are "01", "42",
+		' For example, if chars 4-13 are "0014250000", stLeadChar is " " and the fields are "01", "42",
 		' "50" and "000", giving "  14.250.000".
-		NewFreq = tmpS & strData1 & Mid(strData2, 1, 1) & "." & Mid(strData2, 2, 1) & strData3 & "." & strData4
+		NewFreq = stLeadChar & strData1 & Mid(strData2, 1, 1) & "." & Mid(strData2, 2, 1) & strData3 & "." & strData4
 
 		Try
 			' Rejects any result whose first six chars are not a number, including replies that
