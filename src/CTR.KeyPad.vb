@@ -77,55 +77,54 @@ Partial Public Class CTR
 
 
     Private Sub btnBack_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBack.Click
-        ' Errors from any line are skipped and the method carries on with the next line.
         On Error Resume Next
 
-        Dim str1 As String = txtFreqInput.Text
+        Dim stText As String = txtFreqInput.Text
         Dim pre As String
         Dim post As String
 
-        Dim ss As Integer = txtFreqInput.SelectionStart
-        Dim ls As Integer = txtFreqInput.SelectionLength
+        Dim selStart As Integer = txtFreqInput.SelectionStart
+        Dim selLen As Integer = txtFreqInput.SelectionLength
 
         ' Backspace with the caret at the start and nothing selected deletes nothing, so the text
         ' stays as it is.
-        If ss = 0 And ls = 0 Then
-            pre = str1
+        If selStart = 0 And selLen = 0 Then
+            pre = stText
             post = ""
-        ElseIf ss = 0 Then
+        ElseIf selStart = 0 Then
             pre = ""
 
-            If ls < Len(str1) Then
-                post = Mid(str1, ls + 1, Len(str1))
+            If selLen < Len(stText) Then
+                post = Mid(stText, selLen + 1, Len(stText))
             Else
                 post = ""
             End If
 
-        ElseIf ss > 0 And ss < (Len(str1)) Then
-            If ls > 0 Then
+        ElseIf selStart > 0 And selStart < (Len(stText)) Then
+            If selLen > 0 Then
                 ' With a selection, only the selected characters go and the text before it is kept
                 ' whole.
-                pre = Mid(str1, 1, ss)
-                post = Mid(str1, ss + ls + 1, Len(str1))
+                pre = Mid(stText, 1, selStart)
+                post = Mid(stText, selStart + selLen + 1, Len(stText))
             Else
                 ' With no selection, the character just before the caret goes. For example, "14.5"
                 ' with the caret at 2 becomes "1.5".
-                pre = Mid(str1, 1, ss - 1)
-                post = Mid(str1, ss + 1, Len(str1))
+                pre = Mid(stText, 1, selStart - 1)
+                post = Mid(stText, selStart + 1, Len(stText))
             End If
 
         Else
             ' A caret at the end of the text drops the last character.
-            pre = Mid(str1, 1, Len(str1) - 1)
+            pre = Mid(stText, 1, Len(stText) - 1)
             post = ""
         End If
 
         txtFreqInput.Text = pre & post
 
-        If ls > 0 Then
-            txtFreqInput.SelectionStart = ss
+        If selLen > 0 Then
+            txtFreqInput.SelectionStart = selStart
         Else
-            txtFreqInput.SelectionStart = ss - 1
+            txtFreqInput.SelectionStart = selStart - 1
         End If
 
         txtFreqInput.SelectionLength = 0
@@ -140,7 +139,6 @@ Partial Public Class CTR
     End Sub
 
     Public Sub InsertChr(ByVal chr As String)
-        ' Errors from any line are skipped and the method carries on with the next line.
         On Error Resume Next
 
         Dim str As String = txtFreqInput.Text
