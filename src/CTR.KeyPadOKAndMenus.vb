@@ -165,10 +165,10 @@ bail:
                 End If
 
             Case "LOGEDITSTX"          ' User edit log STX
-                txtLogEditSTX.Text = Convert.ToString(newParam)
+                txtLogEditSTX.Text = newParam
 
             Case "LOGEDITSRX"          ' User edit log SRX
-                txtLogEditSRX.Text = Convert.ToString(newParam)
+                txtLogEditSRX.Text = newParam
 
             Case "MNUSMTRTHRESHOLD"         ' User changed S Meter Threshold
                 If newParam <> "" Then
@@ -183,8 +183,9 @@ bail:
                     End If
                     inSMtrThreshold = bloc
                     mnuSMtrSet.Text = "S-Mtr>=" & CStr(inSMtrThreshold)
-                    ' Only scan types 4, 5 and 6 show the threshold in the scan menu and note;
-                    ' other types update just the threshold menu item.
+                    ' Only the S-meter stop actions (inScanType 4 pause, 5 hold, 6 stop) show the
+                    ' threshold in the scan menu and note; other actions update just the threshold
+                    ' menu item.
                     Select Case inScanType
                         Case 4
                             mnuSMtr.Text = "Pause on S-Mtr>=" & CStr(inSMtrThreshold)
@@ -260,12 +261,12 @@ turnOffTone:                btnBarTone(Convert.ToInt32(Mid(txtKeyPadReturnType.T
         'do numeric entries
         Dim unfreq As String
         ' Keeps only the digits 0 to 9, so "14.074.00" becomes "1407400".
-        Dim ss As String
+        Dim stChr As String
         Dim i As Integer
         For i = 1 To freq.Length
-            ss = Mid(freq, i, 1)
-            If ss = "0" OrElse ss = "1" OrElse ss = "2" OrElse ss = "3" OrElse ss = "4" OrElse ss = "5" OrElse _
-                ss = "6" OrElse ss = "7" OrElse ss = "8" OrElse ss = "9" Then
+            stChr = Mid(freq, i, 1)
+            If stChr = "0" OrElse stChr = "1" OrElse stChr = "2" OrElse stChr = "3" OrElse stChr = "4" OrElse stChr = "5" OrElse _
+                stChr = "6" OrElse stChr = "7" OrElse stChr = "8" OrElse stChr = "9" Then
                 unfreq = unfreq & Mid(freq, i, 1)
             End If
         Next i
