@@ -51,8 +51,7 @@ Partial Public Class CTR
                     UnformatFreq(strFreq)
                     dblBandBase = Convert.ToDouble(strFreq)
                     ' In bandspread the slider is centred on the base frequency held in
-                    ' chkBandSpread.Text. With Maximum 1000 the offset runs from -500 to +500, and
-                    ' \ is integer division.
+                    ' chkBandSpread.Text. With Maximum 1000 the offset runs from -500 to +500.
                     dblFreq = hscCoarse.Value - hscCoarse.Maximum \ 2
                 End If
                 'Build frequency string
@@ -115,11 +114,11 @@ Partial Public Class CTR
         'Check lower bound of band
         lngFreqBase = Convert.ToInt64(bandLow.Item(cboBand.SelectedIndex))
         'Check upper bound of band
-        Dim lngFreqSpan As Long = Convert.ToInt64(bandLow.Item(cboBand.SelectedIndex)) _
+        Dim lngFreqMax As Long = Convert.ToInt64(bandLow.Item(cboBand.SelectedIndex)) _
                                   + Convert.ToInt64(bandSpan.Item(cboBand.SelectedIndex))
         'Compare
         If lngFreq < lngFreqBase _
-           Or lngFreq > lngFreqSpan Then Exit Sub
+           Or lngFreq > lngFreqMax Then Exit Sub
         'Format string
         strFreq = Convert.ToString(lngFreq)
         ' Regroups the digits by count: 7100000 becomes "7.100.000" and 12345 becomes "0.012.345".
@@ -238,7 +237,7 @@ Partial Public Class CTR
         End If
 
         'Pad with trailing "0"s
-        freq = CStr(strFreqx.PadRight(12, "0"c))
+        freq = strFreqx.PadRight(12, "0"c)
     End Sub
 #End Region
 
@@ -248,12 +247,11 @@ Partial Public Class CTR
     ''' mode is "FM", cboToneType.ValueMember is empty and no send is already running.
     ''' </summary>
     Private Sub TxTone()
-        ' VB array bounds are upper indexes: (4) gives five bytes, (3) four and (8) nine.
         Dim byteTxMsg1(4) As Byte
         Dim byteTxMsg2(4), byteTxMsg3(4), byteTxMsg4(4) As Byte
         Dim byteTxMsg5(3), byteICRxMsg2(7), byteICRx2Msg2(7) As Byte
         Dim byteTxMsg7(8), byteTxMsg8(8) As Byte
-        Dim intFreqC As String
+        Dim strToneCode As String
         Dim lFreqC, hFreqC As Integer
         'Control values to set
         byteTxMsg1(0) = 0 : byteTxMsg1(1) = 0 : byteTxMsg1(2) = 0 : byteTxMsg1(3) = 0 _
@@ -345,16 +343,16 @@ NextChannel:
                             Select Case cboToneType.SelectedIndex
                                 Case 1 'Tone
                                     byteTxMsg1(0) = &H4A
-                                    intFreqC = cboTone.Text
+                                    strToneCode = cboTone.Text
                                 Case 2 'Tsql
                                     byteTxMsg1(0) = &H2A
-                                    intFreqC = cboTone.Text
+                                    strToneCode = cboTone.Text
                                 Case 3 'DCS
                                     byteTxMsg1(0) = &HA
-                                    intFreqC = cboDCS.Text
+                                    strToneCode = cboDCS.Text
                                 Case Else
                                     byteTxMsg1(0) = &H8A
-                                    intFreqC = ""
+                                    strToneCode = ""
                             End Select
                             Select Case cboModel.SelectedIndex
                                 'Add VFO-B code for tone type messages
@@ -371,31 +369,31 @@ NextChannel:
                                     End Select
                             End Select
                             'Normalize decimal if found
-                            If InStr(intFreqC, ".") > 0 Then 'Decimal point present
-                                intFreqC = Mid(intFreqC, 1, InStr(intFreqC, ".") - 1) _
-                                         & Mid(intFreqC, InStr(intFreqC, ".") + 1, 1)
+                            If InStr(strToneCode, ".") > 0 Then 'Decimal point present
+                                strToneCode = Mid(strToneCode, 1, InStr(strToneCode, ".") - 1) _
+                                         & Mid(strToneCode, InStr(strToneCode, ".") + 1, 1)
                             ElseIf cboToneType.SelectedIndex <> 3 Then
-                                intFreqC &= "0"
+                                strToneCode &= "0"
                             End If
                             'No tone value - send tone type only
-                            If intFreqC.Length = 0 Then GoTo NextChannel2
+                            If strToneCode.Length = 0 Then GoTo NextChannel2
                             'Pad strings < 4 with leading "0"s
-                            If intFreqC.Length < 4 Then intFreqC = "0" & intFreqC
+                            If strToneCode.Length < 4 Then strToneCode = "0" & strToneCode
                             If cboModel.SelectedIndex <> inYaesu847 Or cboToneType.SelectedIndex = 3 Then
                                 Try
                                     ' Packs four decimal digits as two BCD bytes: "0885" gives
                                     ' lFreqC = &H08 and hFreqC = &H85. A non-digit leaves both at
                                     ' their previous values, 0 on first use.
-                                    lFreqC = Convert.ToInt32(Mid(intFreqC, 1, 1)) * 16 + Convert.ToInt32(Mid(intFreqC, 2, 1))
-                                    hFreqC = Convert.ToInt32(Mid(intFreqC, 3, 1)) * 16 + Convert.ToInt32(Mid(intFreqC, 4, 1))
+                                    lFreqC = Convert.ToInt32(Mid(strToneCode, 1, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 2, 1))
+                                    hFreqC = Convert.ToInt32(Mid(strToneCode, 3, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 4, 1))
                                 Catch
                                 End Try
                             Else
                                 ' For a tone, inYaesu847 takes a hex string from toneTbl847 at the
                                 ' cboTone index and sends it in both bytes; a DCS code goes as BCD
                                 ' above.
-                                intFreqC = Convert.ToString(toneTbl847(Convert.ToInt32(cboTone.SelectedIndex)))
-                                lFreqC = CInt("&h" & intFreqC)
+                                strToneCode = Convert.ToString(toneTbl847(cboTone.SelectedIndex))
+                                lFreqC = CInt("&h" & strToneCode)
                                 hFreqC = lFreqC
                             End If
                             Select Case cboToneType.SelectedIndex
@@ -497,19 +495,19 @@ NextChannel2:
                 Case inIcom
                     Select Case cboToneType.SelectedIndex
                         Case 1, 2 'Tone
-                            intFreqC = cboTone.Text
-                            If InStr(intFreqC, ".") > 0 Then 'Decimal point present
-                                intFreqC = Mid(intFreqC, 1, InStr(intFreqC, ".") - 1) _
-                                         & Mid(intFreqC, InStr(intFreqC, ".") + 1, 1)
+                            strToneCode = cboTone.Text
+                            If InStr(strToneCode, ".") > 0 Then 'Decimal point present
+                                strToneCode = Mid(strToneCode, 1, InStr(strToneCode, ".") - 1) _
+                                         & Mid(strToneCode, InStr(strToneCode, ".") + 1, 1)
                             End If
-                            If intFreqC.Length = 0 Then GoTo NoToneIcom
+                            If strToneCode.Length = 0 Then GoTo NoToneIcom
                             'Pad strings < 4 with leading "0"s
-                            If intFreqC.Length < 4 Then intFreqC = "0" & intFreqC
+                            If strToneCode.Length < 4 Then strToneCode = "0" & strToneCode
                             ' Same BCD packing as the Yaesu branch, but without the trailing "0":
                             ' "88.5" gives &H08 &H85 and "100" gives &H01 &H00. A bad digit throws
                             ' to the outer Catch.
-                            lFreqC = Convert.ToInt32(Mid(intFreqC, 1, 1)) * 16 + Convert.ToInt32(Mid(intFreqC, 2, 1))
-                            hFreqC = Convert.ToInt32(Mid(intFreqC, 3, 1)) * 16 + Convert.ToInt32(Mid(intFreqC, 4, 1))
+                            lFreqC = Convert.ToInt32(Mid(strToneCode, 1, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 2, 1))
+                            hFreqC = Convert.ToInt32(Mid(strToneCode, 3, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 4, 1))
                             byteTxMsg7(6) = CByte(lFreqC)
                             byteTxMsg7(7) = CByte(hFreqC)
                             byteTxMsg8(6) = byteTxMsg7(6)
@@ -529,7 +527,7 @@ NextChannel2:
                                 TxMsg(byteICRx2Msg2) 'set TSQL mode
                             End If
                         Case 3
-                            intFreqC = cboDCS.Text
+                            strToneCode = cboDCS.Text
                             MsgBox("DCS coding not currently supported in CTR-Remote. Resetting to No Tone.", , "DCS")
                             cboToneType.SelectedIndex = 0
                             GoTo NextChannel3
@@ -537,7 +535,7 @@ NextChannel2:
 ' Also reached by GoTo when the tone text is empty. Both mode frames still carry byte 6 = 0, which
 ' turns tone and TSQL off.
 NoToneIcom:
-                            intFreqC = ""
+                            strToneCode = ""
                             TxMsg(byteICRxMsg2)
                             inExpectedRx = 0 'no check
                             DelayTime(50) 'delay 50ms
