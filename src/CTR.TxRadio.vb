@@ -7,36 +7,34 @@ Partial Public Class CTR
     Private Sub TxOffset(ByVal force As Boolean)
         Dim chgNeg As Boolean
         Dim offsetString As String
-        Dim sign As Integer
-        Dim status As Integer
-        Dim buffTotal As Single
+        Dim sngOffset As Single
         Dim chg736 As Boolean
 
-        Dim cmdFT890(4) As Byte
-        Dim cmdFlexOffs(4) As Byte
-        Dim cmdFT890Off(6) As Byte
+        Dim cmdYaesuShift(4) As Byte
+        Dim cmdYaesuOffset(4) As Byte
+        Dim cmdIcomShift(6) As Byte
         Dim cmd746Off(10) As Byte
         Dim cmd736Off(9) As Byte
 
-        cmdFT890(0) = &H0
-        cmdFT890(1) = &H0
-        cmdFT890(2) = &H0
-        cmdFT890(3) = &H0
-        cmdFT890(4) = &H0
+        cmdYaesuShift(0) = &H0
+        cmdYaesuShift(1) = &H0
+        cmdYaesuShift(2) = &H0
+        cmdYaesuShift(3) = &H0
+        cmdYaesuShift(4) = &H0
 
-        cmdFlexOffs(0) = &H0
-        cmdFlexOffs(1) = &H0
-        cmdFlexOffs(2) = &H0
-        cmdFlexOffs(3) = &H0
-        cmdFlexOffs(4) = &HF9
+        cmdYaesuOffset(0) = &H0
+        cmdYaesuOffset(1) = &H0
+        cmdYaesuOffset(2) = &H0
+        cmdYaesuOffset(3) = &H0
+        cmdYaesuOffset(4) = &HF9
 
-        cmdFT890Off(0) = &HFE
-        cmdFT890Off(1) = &HFE
-        cmdFT890Off(2) = inIcomAdrs
-        cmdFT890Off(3) = &HE0
-        cmdFT890Off(4) = &HF
-        cmdFT890Off(5) = &H10
-        cmdFT890Off(6) = &HFD
+        cmdIcomShift(0) = &HFE
+        cmdIcomShift(1) = &HFE
+        cmdIcomShift(2) = inIcomAdrs
+        cmdIcomShift(3) = &HE0
+        cmdIcomShift(4) = &HF
+        cmdIcomShift(5) = &H10
+        cmdIcomShift(6) = &HFD
 
         cmd746Off(0) = &HFE
         cmd746Off(1) = &HFE
@@ -91,39 +89,37 @@ Partial Public Class CTR
         End Try
 
         Try
-            buffTotal = Convert.ToSingle(offsetString)
+            sngOffset = Convert.ToSingle(offsetString)
         Catch
-            buffTotal = 0
+            sngOffset = 0
         End Try
 
         ' Zero, positive and negative offsets each choose a different direction code. The offset
         ' value itself is sent only when it is nonzero, except on the 817/847/857/897, which
         ' always send it.
-        sign = cboRadio.SelectedIndex
-        Select Case sign
+        Select Case cboRadio.SelectedIndex
             Case inYAESU
-                status = cboModel.SelectedIndex
-                Select Case status
+                Select Case cboModel.SelectedIndex
                     Case inYAESU100, inYAESU757
                     Case inYAESU817, inYAESU847, inYAESU857, inYAESU897
-                        cmdFT890(4) = &H9
+                        cmdYaesuShift(4) = &H9
                         If chgNeg Then
-                            cmdFT890(0) = &H9
-                        ElseIf buffTotal > 0 Then
-                            cmdFT890(0) = &H49
+                            cmdYaesuShift(0) = &H9
+                        ElseIf sngOffset > 0 Then
+                            cmdYaesuShift(0) = &H49
                         Else
-                            cmdFT890(0) = &H89
+                            cmdYaesuShift(0) = &H89
                         End If
-                        If buffTotal <> 0 Then
+                        If sngOffset <> 0 Then
                             Dim freqbuffer As String
                             Dim i As Integer
                             Dim j As Integer
-                            Dim buffTotal1 As Integer
+                            Dim inBcdByte As Integer
 
                             ' Convert.ToString of a Single follows the current culture, so a comma
                             ' decimal separator is turned into "." before FormatFreq and the digit
                             ' loop read it.
-                            freqbuffer = Convert.ToString(Math.Abs(buffTotal))
+                            freqbuffer = Convert.ToString(Math.Abs(sngOffset))
                             If InStr(freqbuffer, ",") > 0 Then
                                 Mid(freqbuffer, InStr(freqbuffer, ","), 1) = "."
                             End If
@@ -143,41 +139,41 @@ Partial Public Class CTR
                             i = 0
                             j = 1
                             Do
-                                buffTotal1 = 0
+                                inBcdByte = 0
                                 If Mid(freqbuffer, j, 1) = "." Then j += 1
                                 If Mid(freqbuffer, j, 1) <> " " Then
-                                    buffTotal1 += Convert.ToInt16(Mid(freqbuffer, j, 1)) * 16
+                                    inBcdByte += Convert.ToInt16(Mid(freqbuffer, j, 1)) * 16
                                 End If
                                 If Mid(freqbuffer, j + 1, 1) = "." Then j += 1
                                 If Mid(freqbuffer, j + 1, 1) <> " " Then
-                                    buffTotal1 += Convert.ToInt16(Mid(freqbuffer, j + 1, 1))
+                                    inBcdByte += Convert.ToInt16(Mid(freqbuffer, j + 1, 1))
                                 End If
-                                cmdFlexOffs(i) = Convert.ToByte(buffTotal1)
+                                cmdYaesuOffset(i) = Convert.ToByte(inBcdByte)
                                 i += 1
                                 j += 2
                             Loop While j <= 10
                         End If
-                        ' The offset value goes first, then after 100 ms the command in cmdFT890
-                        ' that sets the shift direction.
-                        TxMsg(cmdFlexOffs)
+                        ' The offset value goes first, then after 100 ms the command in
+                        ' cmdYaesuShift that sets the shift direction.
+                        TxMsg(cmdYaesuOffset)
                         DelayTime(100)
-                        TxMsg(cmdFT890)
+                        TxMsg(cmdYaesuShift)
                     Case inYAESU890, inYAESU1000
-                        cmdFT890(4) = &H84
+                        cmdYaesuShift(4) = &H84
                         If chgNeg Then
-                            cmdFT890(3) = &H1
-                        ElseIf buffTotal > 0 Then
-                            cmdFT890(3) = &H2
+                            cmdYaesuShift(3) = &H1
+                        ElseIf sngOffset > 0 Then
+                            cmdYaesuShift(3) = &H2
                         Else
-                            cmdFT890(3) = &H0
+                            cmdYaesuShift(3) = &H0
                         End If
-                        If buffTotal <> 0 Then
+                        If sngOffset <> 0 Then
                             Dim freqbuffer As String
                             Dim i As Integer
                             Dim j As Integer
-                            Dim buffTotal1 As Integer
+                            Dim inBcdByte As Integer
 
-                            freqbuffer = Convert.ToString(Math.Abs(buffTotal))
+                            freqbuffer = Convert.ToString(Math.Abs(sngOffset))
                             If InStr(freqbuffer, ",") > 0 Then
                                 Mid(freqbuffer, InStr(freqbuffer, ","), 1) = "."
                             End If
@@ -189,45 +185,45 @@ Partial Public Class CTR
                             i = 3
                             j = 1
                             Do
-                                buffTotal1 = 0
+                                inBcdByte = 0
                                 If Mid(freqbuffer, j, 1) = "." Then j += 1
                                 If Mid(freqbuffer, j, 1) <> " " Then
-                                    buffTotal1 += Convert.ToInt16(Mid(freqbuffer, j, 1)) * 16
+                                    inBcdByte += Convert.ToInt16(Mid(freqbuffer, j, 1)) * 16
                                 End If
                                 If Mid(freqbuffer, j + 1, 1) = "." Then j += 1
                                 If Mid(freqbuffer, j + 1, 1) <> " " Then
-                                    buffTotal1 += Convert.ToInt16(Mid(freqbuffer, j + 1, 1))
+                                    inBcdByte += Convert.ToInt16(Mid(freqbuffer, j + 1, 1))
                                 End If
-                                cmdFlexOffs(i) = Convert.ToByte(buffTotal1)
+                                cmdYaesuOffset(i) = Convert.ToByte(inBcdByte)
                                 i -= 1
                                 j += 2
                             Loop While j <= 10
-                            TxMsg(cmdFlexOffs)
+                            TxMsg(cmdYaesuOffset)
                             DelayTime(100)
                         End If
-                        TxMsg(cmdFT890)
+                        TxMsg(cmdYaesuShift)
                 End Select
             ' Kenwood and Elecraft get no offset command from this routine.
             Case inKen, inELECRAFT
             Case inICOM
                 If chgNeg Then
-                    cmdFT890Off(5) = &H11
-                ElseIf buffTotal > 0 Then
-                    cmdFT890Off(5) = &H12
+                    cmdIcomShift(5) = &H11
+                ElseIf sngOffset > 0 Then
+                    cmdIcomShift(5) = &H12
                 Else
-                    cmdFT890Off(5) = &H10
+                    cmdIcomShift(5) = &H10
                 End If
                 ' Icom sends the shift direction first and, only for a nonzero offset, the offset
                 ' value 100 ms later.
-                TxMsg(cmdFT890Off)
-                If buffTotal <> 0 Then
+                TxMsg(cmdIcomShift)
+                If sngOffset <> 0 Then
                     DelayTime(100)
                     Dim freqbuffer As String
                     Dim i As Integer
                     Dim j As Integer
-                    Dim buffTotal1 As Integer
+                    Dim inBcdByte As Integer
 
-                    freqbuffer = Convert.ToString(Math.Abs(buffTotal))
+                    freqbuffer = Convert.ToString(Math.Abs(sngOffset))
                     If InStr(freqbuffer, ",") > 0 Then
                         Mid(freqbuffer, InStr(freqbuffer, ","), 1) = "."
                     End If
@@ -237,11 +233,11 @@ Partial Public Class CTR
                     ' digit alone into byte 9 and the remaining pairs into bytes 8 downward.
                     If stRadioModel <> "731" And stRadioModel <> "735" Then
                         If Mid(freqbuffer, 1, 1) <> " " Then
-                            buffTotal1 = Convert.ToInt16(Mid(freqbuffer, 1, 1))
+                            inBcdByte = Convert.ToInt16(Mid(freqbuffer, 1, 1))
                         Else
-                            buffTotal1 = 0
+                            inBcdByte = 0
                         End If
-                        cmd746Off(9) = Convert.ToByte(buffTotal1)
+                        cmd746Off(9) = Convert.ToByte(inBcdByte)
                         chg736 = False
                     Else
                         chg736 = True
@@ -250,19 +246,19 @@ Partial Public Class CTR
                     i = 8
                     j = 2
                     Do
-                        buffTotal1 = 0
+                        inBcdByte = 0
                         If Mid(freqbuffer, j, 1) = "." Then j += 1
                         If Mid(freqbuffer, j, 1) <> " " Then
-                            buffTotal1 += Convert.ToInt16(Mid(freqbuffer, j, 1)) * 16
+                            inBcdByte += Convert.ToInt16(Mid(freqbuffer, j, 1)) * 16
                         End If
                         If Mid(freqbuffer, j + 1, 1) = "." Then j += 1
                         If Mid(freqbuffer, j + 1, 1) <> " " Then
-                            buffTotal1 += Convert.ToInt16(Mid(freqbuffer, j + 1, 1))
+                            inBcdByte += Convert.ToInt16(Mid(freqbuffer, j + 1, 1))
                         End If
                         If Not chg736 Then
-                            cmd746Off(i) = Convert.ToByte(buffTotal1)
+                            cmd746Off(i) = Convert.ToByte(inBcdByte)
                         Else
-                            cmd736Off(i) = Convert.ToByte(buffTotal1)
+                            cmd736Off(i) = Convert.ToByte(inBcdByte)
                         End If
                         i -= 1
                         j += 2
@@ -278,36 +274,33 @@ Partial Public Class CTR
     End Sub
 
     Private Sub TxFreq(ByVal buildFreq As String)
-        Dim cmdFT890Frea(13) As Byte
-        Dim cmd746Fr(4) As Byte
+        Dim cmdKenFreq(13) As Byte
+        Dim cmdYaesuFreq(4) As Byte
         Dim cmd746FrScope(10) As Byte
         Dim cmd736Fr(9) As Byte
 
         Dim chg736 As Boolean
 
-        Dim sign As Integer
-        Dim status As Integer
+        cmdYaesuFreq(0) = &H0
+        cmdYaesuFreq(1) = &H0
+        cmdYaesuFreq(2) = &H0
+        cmdYaesuFreq(3) = &H0
+        cmdYaesuFreq(4) = &HA
 
-        cmd746Fr(0) = &H0
-        cmd746Fr(1) = &H0
-        cmd746Fr(2) = &H0
-        cmd746Fr(3) = &H0
-        cmd746Fr(4) = &HA
-
-        cmdFT890Frea(0) = &H46
-        cmdFT890Frea(1) = &H41
-        cmdFT890Frea(2) = &H30
-        cmdFT890Frea(3) = &H30
-        cmdFT890Frea(4) = &H30
-        cmdFT890Frea(5) = &H30
-        cmdFT890Frea(6) = &H30
-        cmdFT890Frea(7) = &H30
-        cmdFT890Frea(8) = &H30
-        cmdFT890Frea(9) = &H30
-        cmdFT890Frea(10) = &H30
-        cmdFT890Frea(11) = &H30
-        cmdFT890Frea(12) = &H30
-        cmdFT890Frea(13) = &H3B
+        cmdKenFreq(0) = &H46
+        cmdKenFreq(1) = &H41
+        cmdKenFreq(2) = &H30
+        cmdKenFreq(3) = &H30
+        cmdKenFreq(4) = &H30
+        cmdKenFreq(5) = &H30
+        cmdKenFreq(6) = &H30
+        cmdKenFreq(7) = &H30
+        cmdKenFreq(8) = &H30
+        cmdKenFreq(9) = &H30
+        cmdKenFreq(10) = &H30
+        cmdKenFreq(11) = &H30
+        cmdKenFreq(12) = &H30
+        cmdKenFreq(13) = &H3B
 
         cmd746FrScope(0) = &HFE
         cmd746FrScope(1) = &HFE
@@ -351,15 +344,13 @@ Partial Public Class CTR
             SerialPort.StartTrigger = ""
             stEndTrigger = ""
 
-            sign = cboRadio.SelectedIndex
-            Select Case sign
+            Select Case cboRadio.SelectedIndex
                 Case inYAESU
-                    status = cboModel.SelectedIndex
-                    Select Case status
+                    Select Case cboModel.SelectedIndex
                         Case inYAESU100, inYAESU757, inYAESU890, inYAESU1000
                             Dim i As Integer
                             Dim j As Integer
-                            Dim buffTotal1 As Integer
+                            Dim inBcdByte As Integer
 
                             ' Older Yaesu models: four BCD bytes, least significant first (index 3
                             ' down to 0), starting from the second character of buildFreq; byte 4
@@ -367,39 +358,39 @@ Partial Public Class CTR
                             i = 3
                             j = 2
                             Do
-                                buffTotal1 = 0
+                                inBcdByte = 0
                                 If Mid(buildFreq, j, 1) = "." Then j += 1
                                 If Mid(buildFreq, j, 1) <> " " Then
-                                    buffTotal1 += Convert.ToInt16(Mid(buildFreq, j, 1)) * 16
+                                    inBcdByte += Convert.ToInt16(Mid(buildFreq, j, 1)) * 16
                                 End If
                                 If Mid(buildFreq, j + 1, 1) = "." Then j += 1
                                 If Mid(buildFreq, j + 1, 1) <> " " Then
-                                    buffTotal1 += Convert.ToInt16(Mid(buildFreq, j + 1, 1))
+                                    inBcdByte += Convert.ToInt16(Mid(buildFreq, j + 1, 1))
                                 End If
-                                cmd746Fr(i) = Convert.ToByte(buffTotal1)
+                                cmdYaesuFreq(i) = Convert.ToByte(inBcdByte)
                                 i -= 1
                                 j += 2
                             Loop While j <= 11
-                            cmd746Fr(4) = &HA
-                            TxMsg(cmd746Fr)
+                            cmdYaesuFreq(4) = &HA
+                            TxMsg(cmdYaesuFreq)
                         Case inYAESU817, inYAESU847, inYAESU857, inYAESU897
                             Dim i As Integer
                             Dim j As Integer
-                            Dim buffTotal1 As Integer
+                            Dim inBcdByte As Integer
 
                             i = 0
                             j = 2
                             Do
-                                buffTotal1 = 0
+                                inBcdByte = 0
                                 If Mid(buildFreq, j, 1) = "." Then j += 1
                                 If Mid(buildFreq, j, 1) <> " " Then
-                                    buffTotal1 += Convert.ToInt16(Mid(buildFreq, j, 1)) * 16
+                                    inBcdByte += Convert.ToInt16(Mid(buildFreq, j, 1)) * 16
                                 End If
                                 If Mid(buildFreq, j + 1, 1) = "." Then j += 1
                                 If Mid(buildFreq, j + 1, 1) <> " " Then
-                                    buffTotal1 += Convert.ToInt16(Mid(buildFreq, j + 1, 1))
+                                    inBcdByte += Convert.ToInt16(Mid(buildFreq, j + 1, 1))
                                 End If
-                                cmd746Fr(i) = Convert.ToByte(buffTotal1)
+                                cmdYaesuFreq(i) = Convert.ToByte(inBcdByte)
                                 i += 1
                                 j += 2
                             Loop While j <= 11
@@ -411,16 +402,16 @@ Partial Public Class CTR
                                 Case inYAESU847
                                     Select Case cboVFOMode.SelectedIndex
                                         Case 0
-                                            cmd746Fr(4) = &H1
+                                            cmdYaesuFreq(4) = &H1
                                         Case 1
-                                            cmd746Fr(4) = &H11
+                                            cmdYaesuFreq(4) = &H11
                                         Case 2
-                                            cmd746Fr(4) = &H21
+                                            cmdYaesuFreq(4) = &H21
                                     End Select
                                 Case Else
-                                    cmd746Fr(4) = &H1
+                                    cmdYaesuFreq(4) = &H1
                             End Select
-                            TxMsg(cmd746Fr)
+                            TxMsg(cmdYaesuFreq)
                     End Select
                 Case inKen, inELECRAFT
                     Dim i As Integer
@@ -434,12 +425,12 @@ Partial Public Class CTR
                     Do
                         If Mid(buildFreq, j, 1) = "." Then j += 1
                         If Mid(buildFreq, j, 1) <> " " Then
-                            cmdFT890Frea(i) = Convert.ToByte(Asc(Mid(buildFreq, j, 1)))
+                            cmdKenFreq(i) = Convert.ToByte(Asc(Mid(buildFreq, j, 1)))
                         End If
                         i += 1
                         j += 1
                     Loop While j <= 12
-                    TxMsg(cmdFT890Frea)
+                    TxMsg(cmdKenFreq)
                     ' A 14-character reply framed by "FA" and ";" is awaited only when not
                     ' scanning, so scanning does not block on each step.
                     If inScanning = 0 Then
@@ -452,20 +443,20 @@ Partial Public Class CTR
                 Case inICOM
                     Dim i As Integer
                     Dim j As Integer
-                    Dim buffTotal1 As Integer
+                    Dim inBcdByte As Integer
 
                     ' Models other than the 731/735 carry the first two digits in byte 9 and
                     ' expect an 11-byte reply; the 731/735 frame carries one BCD byte fewer and
                     ' expects 10 bytes.
                     If stRadioModel <> "731" And stRadioModel <> "735" Then
-                        buffTotal1 = 0
+                        inBcdByte = 0
                         If Mid(buildFreq, 1, 1) <> " " Then
-                            buffTotal1 = Convert.ToInt16(Mid(buildFreq, 1, 1)) * 16
+                            inBcdByte = Convert.ToInt16(Mid(buildFreq, 1, 1)) * 16
                         End If
                         If Mid(buildFreq, 2, 1) <> " " Then
-                            buffTotal1 += Convert.ToInt16(Mid(buildFreq, 2, 1))
+                            inBcdByte += Convert.ToInt16(Mid(buildFreq, 2, 1))
                         End If
-                        cmd746FrScope(9) = Convert.ToByte(buffTotal1)
+                        cmd746FrScope(9) = Convert.ToByte(inBcdByte)
                         chg736 = False
                         inExpectedRx = 11
                     Else
@@ -476,19 +467,19 @@ Partial Public Class CTR
                     i = 8
                     j = 3
                     Do
-                        buffTotal1 = 0
+                        inBcdByte = 0
                         If Mid(buildFreq, j, 1) = "." Then j += 1
                         If Mid(buildFreq, j, 1) <> " " Then
-                            buffTotal1 += Convert.ToInt16(Mid(buildFreq, j, 1)) * 16
+                            inBcdByte += Convert.ToInt16(Mid(buildFreq, j, 1)) * 16
                         End If
                         If Mid(buildFreq, j + 1, 1) = "." Then j += 1
                         If Mid(buildFreq, j + 1, 1) <> " " Then
-                            buffTotal1 += Convert.ToInt16(Mid(buildFreq, j + 1, 1))
+                            inBcdByte += Convert.ToInt16(Mid(buildFreq, j + 1, 1))
                         End If
                         If Not chg736 Then
-                            cmd746FrScope(i) = Convert.ToByte(buffTotal1)
+                            cmd746FrScope(i) = Convert.ToByte(inBcdByte)
                         Else
-                            cmd736Fr(i) = Convert.ToByte(buffTotal1)
+                            cmd736Fr(i) = Convert.ToByte(inBcdByte)
                         End If
                         i -= 1
                         j += 2
@@ -517,13 +508,12 @@ Partial Public Class CTR
     ''' </summary>
     Public Sub TxMsg(ByVal cmd() As Byte)
         Static inTxMsg As Boolean
-        Dim enc As Encoding = Encoding.ASCII
 
         If inTxMsg Then Exit Sub
         inTxMsg = True
 
-        Dim errMsg As String
-        Dim [byVal] As Integer
+        Dim stByte As String
+        Dim inByte As Integer
         Dim msg As String
         Dim i As Integer
 
@@ -566,15 +556,15 @@ Partial Public Class CTR
                 ' Kenwood and Elecraft commands are ASCII and are logged as text; other radios are
                 ' logged as two-digit hex bytes, e.g. byte 5 becomes "05 ".
                 For i = 0 To cmd.Length - 1
-                    [byVal] = Convert.ToInt32(cmd(i))
+                    inByte = Convert.ToInt32(cmd(i))
                     Select Case cboRadio.SelectedIndex
                         Case inKen, inELECRAFT
-                            errMsg = Chr(Convert.ToInt32([byVal]))
-                            msg += errMsg
+                            stByte = Chr(inByte)
+                            msg += stByte
                         Case Else
-                            errMsg = Hex([byVal])
-                            If errMsg.Length = 1 Then errMsg = "0" & errMsg
-                            msg += (errMsg & " ")
+                            stByte = Hex(inByte)
+                            If stByte.Length = 1 Then stByte = "0" & stByte
+                            msg += (stByte & " ")
                     End Select
                 Next
                 Save2DXLog(msg, False)
