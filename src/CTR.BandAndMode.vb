@@ -20,7 +20,7 @@ Partial Public Class CTR
         Dim inNewBand As Integer
         Dim lgFreq As Long
         Dim stDisp As String
-        Dim band As String
+        Dim stVFO As String
         Dim inScroll As Integer
 
         ' A non-empty ValueMember serves as a busy flag. Handlers that require it to be "" (such
@@ -141,15 +141,15 @@ Partial Public Class CTR
                 hscCoarse.LargeChange = 10
 
                 'Slider method
-                inScroll = System.Convert.ToInt32((System.Convert.ToInt64(lgFreq) - System.Convert.ToInt64(bandLow.Item(inNewBand))) \ inSliderRes)
+                inScroll = System.Convert.ToInt32((lgFreq - System.Convert.ToInt64(bandLow.Item(inNewBand))) \ inSliderRes)
 
                 hscCoarse.Value = inScroll
 
-                band = btnVFO.Text
-                If band = "VFO-A" Then
+                stVFO = btnVFO.Text
+                If stVFO = "VFO-A" Then
                     btnVFO.BackColor = System.Drawing.Color.LemonChiffon
                     btnAB.BackColor = System.Drawing.Color.PaleTurquoise
-                ElseIf band = "VFO-B" Then
+                ElseIf stVFO = "VFO-B" Then
                     btnVFO.BackColor = System.Drawing.Color.PaleTurquoise
                     btnAB.BackColor = System.Drawing.Color.LemonChiffon
                 End If
@@ -169,8 +169,8 @@ Partial Public Class CTR
 
             End If
         End If
-        ' All three frequency boxes take the VFO button colour: LemonChiffon for the active VFO,
-        ' PaleGreen while band spread is on.
+        ' All three frequency boxes take the VFO button colour: LemonChiffon for VFO-A,
+        ' PaleTurquoise for VFO-B, PaleGreen while band spread is on.
         txtFreq.BackColor = btnVFO.BackColor
         txtFreqScroll.BackColor = btnVFO.BackColor
         txtFreqInput.BackColor = btnVFO.BackColor
@@ -283,8 +283,7 @@ Partial Public Class CTR
             If stOld(inOldIndex) <> "" Then
                 cboHistory.Items.Add(stOld(inOldIndex))
             Else
-                Exit For 'exit since we have the max # of frequencies and there is 
-                'no need to continue.
+                Exit For
             End If
         Next inOldIndex
 
@@ -453,7 +452,7 @@ Partial Public Class CTR
     End Sub
     Private Sub cboMode_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboMode.SelectedIndexChanged
         Dim stFreq As String
-        Dim by As Byte
+        Dim btMode As Byte
 
         ' An empty ValueMember means the user changed the mode. Code-driven changes (SetCBOMode
         ' sets "SETCBOMODE") are ignored here, so a mode read from the radio is not sent back to
@@ -465,46 +464,46 @@ Partial Public Class CTR
                         Case inYaesu100, inYaesu757, inYaesu890 '0 - 6; 7 modes
                             ' The list index is translated to the byte the radio expects.
                             ' SetCBOMode performs the reverse mapping, and the two tables must be
-                            ' kept in step. Any index not listed leaves by at 0.
-                            by = cboMode.SelectedIndex
+                            ' kept in step. Any index not listed leaves btMode at 0.
+                            btMode = cboMode.SelectedIndex
                         Case inYaesu817, inYaesu857, inYaesu897 '0 - 4, 8, 10, 12; 8 modes
                             Select Case cboMode.SelectedIndex
                                 Case 0 To 4
-                                    by = cboMode.SelectedIndex
+                                    btMode = cboMode.SelectedIndex
                                 Case 5
-                                    by = 8
+                                    btMode = 8
                                 Case 6
-                                    by = 10
+                                    btMode = 10
                                 Case 7
-                                    by = 12
+                                    btMode = 12
                             End Select
                         Case inYaesu847 '0 To 2, 130 To 132, 8, 136
                             Select Case cboMode.SelectedIndex
                                 Case 0 To 2
-                                    by = cboMode.SelectedIndex
+                                    btMode = cboMode.SelectedIndex
                                 Case 3
-                                    by = 130
+                                    btMode = 130
                                 Case 4
-                                    by = 3
+                                    btMode = 3
                                 Case 5
-                                    by = 131
+                                    btMode = 131
                                 Case 6
-                                    by = 4
+                                    btMode = 4
                                 Case 7
-                                    by = 132
+                                    btMode = 132
                                 Case 8
-                                    by = 8
+                                    btMode = 8
                                 Case 9
-                                    by = 136
+                                    btMode = 136
                             End Select
                         Case inYaesu1000
                             Select Case cboMode.SelectedIndex
                                 Case 0 To 6
-                                    by = cboMode.SelectedIndex
+                                    btMode = cboMode.SelectedIndex
                                 Case 7 To 10
                                     ' Indices 7 to 10 map to 8 to 11, so byte 7 is never sent for
                                     ' this model.
-                                    by = cboMode.SelectedIndex + 1
+                                    btMode = cboMode.SelectedIndex + 1
                             End Select
                     End Select
                 Case inKen, inElecraft 'Ken uses a different command to set mode
@@ -512,14 +511,14 @@ Partial Public Class CTR
                         Case 0 To 2, 7, 8
                             ' Kenwood and Elecraft mode values are ASCII digit codes (48 = "0").
                             ' For example, index 3 sends 55, which is "7".
-                            by = 49 + cboMode.SelectedIndex
+                            btMode = 49 + cboMode.SelectedIndex
                         Case 4 To 6
-                            by = 48 + cboMode.SelectedIndex
+                            btMode = 48 + cboMode.SelectedIndex
                         Case 3
-                            by = 55
+                            btMode = 55
                     End Select
                 Case inIcom 'Icoms operate a bit differently than the 2 above
-                    by = cboMode.SelectedIndex
+                    btMode = cboMode.SelectedIndex
             End Select
 
             If ((txtFreqScroll.Visible = True)) Then
@@ -530,7 +529,7 @@ Partial Public Class CTR
 
             Format(stFreq, "")
 
-            SetMode(by, stFreq)
+            SetMode(btMode, stFreq)
 
             'and tune in at that mode
             TxFreq(stFreq)
@@ -545,7 +544,7 @@ Partial Public Class CTR
     End Sub
 
     Private Sub SetMode(ByVal mode As Byte, ByVal freq As String)
-        Dim stMode As String
+        Dim stMHz As String
         ' Icom CI-V frame: preamble 254 254, radio address, controller address 224, command 6 (set
         ' mode), the mode byte at index 5, and end marker 253.
         Dim txIcomDataMode() As Byte = {254, 254, inIcomAdrs, 224, 6, 0, 253}
@@ -568,13 +567,13 @@ Partial Public Class CTR
             Try
                 ' This takes the whole-MHz part before the decimal point, so freq must be in MHz
                 ' form here. For example, "88.100000" gives "88".
-                stMode = Trim(Mid(freq, 1, InStr(freq, ".") - 1))
+                stMHz = Trim(Mid(freq, 1, InStr(freq, ".") - 1))
             Catch ex As Exception
                 'ignore
             End Try
 
             'if freq is in the broadcast band, and we select a mode, don't set it.
-            If CSng(stMode) > 75.9 And CSng(stMode) < 108 Then
+            If CSng(stMHz) > 75.9 And CSng(stMHz) < 108 Then
                 freq = freq
             Else
                 SetCBOMode(mode)
@@ -830,14 +829,11 @@ Partial Public Class CTR
     End Sub
     Private Sub SetCBOMode(ByVal mode As Byte) 'translates the radio mode to list box mode. internal use only
         Dim inNewMode As Integer
-        Dim inTmpModel As Integer
 
         Select Case cboRadio.SelectedIndex
             Case inYaesu
 
-                inTmpModel = cboModel.SelectedIndex
-
-                Select Case inTmpModel
+                Select Case cboModel.SelectedIndex
                     '100/757/890
                     Case inYaesu100, inYaesu757, inYaesu890
                         inNewMode = mode
