@@ -62,7 +62,6 @@ Partial Public Class CTR
                     tabCtrl.Refresh()
                 End If
 
-                '///////////// yaesu initialization
                 Select Case cboRadio.SelectedIndex
                     Case inYaesu
                         stRadioModel = "CTR: Yaseu"
@@ -102,7 +101,7 @@ Partial Public Class CTR
                 'check for the register menu
                 If (mnuEnableHdwareBtns.Checked = True) Then RegisterHKeys.RegisterRecordKey(Me.messageWindow.Hwnd)
 
-        End Select 'i = 1
+        End Select
         ' This runs for both the on-line and off-line state.
         picBtnBar.Left = 400
         i = False
@@ -129,8 +128,8 @@ Partial Public Class CTR
     '/////////////////////////////////////////////////////////////////////////////////////
     Private Sub cboModel_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboModel.SelectedIndexChanged
 
-        Dim stText As String
-        Dim bt As Byte
+        Dim stAdrsHex As String
+        Dim btIcomAdrs As Byte
 
         ' These defaults are restored on every model change because single models change them; the
         ' FT-757 disables software PTT.
@@ -533,42 +532,42 @@ Partial Public Class CTR
                 ' index 0 and falls to Case Else, as does -1 when nothing is selected; inserting a
                 ' model there shifts every address below it.
                 Select Case cboModel.SelectedIndex
-                    Case 1 : bt = &H20 '271
-                    Case 2 : bt = &H10 '275
-                    Case 3 : bt = &H12 '375
-                    Case 4 : bt = &H22 '471
-                    Case 5 : bt = &H14 '475
-                    Case 6 : bt = &H16 '575 - added 6-5-06
-                    Case 7 : bt = &H68 '703
-                    Case 8 : bt = &H48 '706
-                    Case 9 : bt = &H4E '706MkII
-                    Case 10 : bt = &H58 '706MkIIG
-                    Case 11 : bt = &H3E '707
-                    Case 12 : bt = &H5E '718
-                    Case 13 : bt = &H28 '725
-                    Case 14 : bt = &H30 '726
-                    Case 15 : bt = &H38 '728
-                    Case 16 : bt = &H3A '729
-                    Case 17 : bt = &H4 '735
-                    Case 18 : bt = &H40 '736
-                    Case 19 : bt = &H3C '737
-                    Case 20 : bt = &H44 '738
-                    Case 21 : bt = &H56 '746
-                    Case 22 : bt = &H66 '746Pro
-                    Case 23 : bt = &H1C '751
-                    Case 24 : bt = &H50 '756
-                    Case 25 : bt = &H5C '756Pro
-                    Case 26 : bt = &H64 '756ProII
-                    Case 27 : bt = &H1E '761
-                    Case 28 : bt = &H2C '765
-                    Case 29 : bt = &H46 '775
-                    Case 30 : bt = &H62 '78
-                    Case 31 : bt = &H26 '781
-                    Case 32 : bt = &H42 '820
-                    Case 33 : bt = &H4C '821
-                    Case 34 : bt = &H60 '910
-                    Case 35 : bt = &H2E '970
-                    Case 36 : bt = &H70 '7000
+                    Case 1 : btIcomAdrs = &H20 '271
+                    Case 2 : btIcomAdrs = &H10 '275
+                    Case 3 : btIcomAdrs = &H12 '375
+                    Case 4 : btIcomAdrs = &H22 '471
+                    Case 5 : btIcomAdrs = &H14 '475
+                    Case 6 : btIcomAdrs = &H16 '575 - added 6-5-06
+                    Case 7 : btIcomAdrs = &H68 '703
+                    Case 8 : btIcomAdrs = &H48 '706
+                    Case 9 : btIcomAdrs = &H4E '706MkII
+                    Case 10 : btIcomAdrs = &H58 '706MkIIG
+                    Case 11 : btIcomAdrs = &H3E '707
+                    Case 12 : btIcomAdrs = &H5E '718
+                    Case 13 : btIcomAdrs = &H28 '725
+                    Case 14 : btIcomAdrs = &H30 '726
+                    Case 15 : btIcomAdrs = &H38 '728
+                    Case 16 : btIcomAdrs = &H3A '729
+                    Case 17 : btIcomAdrs = &H4 '735
+                    Case 18 : btIcomAdrs = &H40 '736
+                    Case 19 : btIcomAdrs = &H3C '737
+                    Case 20 : btIcomAdrs = &H44 '738
+                    Case 21 : btIcomAdrs = &H56 '746
+                    Case 22 : btIcomAdrs = &H66 '746Pro
+                    Case 23 : btIcomAdrs = &H1C '751
+                    Case 24 : btIcomAdrs = &H50 '756
+                    Case 25 : btIcomAdrs = &H5C '756Pro
+                    Case 26 : btIcomAdrs = &H64 '756ProII
+                    Case 27 : btIcomAdrs = &H1E '761
+                    Case 28 : btIcomAdrs = &H2C '765
+                    Case 29 : btIcomAdrs = &H46 '775
+                    Case 30 : btIcomAdrs = &H62 '78
+                    Case 31 : btIcomAdrs = &H26 '781
+                    Case 32 : btIcomAdrs = &H42 '820
+                    Case 33 : btIcomAdrs = &H4C '821
+                    Case 34 : btIcomAdrs = &H60 '910
+                    Case 35 : btIcomAdrs = &H2E '970
+                    Case 36 : btIcomAdrs = &H70 '7000
                     Case Else
                         ' Skips the address and name update, so inIcomAdrs and the menu text keep
                         ' whatever address was set before.
@@ -577,8 +576,8 @@ Partial Public Class CTR
                 End Select
                 ' Hex drops leading zeros, so the text is padded to two digits: the 735's &H4
                 ' gives "4", which is shown as "Icom Adrs=04".
-                inIcomAdrs = bt : stText = Hex(bt) : If (stText.Length = 1) Then stText = "0" + stText
-                mnuIcomAdrs.Text = "Icom Adrs=" + stText
+                inIcomAdrs = btIcomAdrs : stAdrsHex = Hex(btIcomAdrs) : If (stAdrsHex.Length = 1) Then stAdrsHex = "0" + stAdrsHex
+                mnuIcomAdrs.Text = "Icom Adrs=" + stAdrsHex
 
                 lblName.Text = "CTR: Icom " + Trim$(cboModel.Text) : stDefaultName = lblName.Text
                 stRadioModel = Trim$(cboModel.Text)
