@@ -156,8 +156,8 @@ Partial Public Class CTR
 
             Else
 
-                ' In band spread the slider covers 20 steps either side of centre. For 1000 Hz
-                ' resolution, Maximum is 20000 and the centre is 10000.
+                ' In band spread the slider counts hertz over 20 resolution steps, 10 either side
+                ' of centre. For 1000 Hz resolution, Maximum is 20000 and the centre is 10000.
                 hscCoarse.Maximum = inSliderRes * 20
 
                 ' The slider is re-centred only when the displayed frequency equals the band

@@ -336,8 +336,9 @@ NoMatchFound:
 				ElseIf lblName.Text = "" Or lblName.Text = stDefaultName Or btnCtrlScan.Text = "DX" Then
 					SetScanNote("")
 				End If
-				' Only the failed search loop leaves inMyIndex equal to freqList.Rows.Count, and
-				' that is what clears the memory number here. A match keeps the index in range.
+				' A failed search leaves inMyIndex equal to freqList.Rows.Count, which clears the
+				' memory number here, and a match keeps it in range. With tracking off, inMyIndex
+				' still holds 0 or the last byte decoded above for the FT-100, FT-890 or FT-1000.
 				If inMyIndex >= freqList.Rows.Count Then
 					lblMem.Text = ""
 					If Mid(lblName.Text, 1, 3) <> "DX:" Then
