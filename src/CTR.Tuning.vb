@@ -252,7 +252,7 @@ Partial Public Class CTR
         Dim byteTxMsg5(3), byteICRxMsg2(7), byteICRx2Msg2(7) As Byte
         Dim byteTxMsg7(8), byteTxMsg8(8) As Byte
         Dim strToneCode As String
-        Dim lFreqC, hFreqC As Integer
+        Dim intToneHi, intToneLo As Integer
         'Control values to set
         byteTxMsg1(0) = 0 : byteTxMsg1(1) = 0 : byteTxMsg1(2) = 0 : byteTxMsg1(3) = 0 _
                          : byteTxMsg1(4) = &HA 'Tone code,set frequency, save
@@ -382,10 +382,10 @@ NextChannel:
                             If cboModel.SelectedIndex <> inYaesu847 Or cboToneType.SelectedIndex = 3 Then
                                 Try
                                     ' Packs four decimal digits as two BCD bytes: "0885" gives
-                                    ' lFreqC = &H08 and hFreqC = &H85. A non-digit leaves both at
-                                    ' their previous values, 0 on first use.
-                                    lFreqC = Convert.ToInt32(Mid(strToneCode, 1, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 2, 1))
-                                    hFreqC = Convert.ToInt32(Mid(strToneCode, 3, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 4, 1))
+                                    ' intToneHi = &H08 and intToneLo = &H85. A non-digit leaves both
+                                    ' at their previous values, 0 on first use.
+                                    intToneHi = Convert.ToInt32(Mid(strToneCode, 1, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 2, 1))
+                                    intToneLo = Convert.ToInt32(Mid(strToneCode, 3, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 4, 1))
                                 Catch
                                 End Try
                             Else
@@ -393,13 +393,13 @@ NextChannel:
                                 ' cboTone index and sends it in both bytes; a DCS code goes as BCD
                                 ' above.
                                 strToneCode = Convert.ToString(toneTbl847(cboTone.SelectedIndex))
-                                lFreqC = CInt("&h" & strToneCode)
-                                hFreqC = lFreqC
+                                intToneHi = CInt("&h" & strToneCode)
+                                intToneLo = intToneHi
                             End If
                             Select Case cboToneType.SelectedIndex
                                 Case 1, 2 'Tone,TSQL
-                                    byteTxMsg4(0) = CByte(lFreqC)
-                                    byteTxMsg4(1) = CByte(hFreqC)
+                                    byteTxMsg4(0) = CByte(intToneHi)
+                                    byteTxMsg4(1) = CByte(intToneLo)
                                     byteTxMsg4(2) = byteTxMsg4(0)
                                     byteTxMsg4(3) = byteTxMsg4(1)
                                     Select Case cboModel.SelectedIndex
@@ -417,8 +417,8 @@ NextChannel:
                                     TxMsg(byteTxMsg4)
                                     inExpectedRx = 0 'no check
                                 Case 3 'Dcode
-                                    byteTxMsg3(0) = CByte(lFreqC)
-                                    byteTxMsg3(1) = CByte(hFreqC)
+                                    byteTxMsg3(0) = CByte(intToneHi)
+                                    byteTxMsg3(1) = CByte(intToneLo)
                                     byteTxMsg3(2) = byteTxMsg3(0)
                                     byteTxMsg3(3) = byteTxMsg3(1)
                                     Select Case cboModel.SelectedIndex
@@ -506,10 +506,10 @@ NextChannel2:
                             ' Same BCD packing as the Yaesu branch, but without the trailing "0":
                             ' "88.5" gives &H08 &H85 and "100" gives &H01 &H00. A bad digit throws
                             ' to the outer Catch.
-                            lFreqC = Convert.ToInt32(Mid(strToneCode, 1, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 2, 1))
-                            hFreqC = Convert.ToInt32(Mid(strToneCode, 3, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 4, 1))
-                            byteTxMsg7(6) = CByte(lFreqC)
-                            byteTxMsg7(7) = CByte(hFreqC)
+                            intToneHi = Convert.ToInt32(Mid(strToneCode, 1, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 2, 1))
+                            intToneLo = Convert.ToInt32(Mid(strToneCode, 3, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 4, 1))
+                            byteTxMsg7(6) = CByte(intToneHi)
+                            byteTxMsg7(7) = CByte(intToneLo)
                             byteTxMsg8(6) = byteTxMsg7(6)
                             byteTxMsg8(7) = byteTxMsg7(7)
                             byteICRxMsg2(6) = &H1
