@@ -218,7 +218,7 @@ Partial Public Class CTR
     ''' Popup the number input keypad.
     ''' </summary>
     Private Sub EnableKeyPad()
-        ' Polling stops before the panel shows and resumes only through DisableKeyPad.
+        ' Polling stops before the panel shows; DisableKeyPad calls EnableTmrPoll as it closes.
         DisablePolling()
 
         txtFreqInput.SelectionStart = 0
