@@ -51,8 +51,7 @@ Partial Public Class CTR
                     UnformatFreq(strFreq)
                     dblBandBase = Convert.ToDouble(strFreq)
                     ' In bandspread the slider is centred on the base frequency held in
-                    ' chkBandSpread.Text. With Maximum 1000 the offset runs from -500 to +500, and
-                    ' \ is integer division.
+                    ' chkBandSpread.Text. With Maximum 1000 the offset runs from -500 to +500.
                     dblFreq = hscCoarse.Value - hscCoarse.Maximum \ 2
                 End If
                 'Build frequency string
@@ -115,11 +114,11 @@ Partial Public Class CTR
         'Check lower bound of band
         lngFreqBase = Convert.ToInt64(bandLow.Item(cboBand.SelectedIndex))
         'Check upper bound of band
-        Dim lngFreqSpan As Long = Convert.ToInt64(bandLow.Item(cboBand.SelectedIndex)) _
+        Dim lngFreqMax As Long = Convert.ToInt64(bandLow.Item(cboBand.SelectedIndex)) _
                                   + Convert.ToInt64(bandSpan.Item(cboBand.SelectedIndex))
         'Compare
         If lngFreq < lngFreqBase _
-           Or lngFreq > lngFreqSpan Then Exit Sub
+           Or lngFreq > lngFreqMax Then Exit Sub
         'Format string
         strFreq = Convert.ToString(lngFreq)
         ' Regroups the digits by count: 7100000 becomes "7.100.000" and 12345 becomes "0.012.345".
@@ -238,7 +237,7 @@ Partial Public Class CTR
         End If
 
         'Pad with trailing "0"s
-        freq = CStr(strFreqx.PadRight(12, "0"c))
+        freq = strFreqx.PadRight(12, "0"c)
     End Sub
 #End Region
 
@@ -248,13 +247,12 @@ Partial Public Class CTR
     ''' mode is "FM", cboToneType.ValueMember is empty and no send is already running.
     ''' </summary>
     Private Sub TxTone()
-        ' VB array bounds are upper indexes: (4) gives five bytes, (3) four and (8) nine.
         Dim byteTxMsg1(4) As Byte
         Dim byteTxMsg2(4), byteTxMsg3(4), byteTxMsg4(4) As Byte
         Dim byteTxMsg5(3), byteICRxMsg2(7), byteICRx2Msg2(7) As Byte
         Dim byteTxMsg7(8), byteTxMsg8(8) As Byte
-        Dim intFreqC As String
-        Dim lFreqC, hFreqC As Integer
+        Dim strToneCode As String
+        Dim intToneHi, intToneLo As Integer
         'Control values to set
         byteTxMsg1(0) = 0 : byteTxMsg1(1) = 0 : byteTxMsg1(2) = 0 : byteTxMsg1(3) = 0 _
                          : byteTxMsg1(4) = &HA 'Tone code,set frequency, save
@@ -345,16 +343,16 @@ NextChannel:
                             Select Case cboToneType.SelectedIndex
                                 Case 1 'Tone
                                     byteTxMsg1(0) = &H4A
-                                    intFreqC = cboTone.Text
+                                    strToneCode = cboTone.Text
                                 Case 2 'Tsql
                                     byteTxMsg1(0) = &H2A
-                                    intFreqC = cboTone.Text
+                                    strToneCode = cboTone.Text
                                 Case 3 'DCS
                                     byteTxMsg1(0) = &HA
-                                    intFreqC = cboDCS.Text
+                                    strToneCode = cboDCS.Text
                                 Case Else
                                     byteTxMsg1(0) = &H8A
-                                    intFreqC = ""
+                                    strToneCode = ""
                             End Select
                             Select Case cboModel.SelectedIndex
                                 'Add VFO-B code for tone type messages
@@ -371,37 +369,37 @@ NextChannel:
                                     End Select
                             End Select
                             'Normalize decimal if found
-                            If InStr(intFreqC, ".") > 0 Then 'Decimal point present
-                                intFreqC = Mid(intFreqC, 1, InStr(intFreqC, ".") - 1) _
-                                         & Mid(intFreqC, InStr(intFreqC, ".") + 1, 1)
+                            If InStr(strToneCode, ".") > 0 Then 'Decimal point present
+                                strToneCode = Mid(strToneCode, 1, InStr(strToneCode, ".") - 1) _
+                                         & Mid(strToneCode, InStr(strToneCode, ".") + 1, 1)
                             ElseIf cboToneType.SelectedIndex <> 3 Then
-                                intFreqC &= "0"
+                                strToneCode &= "0"
                             End If
                             'No tone value - send tone type only
-                            If intFreqC.Length = 0 Then GoTo NextChannel2
+                            If strToneCode.Length = 0 Then GoTo NextChannel2
                             'Pad strings < 4 with leading "0"s
-                            If intFreqC.Length < 4 Then intFreqC = "0" & intFreqC
+                            If strToneCode.Length < 4 Then strToneCode = "0" & strToneCode
                             If cboModel.SelectedIndex <> inYaesu847 Or cboToneType.SelectedIndex = 3 Then
                                 Try
                                     ' Packs four decimal digits as two BCD bytes: "0885" gives
-                                    ' lFreqC = &H08 and hFreqC = &H85. A non-digit leaves both at
-                                    ' their previous values, 0 on first use.
-                                    lFreqC = Convert.ToInt32(Mid(intFreqC, 1, 1)) * 16 + Convert.ToInt32(Mid(intFreqC, 2, 1))
-                                    hFreqC = Convert.ToInt32(Mid(intFreqC, 3, 1)) * 16 + Convert.ToInt32(Mid(intFreqC, 4, 1))
+                                    ' intToneHi = &H08 and intToneLo = &H85. A non-digit leaves both
+                                    ' at their previous values, 0 on first use.
+                                    intToneHi = Convert.ToInt32(Mid(strToneCode, 1, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 2, 1))
+                                    intToneLo = Convert.ToInt32(Mid(strToneCode, 3, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 4, 1))
                                 Catch
                                 End Try
                             Else
                                 ' For a tone, inYaesu847 takes a hex string from toneTbl847 at the
                                 ' cboTone index and sends it in both bytes; a DCS code goes as BCD
                                 ' above.
-                                intFreqC = Convert.ToString(toneTbl847(Convert.ToInt32(cboTone.SelectedIndex)))
-                                lFreqC = CInt("&h" & intFreqC)
-                                hFreqC = lFreqC
+                                strToneCode = Convert.ToString(toneTbl847(cboTone.SelectedIndex))
+                                intToneHi = CInt("&h" & strToneCode)
+                                intToneLo = intToneHi
                             End If
                             Select Case cboToneType.SelectedIndex
                                 Case 1, 2 'Tone,TSQL
-                                    byteTxMsg4(0) = CByte(lFreqC)
-                                    byteTxMsg4(1) = CByte(hFreqC)
+                                    byteTxMsg4(0) = CByte(intToneHi)
+                                    byteTxMsg4(1) = CByte(intToneLo)
                                     byteTxMsg4(2) = byteTxMsg4(0)
                                     byteTxMsg4(3) = byteTxMsg4(1)
                                     Select Case cboModel.SelectedIndex
@@ -419,8 +417,8 @@ NextChannel:
                                     TxMsg(byteTxMsg4)
                                     inExpectedRx = 0 'no check
                                 Case 3 'Dcode
-                                    byteTxMsg3(0) = CByte(lFreqC)
-                                    byteTxMsg3(1) = CByte(hFreqC)
+                                    byteTxMsg3(0) = CByte(intToneHi)
+                                    byteTxMsg3(1) = CByte(intToneLo)
                                     byteTxMsg3(2) = byteTxMsg3(0)
                                     byteTxMsg3(3) = byteTxMsg3(1)
                                     Select Case cboModel.SelectedIndex
@@ -497,21 +495,21 @@ NextChannel2:
                 Case inIcom
                     Select Case cboToneType.SelectedIndex
                         Case 1, 2 'Tone
-                            intFreqC = cboTone.Text
-                            If InStr(intFreqC, ".") > 0 Then 'Decimal point present
-                                intFreqC = Mid(intFreqC, 1, InStr(intFreqC, ".") - 1) _
-                                         & Mid(intFreqC, InStr(intFreqC, ".") + 1, 1)
+                            strToneCode = cboTone.Text
+                            If InStr(strToneCode, ".") > 0 Then 'Decimal point present
+                                strToneCode = Mid(strToneCode, 1, InStr(strToneCode, ".") - 1) _
+                                         & Mid(strToneCode, InStr(strToneCode, ".") + 1, 1)
                             End If
-                            If intFreqC.Length = 0 Then GoTo NoToneIcom
+                            If strToneCode.Length = 0 Then GoTo NoToneIcom
                             'Pad strings < 4 with leading "0"s
-                            If intFreqC.Length < 4 Then intFreqC = "0" & intFreqC
+                            If strToneCode.Length < 4 Then strToneCode = "0" & strToneCode
                             ' Same BCD packing as the Yaesu branch, but without the trailing "0":
                             ' "88.5" gives &H08 &H85 and "100" gives &H01 &H00. A bad digit throws
                             ' to the outer Catch.
-                            lFreqC = Convert.ToInt32(Mid(intFreqC, 1, 1)) * 16 + Convert.ToInt32(Mid(intFreqC, 2, 1))
-                            hFreqC = Convert.ToInt32(Mid(intFreqC, 3, 1)) * 16 + Convert.ToInt32(Mid(intFreqC, 4, 1))
-                            byteTxMsg7(6) = CByte(lFreqC)
-                            byteTxMsg7(7) = CByte(hFreqC)
+                            intToneHi = Convert.ToInt32(Mid(strToneCode, 1, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 2, 1))
+                            intToneLo = Convert.ToInt32(Mid(strToneCode, 3, 1)) * 16 + Convert.ToInt32(Mid(strToneCode, 4, 1))
+                            byteTxMsg7(6) = CByte(intToneHi)
+                            byteTxMsg7(7) = CByte(intToneLo)
                             byteTxMsg8(6) = byteTxMsg7(6)
                             byteTxMsg8(7) = byteTxMsg7(7)
                             byteICRxMsg2(6) = &H1
@@ -529,7 +527,7 @@ NextChannel2:
                                 TxMsg(byteICRx2Msg2) 'set TSQL mode
                             End If
                         Case 3
-                            intFreqC = cboDCS.Text
+                            strToneCode = cboDCS.Text
                             MsgBox("DCS coding not currently supported in CTR-Remote. Resetting to No Tone.", , "DCS")
                             cboToneType.SelectedIndex = 0
                             GoTo NextChannel3
@@ -537,7 +535,7 @@ NextChannel2:
 ' Also reached by GoTo when the tone text is empty. Both mode frames still carry byte 6 = 0, which
 ' turns tone and TSQL off.
 NoToneIcom:
-                            intFreqC = ""
+                            strToneCode = ""
                             TxMsg(byteICRxMsg2)
                             inExpectedRx = 0 'no check
                             DelayTime(50) 'delay 50ms
