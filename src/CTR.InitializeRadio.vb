@@ -10,7 +10,7 @@ Partial Public Class CTR
         Dim GetFA As Byte()
         Dim GetModel As Byte()
         Static Recursive As Boolean
-        Dim inLocalModel, inLocalRadio As Integer
+        Dim inLocalModel As Integer
         Dim SetYaesu As Byte()
 
         SetYaesu = New Byte() {0, 0, 0, 0, 0}
@@ -25,9 +25,7 @@ Partial Public Class CTR
         If Recursive Then Exit Sub
         Recursive = True
 
-        inLocalRadio = Me.cboRadio.SelectedIndex
-
-        Select Case inLocalRadio
+        Select Case Me.cboRadio.SelectedIndex
 
             Case inYaesu
 
@@ -46,15 +44,15 @@ Partial Public Class CTR
                     SetYaesu(2) = &H5
                     SetYaesu(3) = &H5
                     SetYaesu(4) = &HE
-                    TxMsg(SetYaesu)      'Step 1
+                    TxMsg(SetYaesu)
                     DelayTime(50)
 
                 ElseIf inLocalModel = inYaesu847 Then
                     inExpectedRx = 0
                     SerialPort.StartTrigger = ""
                     stEndTrigger = ""
-                    SetYaesu(4) = &H0                   'Step 1
-                    TxMsg(SetYaesu)                     'Step 1
+                    SetYaesu(4) = &H0
+                    TxMsg(SetYaesu)
                     DelayTime(50)
                 End If
 
@@ -71,7 +69,7 @@ Partial Public Class CTR
                 inExpectedRx = 38
                 SerialPort.StartTrigger = "IF"
                 stEndTrigger = ";"
-                TxMsg(GetFA)      'Step 2
+                TxMsg(GetFA)
                 stRxType = "FREQ"
                 Wait4Rx()
                 Do While tmrTimeout.Enabled
