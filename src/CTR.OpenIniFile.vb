@@ -21,7 +21,7 @@ Partial Public Class CTR
         Dim ListFileCheck As Boolean = False
         Dim LogFileCheck As Boolean = False
         Dim TempStr As String
-        Dim xx As Integer
+        Dim i As Integer
         Dim ViewEntry As Integer
         Dim ReadSR As StreamReader
 
@@ -134,7 +134,7 @@ Partial Public Class CTR
                             tmrTimeout.Interval = tmrPoll.Interval
                             mnuPollSpeed.Text = "Poll Speed=" & inPollSpeed & " mS"
                         Case 17
-                            'read last ten downloaded spots
+                            'read the saved DX cluster addresses
                             If Line.Length > 0 Then
                                 ' A line with any content replaces the saved list; a line without
                                 ' a period is taken whole as one entry.
@@ -145,9 +145,9 @@ Partial Public Class CTR
                                     ' Entries are split on spaces and kept only if they contain a
                                     ' period. An entry is added only when a space follows it, so
                                     ' the last one needs a trailing space or it is dropped.
-                                    For xx = 1 To Line.Length
-                                        If Not Mid(Line, xx, 1) = " " Then
-                                            TempStr = TempStr & Mid(Line, xx, 1)
+                                    For i = 1 To Line.Length
+                                        If Not Mid(Line, i, 1) = " " Then
+                                            TempStr = TempStr & Mid(Line, i, 1)
                                         Else
                                             If InStr(TempStr, ".") > 0 Then
                                                 cboDXClstrAdrs.Items.Add(Trim(TempStr))
@@ -169,7 +169,7 @@ Partial Public Class CTR
                                 End If
                             End If
                         Case 19
-                            'read last ten non downloaded spots
+                            'read the saved DX cluster transmit list
                             If Line.Length > 0 Then
                                 cboDXClstrTxData.Items.Clear()
 
@@ -178,9 +178,9 @@ Partial Public Class CTR
                                 ' entry.
                                 If InStr(Line, "^") > 0 Then
                                     TempStr = ""
-                                    For xx = 1 To Line.Length
-                                        If Not Mid(Line, xx, 1) = "^" Then
-                                            TempStr = TempStr & Mid(Line, xx, 1)
+                                    For i = 1 To Line.Length
+                                        If Not Mid(Line, i, 1) = "^" Then
+                                            TempStr = TempStr & Mid(Line, i, 1)
                                         Else
                                             cboDXClstrTxData.Items.Add(Trim(TempStr))
                                             TempStr = ""
@@ -198,9 +198,9 @@ Partial Public Class CTR
                                 ' cleared.
                                 If InStr(Line, "^") > 0 Then
                                     TempStr = ""
-                                    For xx = 1 To Line.Length
-                                        If Not Mid(Line, xx, 1) = "^" Then
-                                            TempStr = TempStr & Mid(Line, xx, 1)
+                                    For i = 1 To Line.Length
+                                        If Not Mid(Line, i, 1) = "^" Then
+                                            TempStr = TempStr & Mid(Line, i, 1)
                                         Else
                                             Select Case TempStr
                                                 Case "160"
@@ -340,9 +340,9 @@ Partial Public Class CTR
                                 cboHistory.Items.Clear()
                                 If InStr(Line, "^") > 0 Then
                                     TempStr = ""
-                                    For xx = 1 To Line.Length
-                                        If Not Mid(Line, xx, 1) = "^" Then
-                                            TempStr = TempStr & Mid(Line, xx, 1)
+                                    For i = 1 To Line.Length
+                                        If Not Mid(Line, i, 1) = "^" Then
+                                            TempStr = TempStr & Mid(Line, i, 1)
                                         Else
                                             cboHistory.Items.Add(TempStr)
                                             TempStr = ""
@@ -509,9 +509,9 @@ Partial Public Class CTR
                                 btnBarFreq.Clear()
                                 If InStr(Line, "^") > 0 Then
                                     TempStr = ""
-                                    For xx = 1 To Line.Length
-                                        If Not Mid(Line, xx, 1) = "^" Then
-                                            TempStr = TempStr & Mid(Line, xx, 1)
+                                    For i = 1 To Line.Length
+                                        If Not Mid(Line, i, 1) = "^" Then
+                                            TempStr = TempStr & Mid(Line, i, 1)
                                         Else
                                             btnBarFreq.Add(TempStr)
                                             TempStr = ""
@@ -521,7 +521,7 @@ Partial Public Class CTR
                                     ' button has a value; longer lists are kept as they are. For
                                     ' example, 9 saved entries get 3 defaults added.
                                     If btnBarFreq.Count < 12 Then
-                                        For xx = btnBarFreq.Count + 1 To 12
+                                        For i = btnBarFreq.Count + 1 To 12
                                             btnBarFreq.Add("   1.000.000")
                                         Next
                                     End If
@@ -532,16 +532,16 @@ Partial Public Class CTR
                                 btnBarMode.Clear()
                                 If InStr(Line, "^") > 0 Then
                                     TempStr = ""
-                                    For xx = 1 To Line.Length
-                                        If Not Mid(Line, xx, 1) = "^" Then
-                                            TempStr = TempStr & Mid(Line, xx, 1)
+                                    For i = 1 To Line.Length
+                                        If Not Mid(Line, i, 1) = "^" Then
+                                            TempStr = TempStr & Mid(Line, i, 1)
                                         Else
                                             btnBarMode.Add(TempStr)
                                             TempStr = ""
                                         End If
                                     Next
                                     If btnBarMode.Count < 12 Then
-                                        For xx = btnBarMode.Count + 1 To 12
+                                        For i = btnBarMode.Count + 1 To 12
                                             btnBarMode.Add("AM")
                                         Next
                                     End If
@@ -552,16 +552,16 @@ Partial Public Class CTR
                                 btnBarTone.Clear()
                                 If InStr(Line, "^") > 0 Then
                                     TempStr = ""
-                                    For xx = 1 To Line.Length
-                                        If Not Mid(Line, xx, 1) = "^" Then
-                                            TempStr = TempStr & Mid(Line, xx, 1)
+                                    For i = 1 To Line.Length
+                                        If Not Mid(Line, i, 1) = "^" Then
+                                            TempStr = TempStr & Mid(Line, i, 1)
                                         Else
                                             btnBarTone.Add(Trim(TempStr))
                                             TempStr = ""
                                         End If
                                     Next
                                     If btnBarTone.Count < 12 Then
-                                        For xx = btnBarTone.Count + 1 To 12
+                                        For i = btnBarTone.Count + 1 To 12
                                             btnBarTone.Add(" ")
                                         Next
                                     End If
@@ -572,9 +572,9 @@ Partial Public Class CTR
                                 btnBarToneType.Clear()
                                 If InStr(Line, "^") > 0 Then
                                     TempStr = ""
-                                    For xx = 1 To Line.Length
-                                        If Not Mid(Line, xx, 1) = "^" Then
-                                            TempStr = TempStr & Mid(Line, xx, 1)
+                                    For i = 1 To Line.Length
+                                        If Not Mid(Line, i, 1) = "^" Then
+                                            TempStr = TempStr & Mid(Line, i, 1)
                                         Else
                                             ' Val reads leading digits and gives 0 for text that
                                             ' isn't a number.
@@ -583,7 +583,7 @@ Partial Public Class CTR
                                         End If
                                     Next
                                     If btnBarToneType.Count < 12 Then
-                                        For xx = btnBarToneType.Count + 1 To 12
+                                        For i = btnBarToneType.Count + 1 To 12
                                             btnBarToneType.Add(0)
                                         Next
                                     End If
@@ -594,16 +594,16 @@ Partial Public Class CTR
                                 btnBarTxOffset.Clear()
                                 If InStr(Line, "^") > 0 Then
                                     TempStr = ""
-                                    For xx = 1 To Line.Length
-                                        If Not Mid(Line, xx, 1) = "^" Then
-                                            TempStr = TempStr & Mid(Line, xx, 1)
+                                    For i = 1 To Line.Length
+                                        If Not Mid(Line, i, 1) = "^" Then
+                                            TempStr = TempStr & Mid(Line, i, 1)
                                         Else
                                             btnBarTxOffset.Add(Trim(TempStr))
                                             TempStr = ""
                                         End If
                                     Next
                                     If btnBarTxOffset.Count < 12 Then
-                                        For xx = btnBarTxOffset.Count + 1 To 12
+                                        For i = btnBarTxOffset.Count + 1 To 12
                                             btnBarTxOffset.Add(" ")
                                         Next
                                     End If
