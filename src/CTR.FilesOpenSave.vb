@@ -67,10 +67,10 @@ Partial Public Class CTR
     Private Sub OpenListFile(ByVal ask As Boolean)
         Dim inCnt As Integer
         Dim inLst As Integer
-        Dim inRec As Integer
+        Dim inComma As Integer
         Dim stRecord As String
         Dim stChar As String
-        Dim inLen As Integer
+        Dim inStart As Integer
         Dim inCnt2 As Integer
         Dim boFileChanged As Boolean
         ' Re-entrancy guard. Every exit after the flag is set must pass through DoneNg, which is
@@ -103,20 +103,20 @@ Partial Public Class CTR
                 Try
                     ' Try opening the file and assign to my StreamReader
                     myInput = File.OpenText(.FileName)
-                    Dim stFirstLine As String = myInput.ReadLine()
+                    Dim stLine As String = myInput.ReadLine()
                     ' The first line is the header. It must contain "NAME", in any case, starting
                     ' at column 1 to 3. For example "NAME,FREQ" matches at 1 and "\"Name\",..."
-                    ' matches at 2. The header also primes stFirstLine so the loop below is
+                    ' matches at 2. The header also primes stLine so the loop below is
                     ' entered.
-                    If stFirstLine <> "" And InStr(UCase(stFirstLine), "NAME") > 0 _
-                        And InStr(UCase(stFirstLine), "NAME") < 4 Then
+                    If stLine <> "" And InStr(UCase(stLine), "NAME") > 0 _
+                        And InStr(UCase(stLine), "NAME") < 4 Then
                         grdList.Visible = False
                         freqList.Clear()
                         lblListModified.Visible = False
                         boListModified = False
                         lblListName.Text = .FileName
                         inLst = 0
-                        Do Until Trim(stFirstLine) = ""
+                        Do Until Trim(stLine) = ""
                             ' Without a registration key, the load stops after 3 rows. The check
                             ' runs before the 4th record is read.
                             If Trim(regKey) = "" And inLst >= 3 Then
@@ -131,7 +131,7 @@ Partial Public Class CTR
                             ' gives "", so the blank check below ends the load. A blank line in
                             ' the middle of the file also ends it, and later rows are ignored.
                             stRecord = myInput.ReadLine()
-                            stFirstLine = ""
+                            stLine = ""
 
                             ' Every double quote is removed. Quotes are not treated as CSV
                             ' quoting, so a comma inside quotes still splits the field.
@@ -139,35 +139,35 @@ Partial Public Class CTR
                                 For inCnt2 = 1 To stRecord.Length
                                     stChar = Mid(stRecord, inCnt2, 1)
                                     If stChar <> Chr(34) Then
-                                        stFirstLine = stFirstLine & stChar
+                                        stLine = stLine & stChar
                                     End If
                                 Next
                             Else
-                                stFirstLine = stRecord
+                                stLine = stRecord
                             End If
-                            If Trim(stFirstLine) <> "" Then
+                            If Trim(stLine) <> "" Then
                                 ' The row is added to freqList before any grid cell of row inLst
                                 ' is written.
                                 newRow = freqList.NewRow
                                 freqList.Rows.Add(newRow)
                                 With grdList
-                                    inRec = 1
+                                    inComma = 1
                                     ' Column 0 holds the 1-based row number. Columns 1 to 9 hold
                                     ' the comma-separated fields.
                                     .Item(inLst, 0) = inLst + 1
                                     inLst += 1
-                                    inLen = 1
+                                    inStart = 1
                                     For inCnt = 1 To 9
-                                        ' inLen is the 1-based start of the field and inRec is the
+                                        ' inStart is the 1-based start of the field and inComma is the
                                         ' next comma, or Length + 1 when there is none. For
                                         ' "A,14.200,,USB" the fields are "A", "14.200", "" and
                                         ' "USB". Fields 5 to 9 are "", because InStr returns 0
-                                        ' once inLen passes the end. Fields after the ninth are
+                                        ' once inStart passes the end. Fields after the ninth are
                                         ' dropped.
-                                        inRec = InStr(inLen, stFirstLine, ",")
-                                        If inRec < 1 Then inRec = stFirstLine.Length + 1
-                                        If inLen < inRec Then
-                                            stRecord = Trim(Mid(stFirstLine, inLen, inRec - inLen))
+                                        inComma = InStr(inStart, stLine, ",")
+                                        If inComma < 1 Then inComma = stLine.Length + 1
+                                        If inStart < inComma Then
+                                            stRecord = Trim(Mid(stLine, inStart, inComma - inStart))
                                             If stRecord = "," Then stRecord = ""
                                         Else
                                             stRecord = ""
@@ -181,7 +181,7 @@ Partial Public Class CTR
                                                 ChkDecimalFormat(stRecord)
                                         End Select
                                         .Item(inLst - 1, inCnt) = stRecord
-                                        inLen = inRec + 1
+                                        inStart = inComma + 1
 
                                     Next inCnt
                                 End With
@@ -551,7 +551,7 @@ DoneNg:
 
     End Sub
 
-    'Save the log file to Logfile.txt in \My Documents\CTR\ directory
+    'Save the DX cluster log to a text file the user picks; the dialog starts in \My Documents\CTR\
     Private Sub SaveDXLogFile()
 
         Dim MyMsgBoxResult As MsgBoxResult
