@@ -7,9 +7,9 @@ Partial Public Class CTR
     Inherits System.Windows.Forms.Form
 
     Private Sub SaveListFile()
-        Dim X, Y As Integer
+        Dim inRow, inCol As Integer
         Dim SWFileOut As System.IO.StreamWriter
-        Dim chVal As String
+        Dim stCell As String
         Dim outData As String
 
         With saveFileDialog
@@ -23,23 +23,23 @@ Partial Public Class CTR
                 SWFileOut.WriteLine("Name,RxFreq,RxMode,Shift,Offset,TnType,TnCode,Show,Notes")
                 ' The row count comes from freqList but the values come from grdList, so the grid
                 ' must show the table's rows in the same order.
-                For X = 0 To freqList.Rows.Count - 1
+                For inRow = 0 To freqList.Rows.Count - 1
                     outData = ""
                     ' Only grid columns 1 to 8 are joined here, each followed by a comma; column 0
                     ' is never written, and column 9 closes the row, giving the nine header
                     ' fields.
-                    For Y = 1 To 8  'replace any commas in strings with periods here
+                    For inCol = 1 To 8  'replace any commas in strings with periods here
                         Try
                             ' A cell that cannot be read is written as an empty field, so every
                             ' row keeps nine fields.
-                            chVal = Convert.ToString(grdList.Item(X, Y))
-                            If InStr(chVal, ",") > 0 Then chVal = Replace(chVal, ",", ".")
+                            stCell = Convert.ToString(grdList.Item(inRow, inCol))
+                            If InStr(stCell, ",") > 0 Then stCell = Replace(stCell, ",", ".")
                         Catch
-                            chVal = ""
+                            stCell = ""
                         End Try
-                        outData &= chVal & ","
+                        outData &= stCell & ","
                     Next
-                    outData &= Convert.ToString(grdList.Item(X, 9))
+                    outData &= Convert.ToString(grdList.Item(inRow, 9))
                     SWFileOut.WriteLine(outData)
                 Next
             End If
@@ -117,9 +117,9 @@ Partial Public Class CTR
         Dim rowIndex As Integer
         Dim strFreq, strMode, strName, strOffset, strNotes As String
         Dim strToneType, strTone, strDCS As String
-        Dim W As String
+        Dim stMHz As String
         Dim modeCmd As Byte  'command sent to set up operating mode
-        Dim Z As System.Windows.Forms.Label
+        Dim memLabel As System.Windows.Forms.Label
 
         If chkOnLine.Checked = False Then Exit Sub
         ' Polling stays off while commands are sent; every path after this point reaches EndProc,
@@ -272,13 +272,13 @@ Partial Public Class CTR
             End Select
             If modeCmd < 255 Then
                 Try
-                    ' W is the whole-MHz part, e.g. "146.520" gives "146".
-                    W = Trim(Mid(strFreq, 1, InStr(strFreq, ".") - 1))
+                    ' stMHz is the whole-MHz part, e.g. "146.520" gives "146".
+                    stMHz = Trim(Mid(strFreq, 1, InStr(strFreq, ".") - 1))
                 Catch
                 End Try
                 ' For example, 88 MHz lies in this range, so no mode command is sent and only the
                 ' frequency goes out.
-                If Convert.ToSingle(W) > 75.9 And Convert.ToSingle(W) < 108 Then 'mode change msg for split operation not needed if FM band
+                If Convert.ToSingle(stMHz) > 75.9 And Convert.ToSingle(stMHz) < 108 Then 'mode change msg for split operation not needed if FM band
                     strFreq = strFreq
                 Else
                     SetMode(modeCmd, strFreq)
@@ -351,12 +351,12 @@ SetDefault:                     cboToneType.SelectedIndex = 0
         Else
             lblNotes.Text = ""
         End If
-        Z = lblMem
-        Z.Visible = True
+        memLabel = lblMem
+        memLabel.Visible = True
         ' The memory number is 1-based, e.g. row 0 shows "M#1".
-        Z.Text = "M#" & Convert.ToString(rowIndex + 1)
+        memLabel.Text = "M#" & Convert.ToString(rowIndex + 1)
 EndProc:
-        Z = Nothing  'release object resources
+        memLabel = Nothing  'release object resources
         EnableTmrPoll()
     End Sub
 
