@@ -25,7 +25,7 @@ Partial Public Class CTR
         If inEditList = True Then Exit Sub
         inEditList = True
         Dim i As Integer
-        Dim ctrlType As String
+        Dim stShift As String
         With pnlEditList
             .Top = 0
             .Left = 0
@@ -47,8 +47,8 @@ Partial Public Class CTR
             ' One entry per list row, in row order, so a header index is always a grid row index.
             cboEditListHeader.Items.Add("M#" & CStr(i + 1) & ": " & Trim(Convert.ToString(grdList(i, 1))))
         Next
-        ' row must be a valid index here; mnuListEdit only calls this when the list has at least
-        ' one row.
+        ' row must be a valid index here. mnuListEdit calls this only when the list has at least
+        ' one row, and AddFreq2List has just added one; btnCtrlEdit_Click does not check.
         cboEditListHeader.Text = Convert.ToString(cboEditListHeader.Items(row))
         ' The DCS combo sits exactly over the tone combo, and only one of them is shown at a time.
         cboListDCS.Left = cboListTone.Left
@@ -79,10 +79,10 @@ Partial Public Class CTR
 
             ' Offset and tone fields apply only to modes beginning with "FM".
             If InStr(UCase(cboListRxMode.Text), "FM") = 1 Then
-                ctrlType = Convert.ToString(.Item(row, 4))
+                stShift = Convert.ToString(.Item(row, 4))
                 ' The offset is stored as a sign in column 4 and a size in column 5; "+" and "0.6"
                 ' show as "+0.6". Without a sign the field is left empty.
-                If ctrlType = "+" OrElse ctrlType = "-" Then _
+                If stShift = "+" OrElse stShift = "-" Then _
                 txtListOffset.Text = Convert.ToString(.Item(row, 4)) & _
                     Convert.ToString(.Item(row, 5)) Else txtListOffset.Text = ""
 
@@ -506,8 +506,8 @@ Partial Public Class CTR
         lblListModified.Visible = True
         boListModified = True
 
-        Dim chr As String = UCase(txtEditReturn.Text)
-        If chr = "SAVE" OrElse chr = "EDIT" Then tabCtrl.SelectedTab = tabControl
+        Dim stEditReturn As String = UCase(txtEditReturn.Text)
+        If stEditReturn = "SAVE" OrElse stEditReturn = "EDIT" Then tabCtrl.SelectedTab = tabControl
 
     End Sub
 
@@ -518,7 +518,7 @@ Partial Public Class CTR
         Static inValueChanged As Boolean
         If inValueChanged = True Then Return
         inValueChanged = True
-        Dim i, si, ei As Integer
+        Dim i As Integer
         If chkOnLine.Checked = True Then
             Select Case cboScanType.SelectedIndex
                 Case inScanBand, inScanRange, _
@@ -627,9 +627,7 @@ Partial Public Class CTR
                         ' If nothing was found ahead or behind, the search wraps to rows 0 through
                         ' the current row. The current row counts, so a lone priority memory is
                         ' sent again.
-                        si = 0
-                        ei = grdList.CurrentRowIndex
-                        For i = si To ei
+                        For i = 0 To grdList.CurrentRowIndex
                             If InStr(Convert.ToString(grdList(i, 1)), "*") = 1 Then
                                 grdList.CurrentRowIndex = i
                                 SendList2Radio("LIST")
