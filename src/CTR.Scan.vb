@@ -29,7 +29,7 @@ Partial Public Class CTR
                 mnuLogOptions.Text = " "
                 mnuDXOptions.Text = " "
                 mnuKeyOptions.Text = " "
-            Case 1 'Tuner
+            Case 1 'Log
                 mnuScanOptions.Text = "    "
                 mnuListOptions.Text = " "
                 mnuLogOptions.Text = "Log-Options"
@@ -98,7 +98,7 @@ Partial Public Class CTR
 
     Private Sub AddFreq2List(ByVal saveCurrent As Integer)
         If saveCurrent <> 2 Then tabCtrl.SelectedTab = tabList
-        Dim temp As String
+        Dim stTxOffset As String
         Dim txoffset As Single
         ' A blank regKey caps the list at three rows, so the fourth row is never added.
         If Trim(regKey) = "" And freqList.Rows.Count >= 3 Then
@@ -130,12 +130,12 @@ Partial Public Class CTR
                     .Item(.CurrentRowIndex, 2) = txtFreq.Text
                 End If
                 .Item(.CurrentRowIndex, 3) = cboMode.Text
-                temp = txtTxOffset.Text
-                ChkDecimalFormat(temp)
+                stTxOffset = txtTxOffset.Text
+                ChkDecimalFormat(stTxOffset)
                 ' Text that does not convert leaves txoffset at 0, so the shift columns stay
                 ' blank.
                 Try
-                    txoffset = temp
+                    txoffset = stTxOffset
                 Catch : End Try
                 ' The sign and the size are stored apart. Example: -0.6 gives "-" and 0.6.
                 If txoffset < 0 Then
@@ -409,7 +409,7 @@ FinishScan:         inScanning = 0
                 Case Else : txOffset = 5
             End Select
         End With
-        Dim bandOffset As Integer = CType(cboBand.SelectedIndex, Int32) - 9
+        Dim bandOffset As Integer = cboBand.SelectedIndex - 9
         ' Each 3-minute cycle has 18 ten-second slots, and each band runs one slot behind the band
         ' below it, so the band offset is subtracted. Example: minute 4 and second 25 give slot
         ' 1*6+2 = 8; band index 11 gives offset 2, so the pointer is 6.
@@ -457,24 +457,21 @@ FinishScan:         inScanning = 0
     End Sub
 
     Private Sub mnuScanSpeed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuScanSpeed.Click
-        Dim temp As String = Convert.ToString(inScanSpeed)
-        txtFreqInput.Text = Trim(temp)
+        txtFreqInput.Text = Trim(Convert.ToString(inScanSpeed))
         txtKeyPadReturnType.Text = "MNUSCANSPEED"
         lblKeyPad.Text = "SCAN SPEED (mSEC)"
         EnableKeyPad()
     End Sub
 
     Private Sub mnuSMtrSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSMtrSet.Click
-        Dim temp As String = Convert.ToString(inSMtrThreshold)
-        txtFreqInput.Text = Trim(temp)
+        txtFreqInput.Text = Trim(Convert.ToString(inSMtrThreshold))
         txtKeyPadReturnType.Text = "MNUSMTRTHRESHOLD"
         lblKeyPad.Text = "S-METER THRESHOLD"
         EnableKeyPad()
     End Sub
 
     Private Sub mnuScanPause_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuScanPause.Click
-        Dim temp As String = Convert.ToString(inScanPause)
-        txtFreqInput.Text = Trim(temp)
+        txtFreqInput.Text = Trim(Convert.ToString(inScanPause))
         txtKeyPadReturnType.Text = "MNUSCANPAUSE"
         lblKeyPad.Text = "SCAN PAUSE (mSEC)"
         EnableKeyPad()
@@ -482,8 +479,8 @@ FinishScan:         inScanning = 0
 
     Private Sub mnuUnSqPause_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUnSqPause.Click
         lblNotes.Text = ""
-        ' inScanType is 1 pause, 2 hold or 3 stop on unsquelch, 4 pause or 5 hold on S-meter, and
-        ' 0 ignores both. Clicking a checked item reverts to 0, and the other five are always
+        ' inScanType is 1 pause, 2 hold or 3 stop on unsquelch, 4 pause, 5 hold or 6 stop on
+        ' S-meter, and 0 ignores both. Clicking a checked item reverts to 0, and the other five are always
         ' cleared.
         If mnuUnSqPause.Checked = False Then
             inScanType = 1
