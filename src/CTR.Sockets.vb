@@ -103,9 +103,7 @@ Partial Public Class CTR
 	'Polling speed (in milliseconds) entry
 	Private Sub mnuPollSpeed_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuPollSpeed.Click
 		' Get poll speed value
-		Dim stSrc As String
-		stSrc = CStr(inPollSpeed)
-		txtFreqInput.Text = Trim(stSrc)
+		txtFreqInput.Text = Trim(CStr(inPollSpeed))
 		' The keypad is shared; this tag tells its handler where the entered value goes.
 		txtKeyPadReturnType.Text = "MNUPOLLSPEED"
 		lblKeyPad.Text = "POLL SPEED (mSEC)"
@@ -137,33 +135,33 @@ Partial Public Class CTR
 		'========================================================================
 		'THIS SUB PASSES THE GRID COLUMN NUMBER THAT WILL BECOME THE SORTED LIST
 		'========================================================================
-		Dim col2, item2, itm As String
+		Dim stCur, stNext, itm As String
 		Dim intCnt, j As Integer
-		Dim flag As Boolean
+		Dim boSwapped As Boolean
 		
 		grdList.Visible = False
 		Do
-			flag = False
+			boSwapped = False
 			' Stops at Count - 2 because each row is compared with the next one; an empty or
 			' one-row list does no passes.
 			For intCnt = 0 To freqList.Rows.Count - 2
 				'retrieve value of row "col"
-				col2 = freqList.Rows(intCnt).Item(col)
+				stCur = freqList.Rows(intCnt).Item(col)
 				'retrieve value of next row "col"
-				item2 = freqList.Rows(intCnt + 1).Item(col)
+				stNext = freqList.Rows(intCnt + 1).Item(col)
 				'Compare two entries
-				If col2 > item2 Then
+				If stCur > stNext Then
 					'Swap if one value smaller
 					For j = 1 To freqList.Columns.Count - 1
 						itm = freqList.Rows(intCnt).Item(j)
 						freqList.Rows(intCnt).Item(j) = freqList.Rows(intCnt + 1).Item(j)
 						freqList.Rows(intCnt + 1).Item(j) = itm
 					Next
-					flag = True
+					boSwapped = True
 					Exit For
 				End If
 			Next
-		Loop Until Not flag
+		Loop Until Not boSwapped
 		grdList.Visible = True
 		lblListModified.Visible = True
 		boListModified = True
@@ -171,7 +169,7 @@ Partial Public Class CTR
 	
 	
 	Private Sub SayTxt(ByVal txt As String)
-		Dim ulbl1 As String
+		Dim stChar As String
 		Dim i As Integer
 		Dim wav As New Sound
 		
@@ -190,8 +188,8 @@ Partial Public Class CTR
 		Next i
 		'process the string like a zip code
 		For i = 1 To txt.Length
-			ulbl1 = UCase(Mid(txt, i, 1))
-			Select Case ulbl1
+			stChar = UCase(Mid(txt, i, 1))
+			Select Case stChar
 				Case "0"
 					wav.Play(stRootPath & "0.wav")
 				Case "1"
@@ -269,9 +267,9 @@ Partial Public Class CTR
 						Case Else
 							' If the string is not a mode name, letters are spelled one clip each
 							' and any other character plays a pause.
-							Select Case ulbl1
+							Select Case stChar
 								Case "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z"
-									wav.Play(stRootPath & ulbl1 & ".wav")
+									wav.Play(stRootPath & stChar & ".wav")
 								Case Else
 									wav.Play(stRootPath & "Pause.wav")
 							End Select
