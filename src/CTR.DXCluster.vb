@@ -33,16 +33,16 @@ Partial Public Class CTR
     End Sub
 
     Private Sub mnuDXClstrEditTxData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDXClstrEditTxData.Click
-        Dim Name, stmp As String, cnt As Integer
+        Dim stEntry As String, inIndex As Integer
 
         inpPanel.Enabled = True
-        cnt = cboDXClstrTxData.SelectedIndex
-        stmp = InputBox("Edit this item...", "Edit Item", cboDXClstrTxData.Text)
+        inIndex = cboDXClstrTxData.SelectedIndex
+        stEntry = InputBox("Edit this item...", "Edit Item", cboDXClstrTxData.Text)
         ' A cancelled or empty InputBox returns "", which leaves the list unchanged, as does text
         ' typed into the box with no item selected.
-        If stmp.Length > 0 And cnt > -1 Then
-            cboDXClstrTxData.Items.Item(cboDXClstrTxData.SelectedIndex) = stmp
-            cboDXClstrTxData.SelectedIndex = cnt
+        If stEntry.Length > 0 And inIndex > -1 Then
+            cboDXClstrTxData.Items.Item(cboDXClstrTxData.SelectedIndex) = stEntry
+            cboDXClstrTxData.SelectedIndex = inIndex
         End If
         inpPanel.Enabled = False
 
@@ -64,19 +64,19 @@ Partial Public Class CTR
 
     End Sub
     Private Sub mnuDXClstrDelTxData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDXClstrDelTxData.Click
-        Dim Name As MsgBoxResult, stmp As String, cnt As Integer
+        Dim Response As MsgBoxResult, stEntry As String, inIndex As Integer
 
-        cnt = cboDXClstrTxData.SelectedIndex
-        If cnt > -1 Then
-            stmp = cboDXClstrTxData.GetItemText(cboDXClstrTxData.Items.Item(cboDXClstrTxData.SelectedIndex))
-            Name = MsgBox("Delete " & stmp & "?", MsgBoxStyle.YesNo, "Delete Tx Entry")
-            If Name = MsgBoxResult.Yes Then
+        inIndex = cboDXClstrTxData.SelectedIndex
+        If inIndex > -1 Then
+            stEntry = cboDXClstrTxData.GetItemText(cboDXClstrTxData.Items.Item(cboDXClstrTxData.SelectedIndex))
+            Response = MsgBox("Delete " & stEntry & "?", MsgBoxStyle.YesNo, "Delete Tx Entry")
+            If Response = MsgBoxResult.Yes Then
                 cboDXClstrTxData.Items.Remove(cboDXClstrTxData.Items.Item(cboDXClstrTxData.SelectedIndex))
                 ' The item that followed the deleted one takes the same index. If the last item
                 ' was deleted, selection falls back to the first. An emptied list ends with
                 ' nothing selected.
-                If cnt <= cboDXClstrTxData.Items.Count - 1 Then
-                    cboDXClstrTxData.SelectedIndex = cnt
+                If inIndex <= cboDXClstrTxData.Items.Count - 1 Then
+                    cboDXClstrTxData.SelectedIndex = inIndex
                 ElseIf cboDXClstrTxData.Items.Count > 0 Then
                     cboDXClstrTxData.SelectedIndex = 0
                 End If
@@ -89,7 +89,7 @@ Partial Public Class CTR
     Private Sub LookupDXCall()
         Dim Name As String = "", ucall As String, temp(3) As String, urlCall As String
         Dim stmp, stmp2 As String
-        Dim chr_pos, i, From, TeleNter As Integer, noRecord As Boolean
+        Dim chr_pos, i, From, inMailPos As Integer, noRecord As Boolean
         Static cycled As Boolean
         Dim MailString, mystring, BodyStart, BodyEnd As String
 
@@ -147,12 +147,12 @@ Partial Public Class CTR
             If InStr(mystring, "PRODUCED NO RESULTS") > 0 Then Exit Try
 
             If InStr(mystring, MailString) > 0 Then
-                TeleNter = InStr(mystring, MailString)
-                chr_pos = InStr(TeleNter, mystring, "<P STYLE=")
+                inMailPos = InStr(mystring, MailString)
+                chr_pos = InStr(inMailPos, mystring, "<P STYLE=")
                 If chr_pos > 0 Then
                     ' Keeps the text from "MAILING(" up to just before "<P STYLE=". The next line
                     ' then skips past the first ">".
-                    mystring = Mid(mystring, TeleNter, chr_pos - 1 - TeleNter)
+                    mystring = Mid(mystring, inMailPos, chr_pos - 1 - inMailPos)
                     mystring = Mid(mystring, InStr(mystring, ">") + 1, mystring.Length)
                     Do While InStr(mystring, "<P>") > 0
                         mystring = Mid(mystring, 1, InStr(mystring, "<P>") - 1) & _
@@ -209,12 +209,12 @@ Partial Public Class CTR
                         stmp = stmp2 & vbCr & "<<<Provided by QRZ.com>>>"
                         MsgBox(stmp, , "Lookup " & ucall)
                         If pnlEditLog.Visible Then
-                            Dim vb As MsgBoxResult = MsgBoxResult.Yes
+                            Dim Response As MsgBoxResult = MsgBoxResult.Yes
                             ' Existing Name or QTH text is replaced only after the user confirms.
                             ' Empty fields are filled without asking.
                             If Trim(txtLogEditName.Text) <> "" Or Trim(txtLogEditQTH.Text) <> "" Then _
-                                vb = MsgBox("Overwrite existing Name and QTH data in the Log Edit window?", MsgBoxStyle.YesNo, "Save to Log")
-                            If vb = MsgBoxResult.Yes Then
+                                Response = MsgBox("Overwrite existing Name and QTH data in the Log Edit window?", MsgBoxStyle.YesNo, "Save to Log")
+                            If Response = MsgBoxResult.Yes Then
                                 txtLogEditName.Text = Name
                                 stmp = ""
                                 For i = 1 To 3
@@ -264,15 +264,15 @@ Cont0:
     Private Sub DXSocTxRx(ByVal txt As String)
         Dim data(), buf(255) As Byte, str As String
         Dim stmp, stmp2 As String
-        Dim sock() As Byte = {13, 10}
-        Dim i, g, len, From As Integer
+        Dim btCrLf() As Byte = {13, 10}
+        Dim i, g, inMaxLen, From As Integer
         Static DemocsOut As Integer
         Dim ascil As System.Text.Encoding = System.Text.Encoding.ASCII
 
         data = ascil.GetBytes(txt)
         ' Maximum characters per list line. Received text longer than this is wrapped, and shorter
         ' text takes the simpler branch below.
-        len = 31
+        inMaxLen = 31
 
         If Trim(regKey) = "" And DemocsOut >= 3 Then
             MsgBox("This program is not registered." & vbCr & "It is limited to 3 DX spots." & vbCr & vbCr & _
@@ -288,7 +288,7 @@ Cont0:
             ' non-ASCII characters into "?". Calling with an empty string only polls for received
             ' data.
             socDX.Send(data, data.Length, SocketFlags.None)
-            socDX.Send(sock, sock.Length, SocketFlags.None)
+            socDX.Send(btCrLf, btCrLf.Length, SocketFlags.None)
             lstLog.Items.Add("Tx: " & txt)
             Save2DXLog("Tx: " & txt, True)
             ' Lets the UI repaint between sending and receiving. This can pump queued timer ticks,
@@ -331,11 +331,11 @@ NextSpot:
 
         End If
 Cont0:
-        If str.Length > len Then
+        If str.Length > inMaxLen Then
             stmp = ""
             For From = 0 To (str.Length - 1)
 nxtline:
-                For g = 1 To len
+                For g = 1 To inMaxLen
                     If From + g > str.Length Then GoTo nxt1
                     stmp2 = Mid(str, From + g, 1)
                     If stmp2 = vbCr OrElse stmp2 = vbLf Then
@@ -363,7 +363,7 @@ nxtline:
                     End If
 nxt2:
                     stmp = stmp & Mid(str, From + g, 1)
-                    If stmp.Length >= len Then
+                    If stmp.Length >= inMaxLen Then
                         If stmp <> " " And Trim(stmp) <> "" Then
                             lstLog.Items.Add(stmp)
                             Save2DXLog(stmp, True)
