@@ -6,7 +6,7 @@ Partial Public Class CTR
 
     'selects item from lstLog
     Private Sub lstLog_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstLog.SelectedIndexChanged
-        Dim strMHz, strFreq, strNote As String
+        Dim strCall, strFreq, strNote As String
         Dim intPos1, intPos2 As Int32
 
         ' The spot is parsed only while scanning for DX, when tmrSocDX is stopped, when
@@ -40,7 +40,7 @@ Partial Public Class CTR
                         intPos2 = strTmp.Length + 1
                     End If
                     If intPos2 > intPos1 Then
-                        strMHz = Mid(strTmp, intPos1, intPos2 - intPos1)
+                        strCall = Mid(strTmp, intPos1, intPos2 - intPos1)
                     End If
 
                     'get note
@@ -59,14 +59,14 @@ Partial Public Class CTR
                     End If
 
                     'save DX call
-                    If Trim(strMHz) <> "" Then
+                    If Trim(strCall) <> "" Then
                         mnuDXClstrSave2Log.Enabled = True
                         btnDXLookupCall.Enabled = True
-                        lblName.Text = "DX: " + strMHz
+                        lblName.Text = "DX: " + strCall
                         lblName.Refresh()
                         ' Lets the label repaint before the call is spoken.
                         System.Windows.Forms.Application.DoEvents()
-                        stDXCall = UCase(strMHz)
+                        stDXCall = UCase(strCall)
                         If (mnuAnnounceCall.Checked) Then
                             ' stMYCall holds the last call spoken, so reselecting the same spot
                             ' does not repeat it unless ValueMember is empty.
@@ -143,7 +143,7 @@ Partial Public Class CTR
 
     'checks band plans for default mode
     Private Sub ChkBandPlan(ByVal freq As String)
-        Dim sngFreq2 As Double
+        Dim dblFreq As Double
         Dim strMode As String = ""
 
         ' No default mode when the combo's mode is in use, when off-line, or when there is no
@@ -155,11 +155,11 @@ Partial Public Class CTR
         ' Val reads up to two places after the first point and stops at the second one, so
         ' "14.025.0" gives 14.02. Each range therefore ends on a x.x9 style bound, and no value
         ' falls between two neighbouring Cases.
-        sngFreq2 = Val(Mid(freq, 1, InStr(freq, ".") + 2))
+        dblFreq = Val(Mid(freq, 1, InStr(freq, ".") + 2))
         ' The first matching Case wins, so the band segments must stay above the two catch-alls.
         ' Anything off a listed segment becomes AM below 30 and FM from 30 up, and text Val cannot
         ' read gives 0, which is AM; strMode is never left empty here.
-        Select Case sngFreq2
+        Select Case dblFreq
             Case 0.5 To 1.79
                 strMode = "AM"
             Case 1.8 To 1.84
@@ -401,15 +401,13 @@ Partial Public Class CTR
     'changes scanning mode from edit scan mode
     Private Sub cboScanType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboScanType.SelectedIndexChanged
         Dim pnlC As Panel
-        Dim intIdx As Integer
 
         ' Unchecking raises chkDXClstrScan4DX_CheckStateChanged, which does its own scan setup
         ' unless it is the caller.
         chkDXClstrScan4DX.Checked = False
         Call SetScanMode(False)
 
-        intIdx = cboScanType.SelectedIndex
-        Select Case intIdx
+        Select Case cboScanType.SelectedIndex
             Case inScanRangeEdit
                 pnlC = pnlScanRange
                 txtScanOldStart.Text = txtScanStart.Text
@@ -514,7 +512,7 @@ Partial Public Class CTR
         If Mid(txtLogEditReturn.Text, 1, 8) = "SAVECTRL" Or Mid(txtLogEditReturn.Text, 1, 7) = "SAVEKEY" Then
             i = logList.Rows.Count - 1
         Else
-            i = CInt(grdLog.CurrentRowIndex)
+            i = grdLog.CurrentRowIndex
         End If
 
         ' bolExit blocks a nested run; the Catch below lets it always be cleared at the end.
@@ -535,7 +533,7 @@ Partial Public Class CTR
 
         'fills in the control boxes from the grid
         Try
-            DG = CType(Me.grdLog, DataGrid)
+            DG = Me.grdLog
             ' Columns 0 to 20 must keep this order: date, call, freq, mode, power, RST sent and
             ' received, name, QTH, notes, QSL sent and received, band, operator, contest ID, STX,
             ' SRX and four results.
@@ -612,7 +610,7 @@ Partial Public Class CTR
             txtLogEditCall.Text = ""
             stDXCall = ""
         Else
-            grdLog.CurrentRowIndex = CInt(grdLog.CurrentRowIndex) + 1
+            grdLog.CurrentRowIndex = grdLog.CurrentRowIndex + 1
             Call EditLog()
         End If
 
