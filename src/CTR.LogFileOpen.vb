@@ -36,15 +36,15 @@ Partial Public Class CTR
         txtLogEditReturn.Text = ""
     End Sub
     Private Sub DeleteLogEntry()
-        Dim stReturn As MsgBoxResult
+        Dim msgRet As MsgBoxResult
         Dim intRowIdx As Integer
         Dim a_Row As DataRow
         Dim a_RowColl As DataRowCollection
         Dim intColIdx As Integer
 
         intRowIdx = grdLog.CurrentRowIndex
-        stReturn = MsgBox("Are you sure you want to delete the " & CStr(grdLog.Item(intRowIdx, 0)) & " entry?", MsgBoxStyle.YesNo, "Delete Log Entry")
-        If stReturn = MsgBoxResult.Yes Then
+        msgRet = MsgBox("Are you sure you want to delete the " & CStr(grdLog.Item(intRowIdx, 0)) & " entry?", MsgBoxStyle.YesNo, "Delete Log Entry")
+        If msgRet = MsgBoxResult.Yes Then
 
 
             a_RowColl = logList.Rows
@@ -129,13 +129,13 @@ Partial Public Class CTR
         Dim stUCTagName As String
         Dim stTagName As String
         Dim stTagValue As String
-        Dim stErr As Exception
-        Dim F As Integer
+        Dim ex As Exception
+        Dim inTagEnd As Integer
         Static busy As Boolean
-        Dim MyDate As String
-        Dim TimeTmp As String
+        Dim stCellTime As String
+        Dim stCellDate As String
 
-        Dim x As Integer
+        Dim inTagStart As Integer
         Dim stLogDate As String
 
         ' A static flag keeps a second open from starting while one is already running.
@@ -186,12 +186,12 @@ Partial Public Class CTR
                         RowCntr = -1
                         stFileLine = a_SR.ReadToEnd
                         a_SR.Close()
-                        x = 1
+                        inTagStart = 1
                         ' Parsing starts after <EOH>, as tags in the header are not log data.
-                        F = InStr(UCase(stFileLine), "<EOH>") + 1
+                        inTagEnd = InStr(UCase(stFileLine), "<EOH>") + 1
                         If stFileLine.Length > 0 Then
 
-Label1:
+NextRecord:
                             While True
 
                                 ' Unregistered copies stop after rows 0, 1 and 2, which matches
@@ -210,15 +210,15 @@ Label1:
                                     ' tell whether the other half is already there.
                                     grdLog.Item(RowCntr, 0) = ""
                                     While True
-                                        ' InStr returns 0 when no "<" remains, so x becomes 1 and
-                                        ' parsing ends. F then moves to the matching ">" so the
-                                        ' next search starts past this tag.
-                                        x = InStr(F, stFileLine, "<") + 1
-                                        If x = 1 Then Exit While
-                                        F = InStr(x, stFileLine, ">")
+                                        ' InStr returns 0 when no "<" remains, so inTagStart
+                                        ' becomes 1 and parsing ends. inTagEnd then moves to the
+                                        ' matching ">" so the next search starts past this tag.
+                                        inTagStart = InStr(inTagEnd, stFileLine, "<") + 1
+                                        If inTagStart = 1 Then Exit While
+                                        inTagEnd = InStr(inTagStart, stFileLine, ">")
                                         ' Tag names are upper-cased, so the Select cases and the
                                         ' user-tag slot names compare in upper case only.
-                                        stUCTagName = UCase(Mid(stFileLine, x, F - x))
+                                        stUCTagName = UCase(Mid(stFileLine, inTagStart, inTagEnd - inTagStart))
                                         If InStr(stUCTagName, ":") > 0 Then
                                             stTagName = Mid(stUCTagName, 1, InStr(stUCTagName, ":") - 1)
                                             ' Reads the value that follows the closing bracket,
@@ -227,13 +227,13 @@ Label1:
                                             ' "MODE" and value "CW". Val stops at the first
                                             ' non-digit, so a type suffix as in "FREQ:6:N" still
                                             ' yields 6.
-                                            stTagValue = Mid(stFileLine, F + 1, CInt(Val(Mid(stUCTagName, InStr(stUCTagName, ":") + 1, 5))))
+                                            stTagValue = Mid(stFileLine, inTagEnd + 1, CInt(Val(Mid(stUCTagName, InStr(stUCTagName, ":") + 1, 5))))
                                         Else
                                             stTagName = stUCTagName
                                         End If
                                         Select Case stTagName
                                             Case "QSO_DATE"
-                                                MyDate = CStr(grdLog.Item(RowCntr, 0))
+                                                stCellTime = CStr(grdLog.Item(RowCntr, 0))
                                                 ' QSO_DATE is taken as yyyymmdd: characters 1-4
                                                 ' year, 5-6 month, 7-8 day, reordered here to the
                                                 ' format checked in the menu.
@@ -261,24 +261,24 @@ Label1:
                                                 ' The date is put in front of any time already read,
                                                 ' so the cell reads date then time whichever tag
                                                 ' comes first in the record.
-                                                If MyDate.Length > 0 Then
+                                                If stCellTime.Length > 0 Then
 
-                                                    stLogDate = stLogDate & " " & MyDate
+                                                    stLogDate = stLogDate & " " & stCellTime
 
                                                 End If
                                                 grdLog.Item(RowCntr, 0) = stLogDate
 
                                             Case "TIME_ON"
-                                                TimeTmp = CStr(grdLog.Item(RowCntr, 0))
+                                                stCellDate = CStr(grdLog.Item(RowCntr, 0))
                                                 ' TIME_ON is taken as HHMMSS, so "123456" becomes
                                                 ' "12:34:56" and is added after any date already in
                                                 ' the cell.
-                                                If TimeTmp.Length = 0 Then
+                                                If stCellDate.Length = 0 Then
                                                     stLogDate = Mid(stTagValue, 1, 2) & ":" & _
                                                                 Mid(stTagValue, 3, 2) & ":" & _
                                                                 Mid(stTagValue, 5, 2)
                                                 Else
-                                                    stLogDate = TimeTmp & " " & Mid(stTagValue, 1, 2) & ":" & _
+                                                    stLogDate = stCellDate & " " & Mid(stTagValue, 1, 2) & ":" & _
                                                                 Mid(stTagValue, 3, 2) & ":" & _
                                                                 Mid(stTagValue, 5, 2)
                                                 End If
@@ -344,8 +344,8 @@ Label1:
                                             ' so the demo limit is checked again and a new row is
                                             ' added. Stop when no further tag follows.
                                             Case "EOR"
-                                                If InStr(F, stFileLine, "<") > 0 Then
-                                                    GoTo Label1
+                                                If InStr(inTagEnd, stFileLine, "<") > 0 Then
+                                                    GoTo NextRecord
                                                 Else
                                                     Exit While
                                                 End If
@@ -398,7 +398,7 @@ Label1:
                                                 End If
 
                                         End Select
-                                        If InStr(F, stFileLine, "<") <= 0 Then Exit While
+                                        If InStr(inTagEnd, stFileLine, "<") <= 0 Then Exit While
 
                                     End While
                                 End If
@@ -413,9 +413,9 @@ Label1:
                             End If
                         End If
                     End If
-                Catch stErr
+                Catch ex
                     ' Only a file the user picked is reported.
-                    If ask Then MsgBox("Unable to read " & .FileName & vbCr & stErr.Message, MsgBoxStyle.OkOnly, "Invalid Log File")
+                    If ask Then MsgBox("Unable to read " & .FileName & vbCr & ex.Message, MsgBoxStyle.OkOnly, "Invalid Log File")
                 End Try
             End If
         End With
