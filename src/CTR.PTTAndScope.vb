@@ -107,12 +107,12 @@ Partial Public Class CTR
     Private Sub tmrSocRadio_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmrSocRadio.Tick
         ' Guards against a tick starting while an earlier tick is still inside RadioSocTxRx.
         Static boSocBusy As Boolean
-        Dim parameter(1) As Byte
+        Dim unusedCmd(1) As Byte
         If boSocBusy Then Exit Sub
         boSocBusy = True
         Try
             If socRadio.Connected Then
-                RadioSocTxRx(parameter, False)
+                RadioSocTxRx(unusedCmd, False)
             End If
         Catch
             ' lstLog.ValueMember holds this marker only while the log lines are added and the link
@@ -342,10 +342,8 @@ Partial Public Class CTR
     End Sub
 
     Private Sub mnuPTTTimeout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuPTTTimeout.Click
-        Dim strData As String
         ' Milliseconds are shown as seconds. This uses "/", not "\", so 1500 shows as "1.5".
-        strData = Convert.ToString(inPTTTimeoutMax / 1000)
-        txtFreqInput.Text = Trim$(strData)
+        txtFreqInput.Text = Trim$(Convert.ToString(inPTTTimeoutMax / 1000))
         txtKeyPadReturnType.Text = "PTTTIMEOUT"
         lblKeyPad.Text = "PTT TIMEOUT (sec)"
         EnableKeyPad()
@@ -552,8 +550,8 @@ Partial Public Class CTR
         boScopeBusy = False
     End Sub
     Private Sub TxScopeFreq()
-        Dim thePos As Integer, step1 As Long, freqPanCmd As String, sliderScale As Integer
-        CalcScopeOffsetFreq(step1)
+        Dim inSteps As Integer, lgStep As Long, freqPanCmd As String, sliderScale As Integer
+        CalcScopeOffsetFreq(lgStep)
         ' Zoom "z" spreads each step over more pixels. At index 2 the scale is 9 with zoom and 3
         ' without.
         If btnZoom.Text = "z" Then
@@ -564,9 +562,9 @@ Partial Public Class CTR
         ' The offset is the pixel distance from column 120 divided by the scale, truncated toward
         ' zero. With inScopeCntr = 156 and index 2, zoom gives 36 \ 9 = 4, so +4000; no zoom gives
         ' 12, so +12000.
-        thePos = (inScopeCntr - 120) \ sliderScale
-        step1 = step1 * thePos
-        freqPanCmd = CStr(lgScopeCenterFreq + step1)
+        inSteps = (inScopeCntr - 120) \ sliderScale
+        lgStep = lgStep * inSteps
+        freqPanCmd = CStr(lgScopeCenterFreq + lgStep)
         If freqPanCmd.Length < 7 Then freqPanCmd = "." & freqPanCmd
         FormatFreq(freqPanCmd)
         lblName.Text = "Scope: " & Trim$(freqPanCmd)
@@ -633,20 +631,20 @@ Partial Public Class CTR
     End Sub
 
     Private Sub picScope_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles picScope.Click
-        Dim thePos As Integer, k As Integer, step1 As Long, freqPanCmd As String, q As Integer
+        Dim inOffset As Integer, inSteps As Integer, lgStep As Long, freqPanCmd As String, q As Integer
         Dim sliderScale As Integer
 
-        CalcScopeOffsetFreq(step1)
+        CalcScopeOffsetFreq(lgStep)
         ' Column 120 is the centre, so a negative value means a click left of centre.
-        thePos = picScope.PointToClient(Windows.Forms.Control.MousePosition).X - 120
+        inOffset = picScope.PointToClient(Windows.Forms.Control.MousePosition).X - 120
         If btnZoom.Text = "z" Then
             sliderScale = cboSliderRes.SelectedIndex * 4 + 1
         Else
             sliderScale = cboSliderRes.SelectedIndex + 1
         End If
-        k = thePos \ sliderScale
-        step1 = step1 * k
-        lgScopeCenterFreq = lgScopeCenterFreq + step1
+        inSteps = inOffset \ sliderScale
+        lgStep = lgStep * inSteps
+        lgScopeCenterFreq = lgScopeCenterFreq + lgStep
 
         freqPanCmd = CStr(lgScopeCenterFreq)
         FormatFreq(freqPanCmd)
@@ -654,20 +652,20 @@ Partial Public Class CTR
         txtFreq.Text = freqPanCmd
         ' The stored trace shifts by the same number of columns so it lines up with the new
         ' centre. Entries with no source are zeroed.
-        If thePos >= 0 Then
+        If inOffset >= 0 Then
             ' A positive shift copies upward and a negative one downward, so each source is read
             ' before it is overwritten.
             For q = 10 To 230
-                If (q + thePos) > 0 And (q + thePos) < (arScope.Count - 1) Then
-                    arScope(q) = arScope(q + thePos)
+                If (q + inOffset) > 0 And (q + inOffset) < (arScope.Count - 1) Then
+                    arScope(q) = arScope(q + inOffset)
                 Else
                     arScope(q) = 0
                 End If
             Next
         Else
             For q = 230 To 10 Step -1
-                If (q + thePos) > 0 And (q + thePos) < (arScope.Count - 1) Then
-                    arScope(q) = arScope(q + thePos)
+                If (q + inOffset) > 0 And (q + inOffset) < (arScope.Count - 1) Then
+                    arScope(q) = arScope(q + inOffset)
                 Else
                     arScope(q) = 0
                 End If
