@@ -65,7 +65,7 @@ Partial Public Class CTR
 
     Private Sub btnBlueSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBlueSave.Click
 
-        Dim strBaud As String, msgRet As MsgBoxResult, baud As String = "", strSpaces As String = ""
+        Dim strName As String, msgRet As MsgBoxResult, baud As String = "", strText As String = ""
         inpPanel.Enabled = False
         With pnlBluetooth
             .Visible = False
@@ -120,10 +120,10 @@ Partial Public Class CTR
                             ''''''''''''''''''''
                             ''    NAME
                             ''''''''''''''''''''
-                            strBaud = Trim(txtBlueName.Text)
-                            If strBaud.Length > 0 Then
-                                lblBlueProgress.Text = "Saving unit name = " & strBaud
-                                .Write("ATSN," & strBaud & vbCr)       ''unit name
+                            strName = Trim(txtBlueName.Text)
+                            If strName.Length > 0 Then
+                                lblBlueProgress.Text = "Saving unit name = " & strName
+                                .Write("ATSN," & strName & vbCr)       ''unit name
                                 .Purge(True, True)
                                 DelayTime(300)
                             End If
@@ -133,18 +133,18 @@ Partial Public Class CTR
                             ''''''''''''''''''''
                             Select Case cboBlueTxPwr.SelectedIndex
                                 Case 1
-                                    strSpaces = ",15,+"
+                                    strText = ",15,+"
                                 Case 2
-                                    strSpaces = ",12,+"
+                                    strText = ",12,+"
                                 Case 3
-                                    strSpaces = ",4,+"
+                                    strText = ",4,+"
                                 Case 4
-                                    strSpaces = ",0,+"
+                                    strText = ",0,+"
                             End Select
-                            ' Index 0 leaves strSpaces empty, so no Tx power command is sent.
-                            If Trim(strSpaces) <> "" Then
+                            ' Index 0 leaves strText empty, so no Tx power command is sent.
+                            If Trim(strText) <> "" Then
                                 lblBlueProgress.Text = "Saving Tx Pwr..."
-                                .Write("ATSPF," & strSpaces & vbCr)     ''tx power
+                                .Write("ATSPF," & strText & vbCr)     ''tx power
                                 .Purge(True, True)
                                 DelayTime(300)
                             End If
@@ -202,15 +202,15 @@ Partial Public Class CTR
                             ' announced to the user.
                             .Enabled = False
 
-                            strSpaces = "Writing to flash."
+                            strText = "Writing to flash."
                             For i As Integer = 1 To 5
                                 DelayTime(1000)
-                                strSpaces &= "."
-                                lblBlueProgress.Text = strSpaces
+                                strText &= "."
+                                lblBlueProgress.Text = strText
                             Next
                             ' The summary below appends with &= when no name was entered, so the
                             ' progress text must be cleared or it would lead the message.
-                            strSpaces = ""
+                            strText = ""
 
                         Case 2      ''SLS
                             With SerialPort
@@ -241,10 +241,10 @@ Partial Public Class CTR
                                 .Purge(True, True)
                                 DelayTime(300)
 
-                                strBaud = Trim(txtBlueName.Text)
-                                If strBaud.Length > 0 Then
-                                    lblBlueProgress.Text = "Saving unit name = " & strBaud
-                                    .Write("SN," & strBaud & vbCr)       ''unit name
+                                strName = Trim(txtBlueName.Text)
+                                If strName.Length > 0 Then
+                                    lblBlueProgress.Text = "Saving unit name = " & strName
+                                    .Write("SN," & strName & vbCr)       ''unit name
                                     .Purge(True, True)
                                     DelayTime(300)
                                 End If
@@ -274,21 +274,21 @@ Partial Public Class CTR
                     ' The summary lists only the properties that were changed. The earlier check
                     ' makes sure at least one was.
                     If Trim(txtBlueName.Text) <> "" Then
-                        strSpaces = "- The name change may not show up in the PPC's Bluetooth list " & _
+                        strText = "- The name change may not show up in the PPC's Bluetooth list " & _
                             "until after the next connect/disconnect cycle." & vbCr & vbCr
                     End If
                     If cboBlueBaud.SelectedIndex > 0 Then
-                        strSpaces &= "- The unit will operate at " & Convert.ToString(cboBlueBaud.SelectedItem) & " baud when used with non-CTR programs." & vbCr & vbCr
+                        strText &= "- The unit will operate at " & Convert.ToString(cboBlueBaud.SelectedItem) & " baud when used with non-CTR programs." & vbCr & vbCr
                     End If
                     If cboBlueTxPwr.SelectedIndex > 0 Then
-                        strSpaces &= "- The unit's power has been set to " & Convert.ToString(cboBlueTxPwr.SelectedItem) & "." & vbCr & vbCr
+                        strText &= "- The unit's power has been set to " & Convert.ToString(cboBlueTxPwr.SelectedItem) & "." & vbCr & vbCr
                     End If
                     If cboBluePower.SelectedIndex = 1 Then
-                        strSpaces &= "- The unit will operate at normal current drain for AC operation (approx 48 mA idle)."
+                        strText &= "- The unit will operate at normal current drain for AC operation (approx 48 mA idle)."
                     ElseIf cboBluePower.SelectedIndex = 2 Then
-                        strSpaces &= "- The unit will operate at low current drain for battery operation (approx 2 mA idle)."
+                        strText &= "- The unit will operate at low current drain for battery operation (approx 2 mA idle)."
                     End If
-                    MessageBox.Show(strSpaces, "Property Update Complete")
+                    MessageBox.Show(strText, "Property Update Complete")
 
                 Catch
                     .Enabled = False
@@ -600,8 +600,8 @@ Partial Public Class CTR
     ''' </summary>
     Private Sub picKeyboard_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picKeyboard.MouseUp
         Dim key As String = ""
-        Dim x As Int32
-        Dim vert3 As Int32
+        Dim inKeyLeft As Int32
+        Dim inKeyTop As Int32
         Dim horiz As Int32
         Dim vert As Int32
 
@@ -612,214 +612,214 @@ Partial Public Class CTR
         ' Rows are bands of about 17 pixels: below 18, 18 to 34, 35 to 51, 52 to 68, then the
         ' bottom row.
         If vert < 18 Then
-            vert3 = 1
+            inKeyTop = 1
             horiz = e.X
             ' Select Case takes the first matching Is < test, so the thresholds in each row must
             ' stay in ascending order.
             Select Case horiz
                 Case Is < 17
                     key = "1"
-                    x = -2
+                    inKeyLeft = -2
                 Case Is < 35
                     key = "2"
-                    x = 17
+                    inKeyLeft = 17
                 Case Is < 52
                     key = "3"
-                    x = 34
+                    inKeyLeft = 34
                 Case Is < 69
                     key = "4"
-                    x = 51
+                    inKeyLeft = 51
                 Case Is < 86
                     key = "5"
-                    x = 68
+                    inKeyLeft = 68
                 Case Is < 104
                     key = "6"
-                    x = 86
+                    inKeyLeft = 86
                 Case Is < 121
                     key = "7"
-                    x = 103
+                    inKeyLeft = 103
                 Case Is < 138
                     key = "8"
-                    x = 120
+                    inKeyLeft = 120
                 Case Is < 155
                     key = "9"
-                    x = 137
+                    inKeyLeft = 137
                 Case Is < 173
                     key = "0"
-                    x = 155
+                    inKeyLeft = 155
                 Case Is < 192
                     key = "/"
-                    x = 174
+                    inKeyLeft = 174
                 Case Is < 212
                     key = "="
-                    x = 194
+                    inKeyLeft = 194
                 Case Else
                     key = Chr(8)
-                    x = 215
+                    inKeyLeft = 215
             End Select
         ElseIf vert < 35 Then
-            vert3 = 18
+            inKeyTop = 18
             horiz = e.X
             Select Case horiz
                 Case Is < 25
                     key = "Q"
-                    x = 7
+                    inKeyLeft = 7
                 Case Is < 45
                     key = "W"
-                    x = 27
+                    inKeyLeft = 27
                 Case Is < 64
                     key = "E"
-                    x = 46
+                    inKeyLeft = 46
                 Case Is < 84
                     key = "R"
-                    x = 66
+                    inKeyLeft = 66
                 Case Is < 102
                     key = "T"
-                    x = 86
+                    inKeyLeft = 86
                 Case Is < 121
                     key = "Y"
-                    x = 103
+                    inKeyLeft = 103
                 Case Is < 139
                     key = "U"
-                    x = 121
+                    inKeyLeft = 121
                 Case Is < 155
                     key = "I"
-                    x = 139
+                    inKeyLeft = 139
                 Case Is < 174
                     key = "O"
-                    x = 156
+                    inKeyLeft = 156
                 Case Is < 193
                     key = "P"
-                    x = 175
+                    inKeyLeft = 175
                 Case Is < 210
                     key = "-"
-                    x = 192
+                    inKeyLeft = 192
                 Case Else
                     key = "="
-                    x = 217
-                    vert3 = 28
+                    inKeyLeft = 217
+                    inKeyTop = 28
             End Select
         ElseIf vert < 52 Then
-            vert3 = 35
+            inKeyTop = 35
             horiz = e.X
             Select Case horiz
                 Case Is < 10
                     key = " "
-                    x = -3
+                    inKeyLeft = -3
                 Case Is < 30
                     key = "A"
-                    x = 12
+                    inKeyLeft = 12
                 Case Is < 48
                     key = "S"
-                    x = 30
+                    inKeyLeft = 30
                 Case Is < 67
                     key = "D"
-                    x = 49
+                    inKeyLeft = 49
                 Case Is < 86
                     key = "F"
-                    x = 68
+                    inKeyLeft = 68
                 Case Is < 106
                     key = "G"
-                    x = 88
+                    inKeyLeft = 88
                 Case Is < 126
                     key = "H"
-                    x = 108
+                    inKeyLeft = 108
                 Case Is < 142
                     key = "J"
-                    x = 126
+                    inKeyLeft = 126
                 Case Is < 160
                     key = "K"
-                    x = 142
+                    inKeyLeft = 142
                 Case Is < 179
                     key = "L"
-                    x = 161
+                    inKeyLeft = 161
                 Case Is < 199
                     key = "?"
-                    x = 181
+                    inKeyLeft = 181
                 Case Else
                     key = "="
-                    x = 217
-                    vert3 = 28
+                    inKeyLeft = 217
+                    inKeyTop = 28
             End Select
         ElseIf vert < 69 Then
-            vert3 = 53
+            inKeyTop = 53
             horiz = e.X
             Select Case horiz
                 Case Is < 24
                     key = " "
-                    x = 0      'shift
+                    inKeyLeft = 0      'shift
                 Case Is < 36
                     key = "Z"
-                    x = 18
+                    inKeyLeft = 18
                 Case Is < 54
                     key = "X"
-                    x = 36
+                    inKeyLeft = 36
                 Case Is < 74
                     key = "C"
-                    x = 56
+                    inKeyLeft = 56
                 Case Is < 92
                     key = "V"
-                    x = 74
+                    inKeyLeft = 74
                 Case Is < 111
                     key = "B"
-                    x = 93
+                    inKeyLeft = 93
                 Case Is < 131
                     key = "N"
-                    x = 112
+                    inKeyLeft = 112
                 Case Is < 154
                     key = "M"
-                    x = 134
+                    inKeyLeft = 134
                 Case Is < 175
                     key = ","
-                    x = 156
+                    inKeyLeft = 156
                 Case Is < 199
                     key = "."
-                    x = 178
+                    inKeyLeft = 178
                 Case Else
                     key = " "
-                    x = 209     'shift
-                    vert3 = 61
+                    inKeyLeft = 209     'shift
+                    inKeyTop = 61
             End Select
         Else
-            vert3 = 72
+            inKeyTop = 72
             horiz = e.X
             Select Case horiz
                 Case Is < 24
                     key = "@"
-                    x = 6
+                    inKeyLeft = 6
                 Case Is < 30
                     key = "@"
-                    x = 10
+                    inKeyLeft = 10
                 Case Is < 50
                     key = Chr(27) & "A" & "S"
-                    x = 30
+                    inKeyLeft = 30
                 Case Is < 79
                     key = "<"
-                    x = 55
+                    inKeyLeft = 55
                 Case Is < 99
                     key = "K"
-                    x = 81
+                    inKeyLeft = 81
                 Case Is < 128
                     key = ">"
-                    x = 104
+                    inKeyLeft = 104
                 Case Is < 159
                     key = ":"
-                    x = 133
+                    inKeyLeft = 133
                 Case Is < 199
                     key = Chr(27) & "H" & "H"
-                    x = 171
+                    inKeyLeft = 171
                 Case Else
                     key = " "
-                    x = 209 'shift
-                    vert3 = 61
+                    inKeyLeft = 209 'shift
+                    inKeyTop = 61
             End Select
         End If
 
-        ' x and vert3 place the highlight image over the pressed key. vert3 is relative to the top
-        ' of the keyboard image.
+        ' inKeyLeft and inKeyTop place the highlight image over the pressed key. inKeyTop is
+        ' relative to the top of the keyboard image.
         With picKeyPress
-            .Left = x
-            .Top = vert3 + picKeyboard.Top
+            .Left = inKeyLeft
+            .Top = inKeyTop + picKeyboard.Top
             .Visible = True
             ' DoEvents lets the highlight paint before it is hidden again, so the tap shows as a
             ' brief flash.
