@@ -16,7 +16,7 @@ Partial Public Class CTR
         Select Case hscLogEditSelect.Value
             Case 1
                 If grdLog.CurrentRowIndex < (logList.Rows.Count - 1) Then
-                    grdLog.CurrentRowIndex += Convert.ToInt32(hscLogEditSelect.Value)
+                    grdLog.CurrentRowIndex += hscLogEditSelect.Value
                     EditLog()
                 Else
                     'go to the first row
@@ -28,7 +28,7 @@ Partial Public Class CTR
                 End If
             Case -1
                 If grdLog.CurrentRowIndex > 0 Then
-                    grdLog.CurrentRowIndex += Convert.ToInt32(hscLogEditSelect.Value)
+                    grdLog.CurrentRowIndex += hscLogEditSelect.Value
                     EditLog()
                 Else
                     'goto the last log item
@@ -142,7 +142,7 @@ Partial Public Class CTR
 
     End Sub
 
-    Private Sub SetBtnFreq(ByVal btn As Integer, ByVal setBtn As Integer)
+    Private Sub SetBtnFreq(ByVal btn As Integer, ByVal upDown As Integer)
 
         Try
 
@@ -158,7 +158,7 @@ Partial Public Class CTR
                 setVfo = 0
             End If
 
-            Select Case setBtn
+            Select Case upDown
 
                 ' upDown 0 tunes to the stored button. upDown 1 and 2 open the keypad to change
                 ' it.
@@ -237,7 +237,7 @@ Partial Public Class CTR
                 Case 1, 2
 
                     'Display the keypad panel with the selected freq for a Set Click
-                    If setBtn = 1 Then
+                    If upDown = 1 Then
                         ' upDown 1 fills the keypad with the current frequency. upDown 2 fills it
                         ' with the button's stored frequency.
                         txtFreqInput.Text = txtFreq.Text
@@ -247,7 +247,7 @@ Partial Public Class CTR
 
                     ' The keypad return tag is the slot number 1 to 12 and the upDown value, e.g.
                     ' "8-2".
-                    txtKeyPadReturnType.Text = (btn + setVfo) & "-" & setBtn
+                    txtKeyPadReturnType.Text = (btn + setVfo) & "-" & upDown
                     lblKeyPad.Text = "SET " & btnVFO.Text & " BUTTON " & btn
                     EnableKeyPad()
 
@@ -340,8 +340,6 @@ Partial Public Class CTR
             Exit Sub
         End If
 
-        Dim btn As Button
-
         Select Case button
             Case KeysHardware.leftBtn
                 ' Left and right step by SmallChange, clamped at 0 and Maximum.
@@ -407,10 +405,8 @@ Partial Public Class CTR
                 ' With PTT shown, this key controls transmit. Otherwise it tunes up like hwBtn3
                 ' tunes down.
                 If btnCtrlPTT.Visible Then
-                    btn = btnCtrlPTT
-
                     'If the btnCtrlPTT button has 'PTT' on it then this is a push to talk device so on the key down set ptt and start the counter.
-                    If btn.Text = "PTT" Then
+                    If btnCtrlPTT.Text = "PTT" Then
                         ' The counter starts at its maximum so that a later key press, or the
                         ' count running out, releases transmit.
                         inPTTTimeoutCntr = inPTTTimeoutMax
@@ -418,8 +414,6 @@ Partial Public Class CTR
                     Else
                         SetPTTState(False)
                     End If
-
-                    btn = Nothing
                 Else
                     If hscCoarse.Value < hscCoarse.Maximum - hscCoarse.LargeChange Then
                         hscCoarse.Value += hscCoarse.LargeChange
