@@ -120,8 +120,8 @@ ExitChk4DupUserTag:
             ' A single row whose cells are all empty is the placeholder and is filled in place;
             ' any non-empty cell jumps to AddLogEntry and appends a new row.
             If (logList.Rows.Count = 1) Then
-                For rowCtr As Integer = 0 To logList.Columns.Count - 1
-                    If Convert.ToString(grdLog(0, rowCtr)) <> "" Then
+                For colCtr As Integer = 0 To logList.Columns.Count - 1
+                    If Convert.ToString(grdLog(0, colCtr)) <> "" Then
                         GoTo AddLogEntry
                     End If
                 Next
@@ -204,8 +204,8 @@ newEntry1:
             .Item(.CurrentRowIndex, 11) = "No"
             .Item(.CurrentRowIndex, 12) = cboBand.Text
             .Item(.CurrentRowIndex, 13) = txtCall.Text
-            For rowCtr As Integer = 14 To 20
-                .Item(.CurrentRowIndex, rowCtr) = ""
+            For colCtr As Integer = 14 To 20
+                .Item(.CurrentRowIndex, colCtr) = ""
             Next
             ' Serial sent starts at "1" and becomes the previous row's serial plus one, for
             ' example 41 gives "42".
@@ -269,8 +269,8 @@ newEntry1:
                 If logList.Rows.Count > 1 Then
                     logList.Rows(grdLog.CurrentRowIndex).Delete()
                 Else
-                    For rowCtr As Integer = 0 To logList.Columns.Count - 1
-                        grdLog(0, rowCtr) = ""
+                    For colCtr As Integer = 0 To logList.Columns.Count - 1
+                        grdLog(0, colCtr) = ""
                     Next
                 End If
             End If
