@@ -13,14 +13,14 @@ Partial Public Class CTR
     Private Sub SaveLogFile()
 
         Dim aLogListStream As StreamWriter
-        Dim YY As String, DD As String, MM As String
+        Dim stYear As String, stMonth As String, stDay As String
         Dim cPos1 As Integer, cPos2 As Integer
         Dim i As Integer, r As Integer
         Dim aField As String, dt As String
         Dim iHour As Integer
         Dim stLine As String
-        Dim stTime As String
-        Dim stHH As String, stMM As String
+        Dim stHour As String
+        Dim stMin As String, stSec As String
 
         With saveFileDialog
             .Filter = "Log Files (*.adi)|*.adi"
@@ -72,70 +72,70 @@ Partial Public Class CTR
                                         End If
                                     End If
                                 End If
-                                ' Whichever order is checked, DD ends up holding the month and MM
-                                ' the day, so dt is year, month, day. For a field starting 3/7/
-                                ' under MM/DD/YYYY, cPos1 = 2 and cPos2 = 4, DD becomes "03", MM
-                                ' becomes "07", and dt is the year followed by "0307".
+                                ' Whichever order is checked, dt is year, month, day. For a field
+                                ' starting 3/7/ under MM/DD/YYYY, cPos1 = 2 and cPos2 = 4, stMonth
+                                ' becomes "03", stDay becomes "07", and dt is the year followed by
+                                ' "0307".
                                 If mnuMMDDYYYY.Checked Then
-                                    MM = Mid(aField, cPos1 + 1, cPos2 - 1 - cPos1)
-                                    If MM.Length = 1 Then MM = "0" & MM
-                                    DD = Mid(aField, 1, cPos1 - 1)
-                                    If DD.Length = 1 Then DD = "0" & DD
-                                    YY = Mid(aField, cPos2 + 1, 4)
+                                    stDay = Mid(aField, cPos1 + 1, cPos2 - 1 - cPos1)
+                                    If stDay.Length = 1 Then stDay = "0" & stDay
+                                    stMonth = Mid(aField, 1, cPos1 - 1)
+                                    If stMonth.Length = 1 Then stMonth = "0" & stMonth
+                                    stYear = Mid(aField, cPos2 + 1, 4)
                                 ElseIf mnuDDMMYYYY.Checked Then
-                                    DD = Mid(aField, cPos1 + 1, cPos2 - 1 - cPos1)
-                                    If DD.Length = 1 Then DD = "0" & DD
-                                    MM = Mid(aField, 1, cPos1 - 1)
-                                    If MM.Length = 1 Then MM = "0" & MM
-                                    YY = Mid(aField, cPos2 + 1, 4)
+                                    stMonth = Mid(aField, cPos1 + 1, cPos2 - 1 - cPos1)
+                                    If stMonth.Length = 1 Then stMonth = "0" & stMonth
+                                    stDay = Mid(aField, 1, cPos1 - 1)
+                                    If stDay.Length = 1 Then stDay = "0" & stDay
+                                    stYear = Mid(aField, cPos2 + 1, 4)
                                 ElseIf mnuYYYYMMDD.Checked Then
                                     ' The year is read from the first four characters. The last
                                     ' part is limited to two characters and trimmed because the
                                     ' time follows after a space.
-                                    YY = Mid(aField, 1, 4)
-                                    DD = Mid(aField, cPos1 + 1, cPos2 - 1 - cPos1)
-                                    If DD.Length = 1 Then DD = "0" & DD
-                                    MM = Trim(Mid(aField, cPos2 + 1, 2))
-                                    If MM.Length = 1 Then MM = "0" & MM
+                                    stYear = Mid(aField, 1, 4)
+                                    stMonth = Mid(aField, cPos1 + 1, cPos2 - 1 - cPos1)
+                                    If stMonth.Length = 1 Then stMonth = "0" & stMonth
+                                    stDay = Trim(Mid(aField, cPos2 + 1, 2))
+                                    If stDay.Length = 1 Then stDay = "0" & stDay
                                 ElseIf mnuYYYYDDMM.Checked Then
-                                    YY = Mid(aField, 1, 4)
-                                    MM = Mid(aField, cPos1 + 1, cPos2 - 1 - cPos1)
-                                    If MM.Length = 1 Then MM = "0" & MM
-                                    DD = Trim(Mid(aField, cPos2 + 1, 2))
-                                    If DD.Length = 1 Then DD = "0" & DD
+                                    stYear = Mid(aField, 1, 4)
+                                    stDay = Mid(aField, cPos1 + 1, cPos2 - 1 - cPos1)
+                                    If stDay.Length = 1 Then stDay = "0" & stDay
+                                    stMonth = Trim(Mid(aField, cPos2 + 1, 2))
+                                    If stMonth.Length = 1 Then stMonth = "0" & stMonth
                                 End If
-                                dt = YY & DD & MM
+                                dt = stYear & stMonth & stDay
                                 stLine = stLine & dt.Length & ">" & dt
 
                                 ' The hour is the text between the first space and the first
-                                ' colon. stHH takes the two characters after the first colon
-                                ' (minutes) and stMM the two after the last colon (seconds). With
+                                ' colon. stMin takes the two characters after the first colon
+                                ' (minutes) and stSec the two after the last colon (seconds). With
                                 ' "3:05:09 PM" the hour becomes 15 and TIME_ON is "150509".
                                 cPos1 = InStr(aField, ":")
                                 cPos2 = InStrRev(aField, ":")
                                 ' A date with no time gets no TIME_ON.
                                 If cPos1 = 0 Then GoTo NextField
                                 stLine = stLine & "<TIME_ON:"
-                                stTime = Mid(aField, InStr(aField, " ") + 1, cPos1 - InStr(aField, " ") - 1)
+                                stHour = Mid(aField, InStr(aField, " ") + 1, cPos1 - InStr(aField, " ") - 1)
                                 ' 12 PM stays 12 and 12 AM becomes 00. Other PM hours get 12
                                 ' added.
                                 If InStr(UCase(aField), "P") > 0 Then
-                                    iHour = Convert.ToInt32(stTime) + 12
+                                    iHour = Convert.ToInt32(stHour) + 12
                                     If iHour = 24 Then
-                                        stTime = "12"
+                                        stHour = "12"
                                     Else
-                                        stTime = Convert.ToString(iHour)
+                                        stHour = Convert.ToString(iHour)
                                     End If
                                 ElseIf InStr(UCase(aField), "A") > 0 Then
-                                    iHour = Convert.ToInt32(stTime)
+                                    iHour = Convert.ToInt32(stHour)
                                     If iHour = 12 Then
-                                        stTime = "00"
+                                        stHour = "00"
                                     End If
                                 End If
-                                If stTime.Length = 1 Then stTime = "0" & stTime
-                                stHH = Mid(aField, cPos1 + 1, 2)
-                                stMM = Mid(aField, cPos2 + 1, 2)
-                                dt = stTime & stHH & stMM
+                                If stHour.Length = 1 Then stHour = "0" & stHour
+                                stMin = Mid(aField, cPos1 + 1, 2)
+                                stSec = Mid(aField, cPos2 + 1, 2)
+                                dt = stHour & stMin & stSec
                                 stLine = stLine & dt.Length & ">" & dt
 
                             Case 1
