@@ -11,7 +11,7 @@ Partial Public Class CTR
     Private Sub Tx2Keyer(ByVal msg As String)
         Dim lenMsg As Integer = msg.Length
         Dim StartPos As Integer
-        Dim StopPos As Integer
+        Dim SelLength As Integer
         Dim boSendNow As Boolean = False
         Dim workBuff(0) As Byte
         workBuff(0) = 0
@@ -38,16 +38,16 @@ Partial Public Class CTR
 
                 'Clear the previous character if text is in the buffer
                 If txtKeyBuffer.Text.Length > 1 Then
-                    'Get current top left of the editing area
+                    'Get the caret position and the selection length
                     StartPos = txtKeyBuffer.SelectionStart
-                    StopPos = txtKeyBuffer.SelectionLength
+                    SelLength = txtKeyBuffer.SelectionLength
 
                     ' With the caret at the start and no selection there is nothing before it to
                     ' delete, and the backspace is not sent.
-                    If StartPos + StopPos = 0 Then
+                    If StartPos + SelLength = 0 Then
                         Exit Sub
                     ElseIf StartPos < txtKeyBuffer.Text.Length Then
-                        If StopPos = 0 Then
+                        If SelLength = 0 Then
                             ' Removes the character before the caret, using 1-based Mid. For
                             ' example "ABCD" with caret 2 gives "A" & "CD" = "ACD", and the caret
                             ' moves to 1.
@@ -56,7 +56,7 @@ Partial Public Class CTR
                         Else
                             ' Removes only the selection. For example "ABCD" with start 1 and
                             ' length 2 gives "A" & "D" = "AD".
-                            txtKeyBuffer.Text = Mid(txtKeyBuffer.Text, 1, StartPos) & Mid(txtKeyBuffer.Text, StartPos + StopPos + 1, txtKeyBuffer.Text.Length)
+                            txtKeyBuffer.Text = Mid(txtKeyBuffer.Text, 1, StartPos) & Mid(txtKeyBuffer.Text, StartPos + SelLength + 1, txtKeyBuffer.Text.Length)
                         End If
                     Else
                         txtKeyBuffer.Text = Mid(txtKeyBuffer.Text, 1, txtKeyBuffer.Text.Length - 1)
@@ -77,21 +77,21 @@ Partial Public Class CTR
                 stKeyRpt = msg
                 ' When the queue already holds text or sending is paused, new text is only
                 ' inserted into the box and this call returns, leaving it for the loop draining
-                ' the box. When not paused, StopPos stays 0 and StartPos is the length, so the
+                ' the box. When not paused, SelLength stays 0 and StartPos is the length, so the
                 ' text goes at the end.
                 If txtKeyBuffer.Text.Length > 0 Or btnKeyPause.Text = "PAUSE" Then
                     If btnKeyPause.Text = "PAUSE" Then
                         StartPos = txtKeyBuffer.SelectionStart
-                        StopPos = txtKeyBuffer.SelectionLength
+                        SelLength = txtKeyBuffer.SelectionLength
                     Else
                         StartPos = txtKeyBuffer.Text.Length
                     End If
                     If StartPos = 0 Then 'At the beginning
                         txtKeyBuffer.Text = msg & txtKeyBuffer.Text
                     ElseIf StartPos < txtKeyBuffer.Text.Length Then
-                        If StopPos > 0 Then
+                        If SelLength > 0 Then
                             ' The selection is removed before msg goes in at the caret.
-                            txtKeyBuffer.Text = Mid(txtKeyBuffer.Text, 1, StartPos) & Mid(txtKeyBuffer.Text, StartPos + StopPos + 1, txtKeyBuffer.Text.Length)
+                            txtKeyBuffer.Text = Mid(txtKeyBuffer.Text, 1, StartPos) & Mid(txtKeyBuffer.Text, StartPos + SelLength + 1, txtKeyBuffer.Text.Length)
                         End If
                         ' For example "ABCD" with caret 2 and msg "X" gives "ABXCD".
                         txtKeyBuffer.Text = Mid(txtKeyBuffer.Text, 1, StartPos) & msg & Mid(txtKeyBuffer.Text, StartPos + 1, txtKeyBuffer.Text.Length)
@@ -154,12 +154,12 @@ Partial Public Class CTR
     ''' <summary>
     ''' Edits stored message 1 to 6. An empty reply, which is also what a cancelled InputBox
     ''' returns, keeps the old text, so a stored message cannot be blanked from here. Any other
-    ''' value of msg stores nothing.
+    ''' value of msgNum stores nothing.
     ''' </summary>
-    Private Sub EditKeyMsg(ByVal msg As Integer)
+    Private Sub EditKeyMsg(ByVal msgNum As Integer)
         Dim mText As String
-        Dim buffer As String = "Message #" & CStr(msg)
-        Select Case msg
+        Dim stTitle As String = "Message #" & CStr(msgNum)
+        Select Case msgNum
             Case 1
                 mText = stKeyM1
             Case 2
@@ -176,9 +176,9 @@ Partial Public Class CTR
         End Select
         ' inpPanel is enabled only while the prompt is up.
         inpPanel.Enabled = True
-        mText = InputBox("Enter " & buffer & " string...", buffer, mText)
+        mText = InputBox("Enter " & stTitle & " string...", stTitle, mText)
         If mText.Length > 0 Then
-            Select Case msg
+            Select Case msgNum
                 Case 1
                     stKeyM1 = mText
                 Case 2
@@ -618,20 +618,20 @@ Partial Public Class CTR
         workBuff(0) = &H9
         workBuff(1) = 0
         If chkKeyOnLine.Checked = False Then Exit Sub
-        Dim ModeValue As Integer
+        Dim OutputValue As Integer
         Select Case cboKeyOutput.SelectedIndex
             Case 0
-                ModeValue = &H5
+                OutputValue = &H5
             Case 1
-                ModeValue = &H6
+                OutputValue = &H6
             Case 2
-                ModeValue = &H4
+                OutputValue = &H4
             Case 3
-                ModeValue = &H8
+                OutputValue = &H8
             Case Else
         End Select
 
-        workBuff(1) = Convert.ToByte(ModeValue)                'Message to send...
+        workBuff(1) = Convert.ToByte(OutputValue)                'Message to send...
         TxMsg(workBuff)
     End Sub
 
@@ -646,9 +646,7 @@ Partial Public Class CTR
         workBuff(0) = 1
         workBuff(1) = 0
         If chkKeyOnLine.Checked = False Then Exit Sub
-        Dim ModeValue As Integer = Convert.ToInt32(cboKeySideTone.SelectedIndex) + 1
-
-        workBuff(1) = Convert.ToByte(ModeValue)                'Message to send...
+        workBuff(1) = Convert.ToByte(cboKeySideTone.SelectedIndex + 1)                'Message to send...
         TxMsg(workBuff)
     End Sub
     Private Sub cboKeyFarnsSp_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboKeyFarnsSpd.SelectedIndexChanged
@@ -663,9 +661,7 @@ Partial Public Class CTR
         workBuff(0) = &HD
         workBuff(1) = 0
         If chkKeyOnLine.Checked = False Then Exit Sub
-        Dim ModeValue As Integer
-        ModeValue = Convert.ToInt32(cboKeyFarnsSpd.Text)
-        workBuff(1) = Convert.ToByte(ModeValue)                'Message to send...
+        workBuff(1) = Convert.ToByte(Convert.ToInt32(cboKeyFarnsSpd.Text))                'Message to send...
         TxMsg(workBuff)
     End Sub
     ''' <summary>
