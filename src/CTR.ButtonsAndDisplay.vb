@@ -8,8 +8,8 @@ Partial Public Class CTR
 
         ' Setting the Value back to 0 at the end raises ValueChanged again, so this flag stops
         ' that nested call from moving the row a second time.
-        If inClkLog Then Exit Sub
-        inClkLog = True
+        If boLogSelectBusy Then Exit Sub
+        boLogSelectBusy = True
 
         ' A value of 1 steps to the next row and -1 to the previous one, wrapping at either end. A
         ' value of 0, as set below, does nothing.
@@ -45,7 +45,7 @@ Partial Public Class CTR
         hscLogEditSelect.Value = 0
         txtLogEditReturn.Text = "EDIT"
         btnLogEditDelete.Visible = True
-        inClkLog = False
+        boLogSelectBusy = False
 
     End Sub
 
@@ -441,8 +441,8 @@ Partial Public Class CTR
 
         ' The moves below can raise resize events, and this flag stops re-entry while the layout
         ' is being applied.
-        If inSetDisplayMode Then Exit Sub
-        inSetDisplayMode = True
+        If boSetDisplayModeBusy Then Exit Sub
+        boSetDisplayModeBusy = True
 
         ' A 320-pixel width gets the layout with controls on the right side. Every other width
         ' uses the stacked layout.
@@ -506,20 +506,20 @@ Partial Public Class CTR
         inScrnHeight = Me.Height
         Me.Refresh()
 
-        inSetDisplayMode = False
+        boSetDisplayModeBusy = False
 
     End Sub
 
     Private Sub tmrHouseKeeping_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrHouseKeeping.Tick
 
-        If inHouseKeeping Then Exit Sub
-        inHouseKeeping = True
+        If boHouseKeepingBusy Then Exit Sub
+        boHouseKeepingBusy = True
 
         If inScrnHeight <> Me.Height Then
             SetDisplayMode()
         End If
 
-        inHouseKeeping = False
+        boHouseKeepingBusy = False
 
     End Sub
 

@@ -328,7 +328,7 @@ Partial Public Class CTR
 
 
     ''' <summary>
-    ''' Each tick flips ah. Ticks that set it true read the S-meter and skip to the history timer.
+    ''' Each tick flips boSMtrTick. Ticks that set it true read the S-meter and skip to the history timer.
     ''' The others check PTT, step any scan and sync the frequency.
     ''' </summary>
     Private Sub tmrPoll_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrPoll.Tick
@@ -343,7 +343,7 @@ Partial Public Class CTR
                 Dim intX As Integer
                 Dim intY As Integer
 
-                Me.ah = Not Me.ah
+                Me.boSMtrTick = Not Me.boSMtrTick
 
                 If Me.inScanning < 0 And Me.cboScanType.SelectedIndex = Me.inScanScope Then
 
@@ -376,9 +376,9 @@ Partial Public Class CTR
                         If Me.inScanning > 0 And Me.cboScanType.SelectedIndex = Me.inScanScope Then
 
                             Me.btnCtrlScan.Text = "Pause"
-                            ' Scope scanning clears ah every tick, so it reads on each tick
+                            ' Scope scanning clears boSMtrTick every tick, so it reads on each tick
                             ' instead of every other one.
-                            Me.ah = False
+                            Me.boSMtrTick = False
 
                             Me.btnCtrlScan.BackColor = Color.Yellow
                             Me.btnCtrlScan.ForeColor = Color.Black
@@ -400,7 +400,7 @@ Partial Public Class CTR
 
                     End If
 
-                ElseIf Not Me.ah Then   'check PTT
+                ElseIf Not Me.boSMtrTick Then   'check PTT
 
 
                     If Me.mnuHardwarePTT.Checked Or Me.mnuSoftwarePTT.Checked Then
@@ -433,11 +433,11 @@ Partial Public Class CTR
 
                 ' The S-meter is read when idle, in DX or beacon mode, or when any squelch or
                 ' S-meter stop/hold/pause option is on.
-                If (Me.inScanning = 0 Or Me.mnuUnSqPause.Checked Or Me.mnuUnSqHold.Checked Or Me.mnuUnSqStop.Checked Or Me.mnuSMtrPause.Checked Or Me.mnuSMtrHold.Checked Or Me.mnuSMtrStop.Checked Or Me.btnCtrlScan.Text = "DX" Or Me.btnCtrlScan.Text = "BECN") AndAlso Me.ah Then
+                If (Me.inScanning = 0 Or Me.mnuUnSqPause.Checked Or Me.mnuUnSqHold.Checked Or Me.mnuUnSqStop.Checked Or Me.mnuSMtrPause.Checked Or Me.mnuSMtrHold.Checked Or Me.mnuSMtrStop.Checked Or Me.btnCtrlScan.Text = "DX" Or Me.btnCtrlScan.Text = "BECN") AndAlso Me.boSMtrTick Then
                     ReadSMeter()
                 End If
 
-                If Me.ah Then GoTo LcdHistoryTimer
+                If Me.boSMtrTick Then GoTo LcdHistoryTimer
 
                 If Me.inScanning = -1 Then
 
@@ -570,7 +570,7 @@ LcdScanNote:
 
                             If Me.SerialPort.Enabled Then Me.SerialPort.Purge(True, True)
 
-                            If Not Me.ah Then
+                            If Not Me.boSMtrTick Then
                                 ' Copies the current scope sample forward before reading, so the
                                 ' next slot is not left empty.
                                 Me.arScope(Me.inScopeCntr + 1) = Me.arScope(Me.inScopeCntr)

@@ -68,13 +68,13 @@ Partial Public Class CTR
                         System.Windows.Forms.Application.DoEvents()
                         stDXCall = UCase(strCall)
                         If (mnuAnnounceCall.Checked) Then
-                            ' stMYCall holds the last call spoken, so reselecting the same spot
+                            ' stLastDXCallSaid holds the last call spoken, so reselecting the same spot
                             ' does not repeat it unless ValueMember is empty.
-                            If (stMYCall <> stDXCall) Or (lstLog.ValueMember = "") Then
+                            If (stLastDXCallSaid <> stDXCall) Or (lstLog.ValueMember = "") Then
                                 SayTxt("PAUSE")
                                 SayTxt(stDXCall)
                                 SayTxt("PAUSE")
-                                stMYCall = stDXCall
+                                stLastDXCallSaid = stDXCall
                             End If
                         End If
 
@@ -515,9 +515,9 @@ Partial Public Class CTR
             i = grdLog.CurrentRowIndex
         End If
 
-        ' bolExit blocks a nested run; the Catch below lets it always be cleared at the end.
-        If bolExit Then Exit Sub
-        bolExit = True
+        ' boEditLogBusy blocks a nested run; the Catch below lets it always be cleared at the end.
+        If boEditLogBusy Then Exit Sub
+        boEditLogBusy = True
         tabCtrl.SelectedTab = tabLog
         pnlC = pnlEditLog
         pnlC.Top = 19
@@ -586,7 +586,7 @@ Partial Public Class CTR
         Catch
 
         End Try
-        bolExit = False
+        boEditLogBusy = False
     End Sub
 
     'writes the edit variables back to the log

@@ -75,8 +75,8 @@ Partial Public Class CTR
         Dim boFileChanged As Boolean
         ' Re-entrancy guard. Every exit after the flag is set must pass through DoneNg, which is
         ' why the early exits use GoTo instead of Exit Sub.
-        If bw1Busy = True Then Exit Sub
-        bw1Busy = True
+        If boOpenListBusy = True Then Exit Sub
+        boOpenListBusy = True
         ' Display a dialog box so the user can select a file.
         'See if the current list needs to be saved before opening a file
         ChkFilesModified(boFileChanged)
@@ -219,7 +219,7 @@ Partial Public Class CTR
         grdList.Refresh()
 
 DoneNg:
-        bw1Busy = False
+        boOpenListBusy = False
     End Sub
 
     Private Sub mnuSaveList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveList.Click

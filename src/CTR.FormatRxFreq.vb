@@ -397,7 +397,7 @@ NoMatchFound:
 			Case Else
 		End Select
 SkipDecodeFreq:
-		If chkUseCBOMode.Checked = True Or inInitialCall = True Then
+		If chkUseCBOMode.Checked = True Or boInitialCall = True Then
 			' Holds "FormatRxFreq" while the mode controls are set. It is cleared at
 			' FormatRxFreqExit, which every branch below reaches.
 			cboBand.ValueMember = "FormatRxFreq"
@@ -744,7 +744,7 @@ FormatRxFreqExit:
 FormatRxFreqDone:
 		' Cleared on every exit, including rejected replies, so it applies only to the next reply
 		' this method handles.
-		inInitialCall = False
+		boInitialCall = False
 	End Sub
 
 

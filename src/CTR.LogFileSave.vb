@@ -343,65 +343,65 @@ NextField:
     End Sub
 
     Private Sub ProcessLock()
-        ' boLocked is True while the controls are usable. Pressing "Lock" sets it False and the
+        ' boUnlocked is True while the controls are usable. Pressing "Lock" sets it False and the
         ' lines below disable everything.
         With btnLock
             If .Text = "Lock" Then
-                boLocked = False
+                boUnlocked = False
                 btnLock.Text = "Unlock"
                 btnLock.BackColor = Color.Red
                 btnLock.ForeColor = Color.White
             Else
-                boLocked = True
+                boUnlocked = True
                 btnLock.Text = "Lock"
                 btnLock.BackColor = Color.LightGreen
                 btnLock.ForeColor = Color.Black
             End If
         End With
 
-        btnVFO.Enabled = boLocked
-        btnAB.Enabled = boLocked
-        btnCtrlSave.Enabled = boLocked
-        btnCtrlEdit.Enabled = boLocked
-        btnCtrlLog.Enabled = boLocked
-        vscBand.Enabled = boLocked
-        txtFreq.Enabled = boLocked
-        txtFreqScroll.Enabled = boLocked
-        vscMem.Enabled = boLocked
-        cboBand.Enabled = boLocked
-        hscCoarse.Enabled = boLocked
-        chkBandSpread.Enabled = boLocked
-        vsc1m.Enabled = boLocked
-        vsc100k.Enabled = boLocked
-        vsc10k.Enabled = boLocked
-        vsc1000.Enabled = boLocked
-        vsc100.Enabled = boLocked
-        vsc10.Enabled = boLocked
+        btnVFO.Enabled = boUnlocked
+        btnAB.Enabled = boUnlocked
+        btnCtrlSave.Enabled = boUnlocked
+        btnCtrlEdit.Enabled = boUnlocked
+        btnCtrlLog.Enabled = boUnlocked
+        vscBand.Enabled = boUnlocked
+        txtFreq.Enabled = boUnlocked
+        txtFreqScroll.Enabled = boUnlocked
+        vscMem.Enabled = boUnlocked
+        cboBand.Enabled = boUnlocked
+        hscCoarse.Enabled = boUnlocked
+        chkBandSpread.Enabled = boUnlocked
+        vsc1m.Enabled = boUnlocked
+        vsc100k.Enabled = boUnlocked
+        vsc10k.Enabled = boUnlocked
+        vsc1000.Enabled = boUnlocked
+        vsc100.Enabled = boUnlocked
+        vsc10.Enabled = boUnlocked
         ' cboMode is only touched when chkUseCBOMode is checked, so unlocking does not enable it
         ' while that box is clear.
         If chkUseCBOMode.Checked = True Then
-            cboMode.Enabled = boLocked
+            cboMode.Enabled = boUnlocked
         End If
-        chkUseCBOMode.Enabled = boLocked
-        cboHistory.Enabled = boLocked
-        cboScanType.Enabled = boLocked
-        cboSliderRes.Enabled = boLocked
-        txtTxOffset.Enabled = boLocked
-        cboToneType.Enabled = boLocked
-        cboTone.Enabled = boLocked
-        cboDCS.Enabled = boLocked
-        btnPlayWav.Enabled = boLocked
-        tabList.Enabled = boLocked
-        tabLog.Enabled = boLocked
-        tabDX.Enabled = boLocked
-        chkOnLine.Enabled = boLocked
+        chkUseCBOMode.Enabled = boUnlocked
+        cboHistory.Enabled = boUnlocked
+        cboScanType.Enabled = boUnlocked
+        cboSliderRes.Enabled = boUnlocked
+        txtTxOffset.Enabled = boUnlocked
+        cboToneType.Enabled = boUnlocked
+        cboTone.Enabled = boUnlocked
+        cboDCS.Enabled = boUnlocked
+        btnPlayWav.Enabled = boUnlocked
+        tabList.Enabled = boUnlocked
+        tabLog.Enabled = boUnlocked
+        tabDX.Enabled = boUnlocked
+        chkOnLine.Enabled = boUnlocked
         ' While online, cboRadio is left as it is, so unlocking cannot re-enable the radio choice.
         If chkOnLine.Checked = False Then
-            cboRadio.Enabled = boLocked
+            cboRadio.Enabled = boUnlocked
         End If
-        btnBtnBar.Enabled = boLocked
-        picBtnBar.Enabled = boLocked
-        btnCtrlPTT.Enabled = boLocked
+        btnBtnBar.Enabled = boUnlocked
+        picBtnBar.Enabled = boUnlocked
+        btnCtrlPTT.Enabled = boUnlocked
     End Sub
 
     Private Sub chkUseCBOMode_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) _

@@ -27,7 +27,7 @@ Partial Public Class CTR
     Dim inSliderRes As Integer = 1000
     Dim inOldBand As Integer = 0
     Dim inPTTTimeoutMax As Integer = 120000
-    Dim inInitialCall As Boolean = True
+    Dim boInitialCall As Boolean = True
     Dim boLogModified As Boolean = False
     Dim boListModified As Boolean = False
     Dim boSplitOn As Boolean = False

@@ -11,10 +11,10 @@ Partial Public Class CTR
         ''' value, so it maps straight to a KeysHardware button.
         ''' </summary>
         Public Const WM_HOTKEY As Integer = &H312
-        Dim temp As CTR
+        Dim frmCTR As CTR
 
         Public Sub New(ByVal frmCTR As CTR)
-            Me.temp = frmCTR
+            Me.frmCTR = frmCTR
         End Sub
 
         Protected Overrides Sub WndProc(ByRef msg As Microsoft.WindowsCE.Forms.Message)
@@ -24,7 +24,7 @@ Partial Public Class CTR
                 Case WM_HOTKEY
 
                     'when key to press found do you action here.
-                    temp.ButtonPressed(msg.WParam.ToInt32())
+                    frmCTR.ButtonPressed(msg.WParam.ToInt32())
 
                 Case Else
 

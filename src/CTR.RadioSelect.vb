@@ -9,14 +9,14 @@ Partial Public Class CTR
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Takes the radio link on line or off line. While i is True the handler returns at once. i is
+    ''' Takes the radio link on line or off line. While boOnLineBusy is True the handler returns at once. boOnLineBusy is
     ''' set for the whole body and cleared only at the end, so events raised by the control changes
     ''' made here do not run a second switch partway through.
     ''' </summary>
     Private Sub chkOnLine_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOnLine.CheckedChanged
         'off line change
-        If (i) Then Exit Sub
-        i = True
+        If (boOnLineBusy) Then Exit Sub
+        boOnLineBusy = True
         Select Case chkOnLine.Checked
             Case False
                 ' Scan, polling and PTT are shut down before the link is closed below. Any command
@@ -74,7 +74,7 @@ Partial Public Class CTR
                 End Select
                 ' The initial-call flag and the timeout counter are reset before the link opens,
                 ' so the first poll starts from a clean state.
-                inInitialCall = True
+                boInitialCall = True
                 inTimeOutCntr = 0
                 ' Integer division halves the poll speed. For example, inPollSpeed 500 gives 250
                 ' ms for both timers. A Windows Forms Timer rejects an Interval below 1, so
@@ -104,7 +104,7 @@ Partial Public Class CTR
         End Select
         ' This runs for both the on-line and off-line state.
         picBtnBar.Left = 400
-        i = False
+        boOnLineBusy = False
     End Sub 'chkOnLine_CheckStateChanged
 
 

@@ -257,10 +257,10 @@ Partial Public Class CTR
     End Sub
 
     Private Sub SetScanMode(ByVal mode As Boolean)
-        ' p stops re-entry while a mode change is running. Every path below, including the GoTo
-        ' jumps, reaches the reset of p at the end.
-        If p Then Exit Sub
-        p = True
+        ' boSetScanModeBusy stops re-entry while a mode change is running. Every path below, including the GoTo
+        ' jumps, reaches the reset of boSetScanModeBusy at the end.
+        If boSetScanModeBusy Then Exit Sub
+        boSetScanModeBusy = True
         ' And binds tighter than Or, so a running PTT timeout counter ends scanning even when
         ' on-line.
         If Not chkOnLine.Checked And cboScanType.SelectedIndex <> inScanBeacon Or inPTTTimeoutCntr > 0 Then
@@ -379,7 +379,7 @@ FinishScan:         inScanning = 0
             GoTo FinishScan
         End If
         EnableTmrPoll()
-        p = False
+        boSetScanModeBusy = False
     End Sub
 
     Private Sub CalcBeaconPtr()
@@ -437,9 +437,9 @@ FinishScan:         inScanning = 0
         Windows.Forms.Application.DoEvents()
         ' lblName was built with a space after the call, so InStr never returns 0 here.
         Dim stCall As String = Mid(lblName.Text, 1, InStr(lblName.Text, " ") - 1)
-        ' al holds the last call spoken, so each beacon is announced once rather than on every
+        ' stLastBeaconCall holds the last call spoken, so each beacon is announced once rather than on every
         ' refresh.
-        If mnuAnnounceCall.Checked And Not (al = stCall) Then SayTxt(stCall) : al = stCall
+        If mnuAnnounceCall.Checked And Not (stLastBeaconCall = stCall) Then SayTxt(stCall) : stLastBeaconCall = stCall
         lblNotes.Text = "NCDXF/IARU BEACON " & txMin & ":" & symbol
         stScanNote = lblNotes.Text
     End Sub

@@ -398,10 +398,10 @@ Partial Public Class CTR
 		Dim i, bytesRead As Integer
 		Dim stTmp As String
 		Dim boSent As Boolean = True
-		' q guards against re-entry while a receive is in progress, for example from a timer
+		' boRadioSocBusy guards against re-entry while a receive is in progress, for example from a timer
 		' firing again.
-		If q Then Exit Sub ' Function already called
-		q = True
+		If boRadioSocBusy Then Exit Sub ' Function already called
+		boRadioSocBusy = True
 		'transmit cmd
 		If tx Then
 			Try
@@ -466,7 +466,7 @@ Partial Public Class CTR
 							If stEndTrigger <> "" And Mid(stRxBuff, stRxBuff.Length, 1) <> stEndTrigger Then Exit Try
 							' A complete response (or most of one) has been received so
 							' send the response to the appropriate place for decoding
-							q = False
+							boRadioSocBusy = False
 							DecodeRxData1()
 						End If
 						' With no reply type pending, the buffer is reset and polling resumes in
@@ -483,7 +483,7 @@ Partial Public Class CTR
 			Catch
 			End Try
 		End If
-		q = False
+		boRadioSocBusy = False
 		If Not socRadio.Connected Then
 			RadioTCPIPConn(False)
 		End If

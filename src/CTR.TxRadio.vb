@@ -62,10 +62,10 @@ Partial Public Class CTR
         ' Unless forced, an offset is sent only while online in FM with cboToneType.ValueMember
         ' empty, and never while a previous call is still running. force skips these checks and
         ' sends a zero offset.
-        If (chkOnLine.Checked = False Or cboMode.Text <> "FM" Or cboToneType.ValueMember <> "" Or inTxOffset) And Not force Then
+        If (chkOnLine.Checked = False Or cboMode.Text <> "FM" Or cboToneType.ValueMember <> "" Or boTxOffsetBusy) And Not force Then
             Exit Sub
         End If
-        inTxOffset = True
+        boTxOffsetBusy = True
 
         inExpectedRx = 0
         If Not force Then
@@ -270,7 +270,7 @@ Partial Public Class CTR
                     End If
                 End If
         End Select
-        inTxOffset = False
+        boTxOffsetBusy = False
     End Sub
 
     Private Sub TxFreq(ByVal buildFreq As String)

@@ -59,10 +59,10 @@ Partial Public Class CTR
     Public lgScopeCenterFreq As Long
     Public inScrnHeight As Integer
     Private insTimeout As Long
-    Private inTxOffset, boLocked, bw1Busy, boSaveIniBusy, bolScan4DXBusy, bolExit As Boolean
-    Private i, p, q, ah, inClkLog, inSetDisplayMode, inHouseKeeping As Boolean
+    Private boTxOffsetBusy, boUnlocked, boOpenListBusy, boSaveIniBusy, bolScan4DXBusy, boEditLogBusy As Boolean
+    Private boOnLineBusy, boSetScanModeBusy, boRadioSocBusy, boSMtrTick, boLogSelectBusy, boSetDisplayModeBusy, boHouseKeepingBusy As Boolean
     Private ae, ak As Integer
-    Private oldFreq, al, stMYCall As String
+    Private oldFreq, stLastBeaconCall, stLastDXCallSaid As String
     Friend WithEvents btnCtrlLog As System.Windows.Forms.Button
     Friend WithEvents chkBandSpread As System.Windows.Forms.CheckBox
     Friend WithEvents btnCtrlEdit As System.Windows.Forms.Button
