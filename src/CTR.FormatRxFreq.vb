@@ -33,7 +33,6 @@ Partial Public Class CTR
 		Dim tempFreq1 As Single
 		Dim tempMemName As String
 		Dim inMyIndex As Integer
-		Dim strMemNote As String
 		Dim tempMemNote As String
 
 		lastFreq = txtFreq.Text

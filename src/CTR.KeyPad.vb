@@ -12,8 +12,6 @@ Imports SerialNET
 Partial Public Class CTR
  Inherits System.Windows.Forms.Form
 
-    Private r As Boolean
-
 #Region " Keypad Code "
 
     Private Sub btn0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn0.Click

@@ -65,8 +65,6 @@ Partial Public Class CTR
             Case inIcom
                 SerialPort.StartTrigger = Chr(254) & Chr(254)
                 stEndTrigger = Chr(253)
-                Static blSMtrToggle As Boolean
-                blSMtrToggle = Not blSMtrToggle
                 ' While scanning with an unsquelch menu checked, except in scope mode, a squelch
                 ' query replaces the S-meter read and the sub returns before the SMTR wait.
                 If inScanning Then

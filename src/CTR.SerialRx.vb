@@ -9,11 +9,7 @@ Partial Public Class CTR
 	'---------------------------------------------------------
     Private Sub SerialPort_OnRead(ByVal Data As String) Handles SerialPort.OnRead
 		
-		Dim inDiscard As Integer
-		Dim btXvalue As Byte
-		Dim inRxValue As Integer
 		Dim stTemp As String
-		Dim stTempData As String
 		Dim i As Integer
 		Dim btDataIn() As Byte = SerialNET.Port.StringToByteArray(Data)
 		
@@ -22,7 +18,6 @@ Partial Public Class CTR
 			'decode incomming data
 			If chkKeyOnLine.Checked Then
 				For i = 0 To btDataIn.Length - 1
-					stTemp = Hex(btDataIn(i))
 					stRxBuff = stRxBuff & Chr(btDataIn(i))
 				Next i
 				' Invoke runs the decoder on the thread that owns the form, because it updates
@@ -113,8 +108,6 @@ Partial Public Class CTR
 	
 	Private Sub DecodeWinKey(ByVal sender As Object, ByVal e As System.EventArgs) 'winkey decoding
 		Dim inRxByte As Integer
-		Dim stTempData2 As String
-		Dim pin5 As Boolean
 		Dim stKeyRx As String
 		Dim inPos As Integer
 		

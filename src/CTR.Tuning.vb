@@ -20,7 +20,6 @@ Partial Public Class CTR
 
 #End Region
     Private blnTxBusy As Boolean
-    Private blnHoldFlag As Boolean
 #Region "Slider event handlers"
 
     ''' <summary>

@@ -7,7 +7,6 @@ Partial Public Class CTR
 #Region " Windows Form Designer generated code "
 
     Private messageWindow As myMessageWindow
-    Private port_list() As Byte
 
     Private vfoBandA As Integer
     Private vfoBandB As Integer
