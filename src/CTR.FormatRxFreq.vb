@@ -12,7 +12,6 @@ Imports Microsoft.Win32
 Partial Public Class CTR
 	Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
 	''' <summary>
 	''' Decodes one radio reply into text such as "  14.250.000" and matches it against memory rows.
 	''' It stores frequency and mode for the active VFO and band, and sets the mode and FM controls.
@@ -747,6 +746,5 @@ FormatRxFreqDone:
 	End Sub
 
 
-#End Region
 
 End Class

@@ -106,9 +106,4 @@ Partial Public Class CTR
         OpenListFile(True)
     End Sub
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
-
 End Class

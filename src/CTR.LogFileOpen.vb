@@ -14,8 +14,6 @@ Partial Public Class CTR
 
 
 
-#Region " Windows Form Designer generated code "
-#End Region
 
 
     Private Sub txtLogEditNotes_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLogEditNotes.GotFocus

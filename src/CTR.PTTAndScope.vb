@@ -163,10 +163,10 @@ Partial Public Class CTR
         If chkOnLine.Checked = True Then
             If chkVFOMode.Checked = False Then
                 ' The first four bytes are padding; only the last byte selects the mode.
-                vfoTxBuff(4) = &H8E 'kenwood memory mode command
+                vfoTxBuff(4) = &H8E 'FT-847 memory mode command
                 cboVFOMode.SelectedIndex = 0
             Else
-                vfoTxBuff(4) = &H4E 'kenwood vfo mode command
+                vfoTxBuff(4) = &H4E 'FT-847 vfo mode command
             End If
             TxMsg(vfoTxBuff)
             ' Clearing the triggers and the expected count means no reply is awaited for this

@@ -10,15 +10,6 @@ Imports Microsoft.WindowsCE.Forms
 Partial Public Class CTR
     Inherits System.Windows.Forms.Form
 
-#Region "  Windows Form Designer generated code "
-
-   
-#Region "  Windows Form Designer support "
-
-
-#End Region
-
-#End Region
     Private blnTxBusy As Boolean
 #Region "Slider event handlers"
 
