@@ -11,21 +11,9 @@ Partial Public Class CTR
     Private vfoBandA As Integer
     Private vfoBandB As Integer
     Private oldBand As String
-    ''' <summary>
-    ''' Socket fields stay Nothing until a socket is created. Every use must allow for a link that
-    ''' was never opened or has already been closed.
-    ''' </summary>
     Private socDX As Socket
-    ''' <summary>
-    ''' A separate Socket from socDX, so the two links can be opened and closed independently of
-    ''' each other.
-    ''' </summary>
     Private socRadio As Socket
 
-    ''' <summary>
-    ''' Public fields of a Form can be read and written from any code holding the form instance.
-    ''' Renaming or retyping one affects every such caller.
-    ''' </summary>
     Public regKey As String
     Public boTimeout, boDelayTimeout As Boolean
     Public stRxType As String
@@ -35,9 +23,6 @@ Partial Public Class CTR
     Public inTimeOutCntr As Integer
     Public inPTTTimeoutCntr As Integer
 
-    ''' <summary>
-    ''' All five names on this line are Integer.
-    ''' </summary>
     Public inDemoCntr, inScanSpeed, inScanType, inScanPause, inSMtrThreshold As Integer
     Public stEndTrigger As String
     Public inPollSpeed As Integer
@@ -425,10 +410,6 @@ Partial Public Class CTR
     Friend WithEvents mainMnu1 As System.Windows.Forms.MainMenu
     Friend WithEvents mnuCom As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
-    ''' <summary>
-    ''' Kept apart from tmrSocDX, so each timer can be started and stopped without affecting the
-    ''' other.
-    ''' </summary>
     Friend WithEvents tmrSocRadio As System.Windows.Forms.Timer
     Friend WithEvents tmrSocDX As System.Windows.Forms.Timer
     Friend WithEvents MenuItem15 As System.Windows.Forms.MenuItem
