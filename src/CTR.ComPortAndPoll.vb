@@ -328,8 +328,8 @@ Partial Public Class CTR
 
 
     ''' <summary>
-    ''' Each tick flips boSMtrTick. Ticks that set it true read the S-meter and skip to the history timer.
-    ''' The others check PTT, step any scan and sync the frequency.
+    ''' Each tick flips boSMtrTick. Ticks that set it true read the S-meter and skip to the history
+    ''' timer. The others check PTT, step any scan and sync the frequency.
     ''' </summary>
     Private Sub tmrPoll_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrPoll.Tick
         Try

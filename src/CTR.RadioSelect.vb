@@ -9,9 +9,9 @@ Partial Public Class CTR
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Takes the radio link on line or off line. While boOnLineBusy is True the handler returns at once. boOnLineBusy is
-    ''' set for the whole body and cleared only at the end, so events raised by the control changes
-    ''' made here do not run a second switch partway through.
+    ''' Takes the radio link on line or off line. While boOnLineBusy is True the handler returns
+    ''' at once. boOnLineBusy is set for the whole body and cleared only at the end, so events
+    ''' raised by the control changes made here do not run a second switch partway through.
     ''' </summary>
     Private Sub chkOnLine_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOnLine.CheckedChanged
         'off line change

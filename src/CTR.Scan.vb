@@ -257,8 +257,8 @@ Partial Public Class CTR
     End Sub
 
     Private Sub SetScanMode(ByVal mode As Boolean)
-        ' boSetScanModeBusy stops re-entry while a mode change is running. Every path below, including the GoTo
-        ' jumps, reaches the reset of boSetScanModeBusy at the end.
+        ' boSetScanModeBusy stops re-entry while a mode change is running. Every path below,
+        ' including the GoTo jumps, reaches the reset of boSetScanModeBusy at the end.
         If boSetScanModeBusy Then Exit Sub
         boSetScanModeBusy = True
         ' And binds tighter than Or, so a running PTT timeout counter ends scanning even when
@@ -437,8 +437,8 @@ FinishScan:         inScanning = 0
         Windows.Forms.Application.DoEvents()
         ' lblName was built with a space after the call, so InStr never returns 0 here.
         Dim stCall As String = Mid(lblName.Text, 1, InStr(lblName.Text, " ") - 1)
-        ' stLastBeaconCall holds the last call spoken, so each beacon is announced once rather than on every
-        ' refresh.
+        ' stLastBeaconCall holds the last call spoken, so each beacon is announced once rather than
+        ' on every refresh.
         If mnuAnnounceCall.Checked And Not (stLastBeaconCall = stCall) Then SayTxt(stCall) : stLastBeaconCall = stCall
         lblNotes.Text = "NCDXF/IARU BEACON " & txMin & ":" & symbol
         stScanNote = lblNotes.Text

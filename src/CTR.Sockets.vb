@@ -398,8 +398,8 @@ Partial Public Class CTR
 		Dim i, bytesRead As Integer
 		Dim stTmp As String
 		Dim boSent As Boolean = True
-		' boRadioSocBusy guards against re-entry while a receive is in progress, for example from a timer
-		' firing again.
+		' boRadioSocBusy guards against re-entry while a receive is in progress, for example from a
+		' timer firing again.
 		If boRadioSocBusy Then Exit Sub ' Function already called
 		boRadioSocBusy = True
 		'transmit cmd
